@@ -1,0 +1,4 @@
+Partial Class ZitherScanner
+    Inherits System.Windows.Forms.Form
+
+End Class

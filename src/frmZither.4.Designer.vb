@@ -1,0 +1,4 @@
+Partial Class frmZither
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmZitherblattDekoder
+    Inherits System.Windows.Forms.Form
+
+End Class
