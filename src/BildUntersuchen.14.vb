@@ -155,7 +155,7 @@ Partial Module BildUntersuchen
 
                     ' Timer counts seconds since midnight. All durations below are differences of
                     ' it.
-                    ProbeLaufStartZeit = Timer
+                    ProbeLaufStartZeit = DateAndTime.Timer
 
                     ' Muster initialisieren
                     Call NotenPositionenYSpeichern()
@@ -237,7 +237,7 @@ Partial Module BildUntersuchen
                     Von = 10 ' Voreinstellung Probelauf
                     Call NotenBlattVergleich(Von)
 
-                    ProbeLaufZeit = Timer - ProbeLaufStartZeit - WarteZeiten
+                    ProbeLaufZeit = DateAndTime.Timer - ProbeLaufStartZeit - WarteZeiten
 
                     ' Ausgabe Probelauf
                     Call TestAnzeigeSchreiben()
@@ -259,7 +259,7 @@ Partial Module BildUntersuchen
                     Probelauf = False
 
                     ' Akkorde suchen der letzte Probelauf
-                    Zeit = Timer
+                    Zeit = DateAndTime.Timer
                     ' grosse Zeit einsparung Akkorde Leere löschen die gährnt
                     Array.Clear(MusterGefundenName, 0, MusterGefundenName.Length)
                     Array.Clear(MusterGefundenPosition, 0, MusterGefundenPosition.Length)
@@ -272,7 +272,7 @@ Partial Module BildUntersuchen
                         If Sprache = "E" Then ZitherScanner.lblFortSchritt.Text = "Search chords"
                         Call AkkordeSuchen()
 
-                        AkkordSuchZeit = Timer - Zeit
+                        AkkordSuchZeit = DateAndTime.Timer - Zeit
 
                         ' Komplett-Ausgabe
                         Call TestAnzeigeSchreiben()
@@ -369,7 +369,7 @@ Partial Module BildUntersuchen
                     Call NotenUntersuchen()
 
                     ' The time is the total, less the trial, the waits and the chord search.
-                    MusterSuchZeit = Timer - ProbeLaufStartZeit - ProbeLaufZeit - WarteZeiten - AkkordSuchZeit
+                    MusterSuchZeit = DateAndTime.Timer - ProbeLaufStartZeit - ProbeLaufZeit - WarteZeiten - AkkordSuchZeit
 
                     ' Tests
                     Call TestAnzeigeSchreiben()

@@ -321,7 +321,7 @@ Partial Module BildUntersuchen
         If Probelauf = False Then
             ' Timer counts seconds since midnight; the search time is what is left after the other
             ' measured phases are taken off.
-            MusterSuchZeit = CSng(Timer - ProbeLaufStartZeit - ProbeLaufZeit - AkkordSuchZeit - WarteZeiten)
+            MusterSuchZeit = CSng(DateAndTime.Timer - ProbeLaufStartZeit - ProbeLaufZeit - AkkordSuchZeit - WarteZeiten)
             TestAnzeigeSchreiben()
         End If
     End Sub

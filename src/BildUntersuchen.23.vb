@@ -12,6 +12,7 @@ Partial Module BildUntersuchen
 	''' seven patterns.
 	''' </summary>
 	Public Sub MusterLaden3()
+        Const xmin As Integer = 17
 		
         ' The maxima must be set before the ReDim calls below, which read them to size both the
         ' row table and the pattern array.

@@ -210,13 +210,13 @@ Partial Module BildUntersuchen
         ' 0813 ChorNoten erkennen
         If FalscheHalsProzent > FehlendeNoten Then ' Prozentsatz
             ' Time spent waiting for the answer is added to WarteZeiten.
-            GestartZeit = CSng(Timer)
+            GestartZeit = CSng(DateAndTime.Timer)
             If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Chornoten richtig?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then
                 ScannerNotenTyp = 2 ' 03-06 bewusst
             Else
                 ScannerNotenTyp = 1 ' 03-05 bewusst
             End If
-            WarteZeiten = CSng(WarteZeiten + (Timer - GestartZeit))
+            WarteZeiten = CSng(WarteZeiten + (DateAndTime.Timer - GestartZeit))
         Else
             ScannerNotenTyp = 1 ' 03-05 bewusst
         End If

@@ -4,7 +4,6 @@ Option Explicit On
 Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
-Imports System.Drawing.Pen
 Imports System.Drawing.Bitmap
 Imports System.Drawing.Imaging
 Imports System.Math

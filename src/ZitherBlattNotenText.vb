@@ -126,7 +126,7 @@ Partial Module ZitherBlatt
                 Pen.DashStyle = System.Drawing.Drawing2D.DashStyle.Custom
                 Pen.Color = System.Drawing.Color.DarkRed
 
-                Grafik.DrawLine(Pen, xFeld, yFeld - 1 * PixelProMillimeter, xFeld + (GrafikRechtsMax - 20.0) * PixelProMillimeter, yFeld - 1 * PixelProMillimeter)
+                Grafik.DrawLine(Pen, xFeld, yFeld - 1 * PixelProMillimeter, CSng(xFeld + (GrafikRechtsMax - 20.0) * PixelProMillimeter), yFeld - 1 * PixelProMillimeter)
                 Grafik.DrawString(StimmeBezeichnung2, FontAkkordText, RoterBrush, xFeld, yFeld)
 
 

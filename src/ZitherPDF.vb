@@ -1239,7 +1239,7 @@ Module ZitherPDF
 
         ' Without a path, DateiDatum keeps its default value.
         If PfadUndDateiName <> "" Then
-            DateiDatum = IO.Directory.GetLastWriteTime(PfadUndDateiName)
+            DateiDatum = System.IO.Directory.GetLastWriteTime(PfadUndDateiName)
         End If
         ' Sheet 1 gets the bold title; other sheets get the name plus "(Blatt 2)" in regular type.
         If Blatt = 1 Then
@@ -1750,7 +1750,7 @@ Module ZitherPDF
         WinkelSchrift = 4.5
         pStückListe = 0
         StückZähler = 0
-        FilePath = IO.Directory.GetFiles(Pfad)
+        FilePath = System.IO.Directory.GetFiles(Pfad)
         column = FilePath.Length - 1
         Do
             Okay = False
@@ -1788,7 +1788,7 @@ Module ZitherPDF
             Okay = False
             For DateiNr = pStückListe To column
                 filePathname = FilePath(DateiNr)
-                DateiDatum = IO.Directory.GetLastWriteTime(filePathname)
+                DateiDatum = System.IO.Directory.GetLastWriteTime(filePathname)
                 ChangeDate = DateiDatum
                 ' Title is the file name cut at the earlier of the first "(" and "_":
                 ' "Walzer_2(alt)" gives "Walzer".

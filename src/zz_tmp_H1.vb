@@ -1,0 +1,7 @@
+' TEMPORARY placeholder (helper H1 replaces it and deletes this file)
+Partial Module SubRoutinen
+    Public Sub DateiLesen()
+    End Sub
+    Public Sub EinstellungenAltLesen(ByVal Mitteilung As String, ByVal dhVersion As String)
+    End Sub
+End Module
