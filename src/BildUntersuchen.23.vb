@@ -121,10 +121,11 @@ Partial Module BildUntersuchen
             Loop While zeilen(y_Renamed, xTemp) <> 0
         Next y_Renamed
 
-        ' Grey pixels use the fixed column 18 + offset rather than xmin + offset, so they line up
-        ' with the spans only while xmin is 18. They must come after the span fill. Several land
-        ' on a span end, e.g. (-4 + 18, 11) and (2 + 18, 11), and a later fill would reset them to
-        ' 0. Worked: (-17 + 18, 11) is column 1 and (8 + 18, 4) is column 26, both inside 0..27.
+        ' Grey pixels use the fixed column 18 + offset rather than xmin + offset. With xmin 17
+        ' each one lies on the white pixel just beside a span edge, the anti-aliased rim of the
+        ' shape: (-4 + 18, 11) fills the one-pixel gap between the two spans of row 11, and
+        ' (2 + 18, 11) lies just right of the second span.
+        ' Worked: (-17 + 18, 11) is column 1 and (8 + 18, 4) is column 26, both inside 0..27.
         MusterSekundeVoll(1 + 18, 1) = 127
         MusterSekundeVoll(5 + 18, 1) = 127
         MusterSekundeVoll(-1 + 18, 2) = 156
@@ -232,8 +233,8 @@ Partial Module BildUntersuchen
             Loop While zeilen(y_Renamed, xTemp) <> 0
         Next y_Renamed
 
-        ' As above, these follow the fill. (7 + 18, 2) sits on the end of the span xmin+1..xmin+7
-        ' and stays grey only because of that order.
+        ' As above, these follow the fill. (7 + 18, 2) lies just right of the end of the span
+        ' xmin+1..xmin+7.
         MusterSekundeVollHo(-5 + 18, 1) = 127
         MusterSekundeVollHo(-4 + 18, 1) = 127
         MusterSekundeVollHo(-5 + 18, 2) = 93
@@ -374,8 +375,7 @@ Partial Module BildUntersuchen
             Loop While zeilen(y_Renamed, xTemp) <> 0
         Next y_Renamed
 
-        ' (3 + 18, 3) lies on the end of the span xmin-1..xmin+3. It stays grey only because these
-        ' writes follow the span fill.
+        ' (3 + 18, 3) lies just right of the end of the span xmin-1..xmin+3.
         MusterSekundeLeer(3 + 18, 3) = 79
         MusterSekundeLeer(4 + 18, 3) = 166
         MusterSekundeLeer(5 + 18, 3) = 158
@@ -524,8 +524,8 @@ Partial Module BildUntersuchen
             Loop While zeilen(y_Renamed, xTemp) <> 0
         Next y_Renamed
 
-        ' Like the other grey tables, this one is written after the span fill and relies on xmin
-        ' being 18 to sit on the span edges.
+        ' Like the other grey tables, this one is written after the span fill and, with xmin 17,
+        ' sits beside the span edges.
         MusterSekundeLeerHo(-1 + 18, 2) = 97
         MusterSekundeLeerHo(4 + 18, 3) = 151
         MusterSekundeLeerHo(5 + 18, 3) = 178
@@ -797,9 +797,9 @@ Partial Module BildUntersuchen
             Loop While zeilen(y_Renamed, xTemp) <> 0
         Next y_Renamed
 
-        ' These pixels follow the span fill. (-4 + 18, 4) sits on the one-pixel span
-        ' xmin-4..xmin-4 of row 4, and (-6 + 18, 8) on the end of the span xmin-9..xmin-6, so both
-        ' stay grey.
+        ' These pixels follow the span fill. (-4 + 18, 4) lies just right of the one-pixel span
+        ' xmin-4..xmin-4 of row 4, and (-6 + 18, 8) just right of the end of the span
+        ' xmin-9..xmin-6.
         MusterTerzLeer(-11 + 18, 1) = 75
         MusterTerzLeer(-6 + 18, 1) = 137
         MusterTerzLeer(-15 + 18, 3) = 182
@@ -943,8 +943,8 @@ Partial Module BildUntersuchen
         zeilen(21, 3) = xmin - 7
         zeilen(21, 4) = xmin - 4
 
-        ' A single-pixel span at xmin-8. When xmin is 18, the grey pixel (-8 + 18, 22) written
-        ' later replaces this black pixel with 83.
+        ' A single-pixel span at xmin-8. The grey pixel (-8 + 18, 22) written later lies just
+        ' right of it.
         zeilen(22, 1) = xmin - 8
         zeilen(22, 2) = xmin - 8
 

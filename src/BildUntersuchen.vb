@@ -270,7 +270,7 @@ Partial Module BildUntersuchen
             '24-bit-Array muss in Schritten von vier abgearbeitet werden
             If Schritt = 3 Then
                 'Array rücken
-                Do Until (xPositionInBildOhneLinienArray + Schritt - BildAnfang) Mod 4 = 0
+                Do Until (xPositionInBildOhneLinienArray - BildAnfang) Mod 4 = 0
                     ' This is the same row padding as in GrauBildMachen. Width 5 at 24 bit means
                     ' 15 data bytes plus 1 padding byte per row.
                     xPositionInBildOhneLinienArray = xPositionInBildOhneLinienArray + 1
@@ -341,7 +341,7 @@ Partial Module BildUntersuchen
             '24-bit-Array muss in Schritten von vier abgearbeitet werden
             If Schritt = 3 Then
                 'Array rücken
-                Do Until (xPositionInBildKorrArray + Schritt - BildAnfang) Mod 4 = 0
+                Do Until (xPositionInBildKorrArray - BildAnfang) Mod 4 = 0
                     xPositionInBildKorrArray = xPositionInBildKorrArray + 1
                 Loop
             End If

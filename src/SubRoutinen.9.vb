@@ -127,7 +127,8 @@ Partial Module SubRoutinen
         Dim s As String
 
 
-        s = PfadUndDateiName
+        ' Dialogs under Mono give "/" paths; the program works with "\" (MONO_IOMAP=all maps them).
+        s = PfadUndDateiName.Replace("/", "\")
         ' For "a\b\c.d.e": Pfad is "a\b\" with its trailing backslash, DateiName is "c.d.e", and
         ' DateiNameOhneExt is "c.d", since only the last dot is cut.
         n = s.LastIndexOf("\")

@@ -980,11 +980,263 @@ Module SubroutinenDrucken
         ' these four values are in millimetres. For example, a hard margin of 25 becomes 6.35 mm.
         DruckBereichsAnfangX = pSettings.DefaultPageSettings.HardMarginX * 0.254
         DruckBereichsAnfangY = pSettings.DefaultPageSettings.HardMarginY * 0.254
-        ' PrintableArea is in the same hundredths of an inch. Width and height are converted with
-        ' the same 0.254 factor so all four values share one unit.
-        DruckBereichXOriginal = pSettings.DefaultPageSettings.PrintableArea.Width * 0.254
-        DruckBereichYOriginal = pSettings.DefaultPageSettings.PrintableArea.Height * 0.254
+        ' Mono leaves PrintableArea empty, so the printable size is the paper less the hard margin
+        ' on both sides, in the same hundredths of an inch and with the same 0.254 factor.
+        DruckBereichXOriginal = (pSettings.DefaultPageSettings.PaperSize.Width - 2 * pSettings.DefaultPageSettings.HardMarginX) * 0.254
+        DruckBereichYOriginal = (pSettings.DefaultPageSettings.PaperSize.Height - 2 * pSettings.DefaultPageSettings.HardMarginY) * 0.254
         DruckenQuer = pSettings.DefaultPageSettings.Landscape
+
+    End Sub
+
+    ''' <summary>
+    ''' Prints the note sheet on one page: title, all rows 1 to ZeilenZahl with staff, key and time,
+    ''' the symbols and notes of the voices in view, and the footer. Positions are in the default
+    ''' unit of 1/100 inch; DruckerInitNotenblatt must have run first.
+    ''' </summary>
+    Public Sub NotenblattDrucken(ByVal e As PrintPageEventArgs)
+        '----------------------------------------------------
+        Dim i As Short
+        Dim iZ, l, m, m1, iGF As Short
+
+        Call TitelDrucken(e)
+        For i = 1 To ZeilenZahl
+            Call NotenlinienDrucken(ZeileYDrucker(i), e)
+        Next i
+        Call VorzeichenDrucken(e)
+        Call TaktartDrucken(e)
+        Call ZeilenNummerierungDrucken(e)
+
+        ' The same filters as NotenBlattGrafik on the screen, over all rows instead of three.
+        For i = 1 To pNotenBildMax
+            iZ = NotenBild(Sort(i), 1)
+            m = NotenBild(Sort(i), 4)
+            m1 = NotenBild(Sort(i), 5)
+            l = Tonart(iZ)
+
+            If m1 = 0 Then
+                xZeichen = NotenBild(Sort(i), 2) + NotenBlattLinkerRand
+                yZeichen = NotenBild(Sort(i), 3) + ZeileYDrucker(iZ)
+                If DruckenFarbig = True Then
+                    ZeichenFarbe = FarbeErsteStimme
+                Else
+                    ZeichenFarbe = Color.Black
+                End If
+                If NotenBildZeichenStimme(Sort(i)) = 0 Then
+                    If m = 120 Then
+                        Call ZeichenDrucken(m, e, l, NotenBild(Sort(i), 6))
+                    Else
+                        Call ZeichenDrucken(m, e, l, 0)
+                    End If
+                End If
+                If NotenBildZeichenStimme(Sort(i)) = 1 And AnsichtErsteStimme = True Then
+                    Call ZeichenDrucken(m, e, l, 0)
+                End If
+                If NotenBildZeichenStimme(Sort(i)) = 2 And AnsichtZweiteStimme = True Then
+                    Call ZeichenDrucken(m, e, l, 0)
+                End If
+            Else
+                xNote = NotenBild(Sort(i), 2) + NotenBlattLinkerRand
+                yNote = NotenBild(Sort(i), 3) + ZeileYDrucker(iZ)
+                iGF = NotenBild(Sort(i), 7)
+                If AnsichtNotenGerecht = True Then
+                    If iGF > 9 Then
+                        m1 = 2
+                    Else
+                        m1 = 1
+                    End If
+                End If
+                ' NoteDrucken prints black when DruckenFarbig is off.
+                If AnsichtErsteStimme = True And NotenBild(Sort(i), 9) = 1 Then
+                    NotenFarbe = FarbeErsteStimme
+                    Call NoteDrucken(m, m1, iGF, e)
+                End If
+                If AnsichtZweiteStimme = True And NotenBild(Sort(i), 9) = 2 Then
+                    NotenFarbe = FarbeZweiteStimme
+                    Call NoteDrucken(m, m1, iGF, e)
+                End If
+            End If
+
+            If TaktartOffen = True Then
+                If NotenBildTaktOffenPos(Sort(i), 1) > 0 Then
+                    Call TaktartDazwischenDrucken(e, NotenBildTaktOffen(Sort(i + 1)), NotenBildTaktOffenPos(Sort(i), 1), NotenBildTaktOffenPos(Sort(i), 2))
+                End If
+            End If
+        Next i
+
+        Call FussZeileDrucken(e)
+
+    End Sub
+
+    ''' <summary>
+    ''' Prints the raster sheet that RasterBlattRechnen laid out, as RasterBlattZeichnen shows it,
+    ''' in millimetres from the page corner less the hard margins.
+    ''' </summary>
+    Public Sub RasterBlattDrucken(ByVal e As PrintPageEventArgs)
+        '----------------------------------------------------
+        Dim RasterArrayA As Integer
+        Dim x1, x2, y1, y2 As Single
+
+        Dim penR As New Pen(Color.Green, 0.2)
+        Dim penT As New Pen(Color.Red, 0.2)
+        Dim penK As New Pen(Color.Black, 0.4)
+        Dim BrushB As New SolidBrush(Color.Black)
+        Dim Schrift12 As New Font("Arial", 12)
+        Dim Schrift12Bold As New Font("Arial", 12, FontStyle.Bold)
+
+        e.Graphics.PageUnit = GraphicsUnit.Millimeter
+        If DruckenFarbig = False Then
+            penR.Color = Color.Black
+            penT.Color = Color.Black
+        End If
+
+        x1 = RasterArrayXa(0) - DruckBereichsAnfangX
+        y1 = RasterArrayY(0) - DruckBereichsAnfangY
+        e.Graphics.DrawString(RasterArrayText(0), Schrift12Bold, BrushB, x1, y1)
+        RasterArrayA = 1
+        Do While RasterArrayY(RasterArrayA) > 0
+            x1 = RasterArrayXa(RasterArrayA) - DruckBereichsAnfangX
+            x2 = RasterArrayXe(RasterArrayA) - DruckBereichsAnfangX
+            y1 = RasterArrayY(RasterArrayA) - DruckBereichsAnfangY
+            If RasterArrayA = 1 Then
+                e.Graphics.DrawLine(penT, x1, y1, x2 - 5, y1)
+                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12Bold, BrushB, x1 - 8, y1 - 2)
+                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12Bold, BrushB, x2 - 3, y1 - 2)
+            Else
+                e.Graphics.DrawLine(penR, x1, y1, x2, y1)
+                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12, BrushB, x1 - 8, y1 - 2)
+            End If
+            RasterArrayA += 1
+        Loop
+        For RasterArrayA = 50 To 54
+            x1 = RasterArrayXa(RasterArrayA) - DruckBereichsAnfangX
+            y1 = RasterArrayY(RasterArrayA) - DruckBereichsAnfangY
+            x2 = RasterArrayXa(RasterArrayA + 1) - DruckBereichsAnfangX
+            y2 = RasterArrayY(RasterArrayA + 1) - DruckBereichsAnfangY
+            e.Graphics.DrawLine(penK, x1, y1, x2, y2)
+        Next RasterArrayA
+
+    End Sub
+
+    ''' <summary>
+    ''' Prints one page of the song list of folder Pfad, laid out in millimetres like StücklistPDF:
+    ''' 50 files a page, a gap after every fifth. pStückListe (next file), StückZähler, StückTitel
+    ''' and Blatt carry the list to the next page; after the last page they start again for the
+    ''' next print.
+    ''' </summary>
+    Public Sub StückListeDrucken(ByVal e As PrintPageEventArgs)
+        '----------------------------------------------------
+        Dim FilePath() As String
+        Dim DateiDatum As Date
+        Dim MonthBackDate As Date
+        Dim DateiNr As Integer
+        Dim i As Integer
+        Dim KlammerPos, UnterstrichPos As Integer
+        Dim filehandle As Integer
+        Dim StückInfoNummer As Integer
+        Dim Zeile, Spalte As Single
+        Dim Überspringen As Single
+        Dim StückDateiName As String
+        Dim StückTitelText As String
+        Dim SuchText As String
+        Dim AktuelleAkkordWechselText As String = ""
+        Dim AkkordCurrentDate As String = ""
+        Dim WinkelSchrift As Single = 4.5
+        Dim Okay As Boolean = False
+
+        Dim schrift As New Font("Arial", 10)
+        Dim schrift2 As New Font("Arial", 12)
+
+        e.Graphics.PageUnit = GraphicsUnit.Millimeter
+        frmZitherSuchen.SuchTextKategorieFüllen()
+        frmZitherSuchen.SuchTextLandFüllen()
+        frmZitherSuchen.SuchTextRegionFüllen()
+        frmZitherSuchen.SuchTextAnlassFüllen()
+
+        MonthBackDate = DateTime.Now.AddMonths(-StückListeMonate)
+        FilePath = System.IO.Directory.GetFiles(Pfad)
+        Array.Sort(FilePath)
+
+        Zeile = 16
+        Spalte = 15
+        If StückListeMonate = 1000 Then
+            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") & Pfad & "  " & frmZitherSprache.UebersetzenWort("Alles"), schrift2, Brushes.Black, Zeile, Spalte)
+        Else
+            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") & Pfad & "  " & CStr(StückListeMonate) & " " & frmZitherSprache.UebersetzenWort("Monate"), schrift2, Brushes.Black, Zeile, Spalte)
+        End If
+        Spalte = Spalte + WinkelSchrift
+        If StückListeArt = 0 Then e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & CStr(Blatt) & frmZitherSprache.UebersetzenSatz("  (gedruckt vom Programm  ") & frmZither.Text & "  " & frmZitherSprache.UebersetzenWort("am ") & CStr(Date.Today) & ")", schrift, Brushes.Black, Zeile, Spalte)
+        If StückListeArt = 1 Then e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & CStr(Blatt) & frmZitherSprache.UebersetzenSatz(" ohne Klammer/Underline  (gedruckt vom Programm  ") & frmZither.Text & "  " & frmZitherSprache.UebersetzenWort("am ") & CStr(Date.Today) & ")", schrift, Brushes.Black, Zeile, Spalte)
+        Spalte = CType(Spalte + (2.5 * WinkelSchrift), Single)
+
+        For DateiNr = pStückListe To FilePath.Length - 1
+            DateiDatum = System.IO.Directory.GetLastWriteTime(FilePath(DateiNr))
+            StückDateiName = System.IO.Path.GetFileNameWithoutExtension(FilePath(DateiNr))
+            ' The title is the file name cut at the earlier of the first "(" and "_".
+            StückTitelText = StückDateiName
+            KlammerPos = StückDateiName.IndexOf("(")
+            UnterstrichPos = StückDateiName.IndexOf("_")
+            If KlammerPos > 0 And (UnterstrichPos < 0 Or KlammerPos < UnterstrichPos) Then StückTitelText = StückDateiName.Substring(0, KlammerPos)
+            If UnterstrichPos > 0 And (KlammerPos < 0 Or UnterstrichPos < KlammerPos) Then StückTitelText = StückDateiName.Substring(0, UnterstrichPos)
+
+            ' Art 1 lists a title equal to the one before only once.
+            If System.IO.Path.GetExtension(FilePath(DateiNr)) = ".zit" And DateiDatum >= MonthBackDate And (StückListeArt = 0 Or StückTitel <> StückTitelText) Then
+                StückInfoNummer = 0
+                Try
+                    filehandle = FreeFile()
+                    FileOpen(filehandle, FilePath(DateiNr), OpenMode.Input)
+                    ' The 17th field of the song file holds the piece's info bits.
+                    Input(filehandle, AktuelleAkkordWechselText)
+                    Input(filehandle, AkkordCurrentDate)
+                    For i = 1 To 14
+                        Input(filehandle, Überspringen)
+                    Next i
+                    Input(filehandle, StückInfoNummer)
+                    FileClose()
+                Catch ex As Exception
+                    FileClose()
+                End Try
+                SuchText = frmZitherSuchen.StückInfoText(StückInfoNummer, "A", 0)
+
+                StückTitel = StückTitelText
+                StückZähler = StückZähler + 1
+                Select Case StückZähler
+                    Case 1 To 9
+                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile + 4, Spalte)
+                    Case 10 To 99
+                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile + 2, Spalte)
+                    Case Is > 99
+                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile, Spalte)
+                End Select
+                If StückListeArt = 0 Then
+                    e.Graphics.DrawString(StückDateiName, schrift, Brushes.Black, Zeile + 15, Spalte)
+                    e.Graphics.DrawString(CStr(DateiDatum.Date), schrift, Brushes.Black, Zeile + 110, Spalte)
+                    e.Graphics.DrawString(SuchText, schrift, Brushes.Black, Zeile + 135, Spalte)
+                Else
+                    e.Graphics.DrawString(StückTitelText, schrift, Brushes.Black, Zeile + 15, Spalte)
+                    e.Graphics.DrawString(CStr(DateiDatum.Date), schrift, Brushes.Black, Zeile + 90, Spalte)
+                    e.Graphics.DrawString(SuchText, schrift, Brushes.Black, Zeile + 115, Spalte)
+                End If
+                Spalte = Spalte + WinkelSchrift
+                ' After the 50th entry the next page starts with the file after it.
+                If StückZähler Mod 50 = 0 Then
+                    Okay = True
+                    Exit For
+                End If
+                If StückZähler Mod 5 = 0 Then Spalte = Spalte + 3
+            End If
+        Next DateiNr
+
+        If Okay = True Then
+            e.HasMorePages = True
+            pStückListe = DateiNr + 1
+            Blatt = Blatt + 1
+        Else
+            e.HasMorePages = False
+            pStückListe = 0
+            StückZähler = 0
+            StückTitel = ""
+            Blatt = 1
+        End If
 
     End Sub
 

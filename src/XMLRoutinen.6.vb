@@ -7,7 +7,7 @@ Partial Module XMLRoutinen
 
 		Dim strPfadUndDateiname As String
 		Dim lngLänge As Integer
-		strPfadUndDateiname = XML_PfadUndDateiname
+		strPfadUndDateiname = XML_PfadUndDateiname.Replace("/", "\")
 		' Without a backslash XML_Pfad and XML_DateiName keep their earlier values; likewise
 		' XML_DateiNameOhneExt without a dot. E.g. "C:\Noten\Lied.xml" gives "C:\Noten\",
 		' "Lied.xml" and "Lied".

@@ -1376,8 +1376,9 @@ Module ZitherInstrument
 
         '--> w1 := Pfad und Datei-Name
         w1 = PfadUndInstrumentDateiName
-        ' Without a backslash, Pfad and InstrumentDateiName keep their earlier values.
-        P = w1.LastIndexOf("\")   'Backslash
+        ' Without a separator (backslash on Windows, slash under Mono), Pfad and
+        ' InstrumentDateiName keep their earlier values.
+        P = w1.LastIndexOf(IO.Path.DirectorySeparatorChar)   'Backslash
         If P >= 0 Then
             Pfad = w1.Substring(0, P + 1)
             InstrumentDateiName = w1.Substring(P + 1, Len(w1) - P - 1)

@@ -12,7 +12,7 @@ Imports WMPLib
 ''' Draws zither sheets and the song list with PdfSharp. Sheet values are scaled to page units by
 ''' PdfFaktor.
 ''' </summary>
-Module ZitherPDF
+Partial Module ZitherPDF
 
     Private NotenFarbePDFstift As XColor
     Private NotenFarbePDFpinsel As XBrush
@@ -1693,11 +1693,36 @@ Module ZitherPDF
     End Sub
     ''' <summary>
     ''' Lists the song files of folder Pfad changed within StückListeMonate months as a PDF, 50 per
-    ''' page, saves it in the folder and opens it.
+    ''' page (StücklistPDFSeiten), saves it in the folder and opens it.
     ''' </summary>
     Public Sub StücklistPDF()
-        Dim FilePath() As String
         Dim dateiname As String = ""
+        Dim PDFboss As PdfDocument = StücklistPDFSeiten()
+
+        'Danach das Dokument speichern
+        Try
+            If StückListeArt = 0 Then
+                dateiname = Pfad & frmZitherSprache.UebersetzenWort("Stückliste_komplett.pdf")
+            End If
+            If StückListeArt = 1 Then
+                dateiname = Pfad & frmZitherSprache.UebersetzenWort("Stückliste_ohne.pdf")
+            End If
+            ' Saves into the song folder, then opens the file with the program the system links to
+            ' PDF.
+            PDFboss.Save(dateiname)
+            MsgBox(frmZitherSprache.UebersetzenSatz("PDF-Datei im Stück-Ordner gespeichert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
+            Process.Start(System.IO.Path.GetFullPath(dateiname))
+        Catch ex As Exception
+            MsgBox(frmZitherSprache.UebersetzenSatz("Die PDF-Datei ist schon offen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Bitte die alte Datei zuerst schliessen"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
+        End Try
+        PDFboss.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Draws the pages of the song list of folder Pfad into a new PDF document.
+    ''' </summary>
+    Public Function StücklistPDFSeiten() As PdfDocument
+        Dim FilePath() As String
         Dim CurrentDate As New DateTime
         Dim DateiDatum As Date
         Dim ChangeDate As Date
@@ -1751,6 +1776,8 @@ Module ZitherPDF
         pStückListe = 0
         StückZähler = 0
         FilePath = System.IO.Directory.GetFiles(Pfad)
+        ' Sorted by name as Windows lists them; the merge of equal titles needs neighbours.
+        Array.Sort(FilePath)
         column = FilePath.Length - 1
         Do
             Okay = False
@@ -1774,7 +1801,7 @@ Module ZitherPDF
             If containedAt > -1 Then
                 filehandle = FreeFile()
                 Try
-                    FileOpen(filehandle, Pfad & "\SearchInfo.txt", OpenMode.Input)
+                    FileOpen(filehandle, Pfad & "SearchInfo.txt", OpenMode.Input)
                     Input(filehandle, SearchInfoText)       'Suchinfo des Ordners
                     Spalte = Spalte + WinkelSchrift
                     Seite2.DrawString(SearchInfoText, schrift2, farbschwarz, Zeile * PdfFaktor, Spalte * PdfFaktor)
@@ -1792,7 +1819,7 @@ Module ZitherPDF
                 ChangeDate = DateiDatum
                 ' Title is the file name cut at the earlier of the first "(" and "_":
                 ' "Walzer_2(alt)" gives "Walzer".
-                SchrägstrichPos = filePathname.LastIndexOf("\")
+                SchrägstrichPos = filePathname.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
                 PunktPos = filePathname.LastIndexOf(".")
                 Endung = filePathname.Substring(PunktPos, Len(filePathname) - PunktPos)
                 StückDateiName = filePathname.Substring(SchrägstrichPos + 1, PunktPos - SchrägstrichPos - 1)
@@ -1899,22 +1926,6 @@ Module ZitherPDF
                 Seite2 = XGraphics.FromPdfPage(sideFirst)
             End If
         Loop Until Okay = False
-        'Danach das Dokument speichern
-        Try
-            If StückListeArt = 0 Then
-                dateiname = Pfad & frmZitherSprache.UebersetzenWort("Stückliste_komplett.pdf")
-            End If
-            If StückListeArt = 1 Then
-                dateiname = Pfad & frmZitherSprache.UebersetzenWort("Stückliste_ohne.pdf")
-            End If
-            ' Saves into the song folder, then opens the file with the program the system links to
-            ' PDF.
-            PDFboss.Save(dateiname)
-            MsgBox(frmZitherSprache.UebersetzenSatz("PDF-Datei im Stück-Ordner gespeichert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
-            Process.Start(dateiname)
-        Catch ex As Exception
-            MsgBox(frmZitherSprache.UebersetzenSatz("Die PDF-Datei ist schon offen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Bitte die alte Datei zuerst schliessen"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
-        End Try
-        PDFboss.Dispose()
-    End Sub
+        Return PDFboss
+    End Function
 End Module

@@ -198,7 +198,7 @@ Partial Public Class ZitherScanner
         Array.Clear(MusterGefundenPosition, 0, MusterGefundenPosition.Length)
         NeuZeichnenStart = True
     End Sub
-    Private Sub ZitherScanner_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub ZitherScanner_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         ' Test settings are saved only outside normal operation, but ScannerAktiv is cleared in
         ' both cases.

@@ -262,10 +262,10 @@ Partial Friend Class frmZither
     Private Sub mnuEinstellungenTeilbezeichnungABCD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTeilbezeichnungABCD.Click
         TeilBezeichnung = 1
     End Sub
-    Private Sub mnuEinstellungenTeilbezeichnung1234Markiert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenTeilbezeichnung1234Markiert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTeilbezeichnung1234Markiert.Click
         TeilBezeichnung = 2
     End Sub
-    Private Sub mnuEinstellungenTeilbezeichnungABCDMarkiert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenTeilbezeichnungABCDMarkiert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTeilbezeichnungABCDMarkiert.Click
         TeilBezeichnung = 3
     End Sub
 

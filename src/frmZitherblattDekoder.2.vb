@@ -399,7 +399,7 @@ Partial Public Class frmZitherblattDekoder
         ' Instrument numbers are 1-based. With no selected item, SelectedIndex is -1 and the
         ' number becomes 0.
         DekInstrumentNummer = cmbInstrument.SelectedIndex + 1
-        cmbInstrument.Text = "Nr." & DekInstrumentNummer & ": " & InstrumentNameZeile1(DekInstrumentNummer) & ", " & InstrumentNameZeile2(DekInstrumentNummer) & vbCrLf
+        cmbInstrument.Text = "Nr." & DekInstrumentNummer & ": " & InstrumentNameZeile1(DekInstrumentNummer) & ", " & InstrumentNameZeile2(DekInstrumentNummer)
         DekMidiNummerFüllen()
 
         ' This assignment raises cmbGrundSaite_TextChanged only if the text actually changes. The
@@ -450,7 +450,7 @@ Partial Public Class frmZitherblattDekoder
     Private Sub ckbDekoderAnzeigeFehlerPositionKreuz_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbDekoderAnzeigeFehlerPositionKreuz.CheckedChanged
         If ckbDekoderAnzeigeFehlerPositionKreuz.Checked Then ckbDekoderAnzeigeFehlerPositionKreis.Checked = False
     End Sub
-    Private Sub frmZitherblattDekoder_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmZitherblattDekoder_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         DekoderAktiv = False
     End Sub
 
@@ -480,7 +480,7 @@ Partial Public Class frmZitherblattDekoder
     ''' <summary>
     ''' Closing is never cancelled here. Answering No only skips saving.
     ''' </summary>
-    Private Sub frmZitherblattDekoder_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmZitherblattDekoder_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If DekDatenGeändert Then
             If MsgBox("Die Dekoderdatei wurde geändert !" & vbCrLf & "--> Soll die Dekoder-Datei gespeichert werden ?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "Dekoder-Meldung") = MsgBoxResult.No Then Exit Sub
             ' Saving needs a valid .zid name. Otherwise the changes are dropped after the message.

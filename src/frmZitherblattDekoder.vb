@@ -134,8 +134,8 @@ Partial Public Class frmZitherblattDekoder
 		If OpenFileDialogDekoder.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 			DekPfadUndDateiName = OpenFileDialogDekoder.FileName
 			' The file is read before the path is split, and only then is the name marked as
-			' usable for plain Save.
-			DekoderDateiLesen()
+			' usable for plain Save. A refused file leaves the former name and state.
+			If Not DekoderDateiLesen() Then Exit Sub
 			DekoderPfadUndDateiNameTrennen()
 			ZidDateiNameOk = True
 		End If

@@ -1,0 +1,149 @@
+Imports Zither
+
+' Zitherblatt-Dekoder: the positions are set as the clicks and combo boxes set them, on a sheet
+' with 44 pixels between the strings of instrument 1 (string 1 = C, MIDI 48).
+Public Class DekoderTests
+    Implements IDisposable
+
+    ' The program as it starts: the main form's Load sets the instruments and note tables.
+    Public Sub New()
+        Dim Ordner As String = Path.Combine(Path.GetTempPath(), "ZitherDekoderTests" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Ordner)
+        Zither.My.MyProject.Forms.frmZither.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DatenGeändert = False
+        DekDatenGeändert = False
+        Zither.My.MyProject.Forms.frmZitherblattDekoder.Close()
+        Zither.My.MyProject.Forms.frmZither.Close()
+    End Sub
+
+    Private Shared Function Dekoder() As frmZitherblattDekoder
+        Dim f As frmZitherblattDekoder = Zither.My.MyProject.Forms.frmZitherblattDekoder
+        DekInstrumentNummer = 1
+        DekGrundSaiteNummer = 1
+        DekGrundSaite = "C"
+        DekBildGrösseX = 1050
+        DekTaktWahl = 0
+        DekStimme = 1
+        DatenGeändert = False
+        f.InstrumenteFüllen()
+        f.DekoderLöschen()
+        f.DekMidiNummerFüllen()
+        ' Position 1: part number 1 on the base string.
+        Position(1, 1, 100, 0, "", 111)
+        Return f
+    End Function
+
+    Private Shared Sub Position(ByVal n As Integer, ByVal Saite As Integer, ByVal y As Integer, ByVal Wert As Integer, Optional ByVal Akkord As String = "", Optional ByVal Zeichen As Integer = 0)
+        DekPositionX(n, 2) = 30 + (Saite - 1) * 44
+        DekPositionY(n, 2) = y
+        DekNotenWert(n, 2) = Wert
+        DekZeichenWert(n, 2) = Zeichen
+        DekAkkord(n, 2) = Akkord
+        DekSpezial(n, 2) = 0
+        If n > DekArrayMax Then
+            DekArrayMax = n
+            pDekArray = n
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub DreiSaitenGebenDieTöneImHauptfenster()
+        Dim f = Dekoder()
+        Position(2, 8, 170, 8)      ' G3
+        Position(3, 12, 234, 8)     ' H3
+        Position(4, 19, 298, 8)     ' Fis4
+        f.NotenKonstruieren()
+
+        Dim Töne As New List(Of Integer)
+        For i = 1 To pNotenBildMax
+            If NotenBild(Sort(i), 5) <> 0 Then Töne.Add(NotenBild(Sort(i), 8))
+        Next
+        Assert.Equal(New Integer() {55, 59, 66}, Töne.ToArray())
+        Assert.Equal("Dekoder", StatusSpeichernUnter)
+    End Sub
+
+    <Fact>
+    Public Sub ZidDateiGibtDieGleichenDaten()
+        Dim f = Dekoder()
+        Position(2, 8, 170, 12, "G")
+        Position(3, 12, 234, 0, "", 101)
+        Position(4, 15, 298, 4, "5")
+        DekSpezial(4, 2) = 109
+        DekTaktNummer(2) = 1
+        DekPfadUndDateiName = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "DekoderTest.zid")
+        f.DekoderDateiSpeichern()
+        f.DekoderLöschen()
+
+        Assert.True(f.DekoderDateiLesen())
+        Assert.Equal(4, DekArrayMax)
+        Assert.Equal(30 + 14 * 44, DekPositionX(4, 2))
+        Assert.Equal(298, DekPositionY(4, 2))
+        Assert.Equal(12, DekNotenWert(2, 2))
+        Assert.Equal(101, DekZeichenWert(3, 2))
+        Assert.Equal("5", DekAkkord(4, 2))
+        Assert.Equal(109, DekSpezial(4, 2))
+        Assert.True(DekTaktNummerVorhanden)
+        Assert.Equal(1, DekInstrumentNummer)
+    End Sub
+
+    <Fact>
+    Public Sub NotenInGDurGebenGDur()
+        Dim f = Dekoder()
+        Dim y = 170
+        ' G A H C D E Fis G
+        For Each Saite In New Integer() {8, 10, 12, 13, 15, 17, 19, 20}
+            Position(DekArrayMax + 1, Saite, y, 8)
+            y += 64
+        Next
+        f.TonartBerechnen()
+        Assert.Equal(1, DekTonart(1))
+    End Sub
+
+    <Fact>
+    Public Sub TakteAusDreiVierteln()
+        Dim f = Dekoder()
+        Dim y = 170
+        For Takt = 1 To 3
+            For Schlag = 1 To 3
+                ' The bass chord stands on beat 1.
+                Position(DekArrayMax + 1, 13 + Schlag, y, 8, If(Schlag = 1, "C", ""))
+                y += 64
+            Next
+        Next
+        f.TaktartBerechnen()
+        Assert.Equal(34, DekTaktart(1))
+    End Sub
+
+    <Fact>
+    Public Sub NebeneinanderLiegendeNotenZählenEinmal()
+        Dim f = Dekoder()
+        Position(2, 13, 170, 8, "C")
+        Position(3, 17, 171, 8)     ' beside the first, played together
+        Position(4, 15, 234, 16)
+        Position(5, 13, 362, 8, "C")
+        Position(6, 15, 426, 16)
+        f.TaktartBerechnen()
+        Assert.Equal(34, DekTaktart(1))
+    End Sub
+
+    <Fact>
+    Public Sub WiederholungenEntfernenLöschtDieZeichen()
+        Dim f = Dekoder()
+        Position(2, 13, 150, 0, "", 104)
+        Position(3, 13, 170, 8)
+        Position(4, 15, 234, 8)
+        Position(5, 15, 280, 0, "", 105)
+        f.WiederholungenEntfernen()
+
+        Assert.Equal(3, DekArrayMax)
+        For n = 1 To DekArrayMax
+            Assert.NotEqual(104, DekZeichenWert(n, 2))
+            Assert.NotEqual(105, DekZeichenWert(n, 2))
+        Next
+        Assert.Equal("Wiederholen", DekStatusSpeichernUnter)
+    End Sub
+
+End Class
