@@ -233,13 +233,13 @@ Partial Module BildUntersuchen
             'Nur die größte Zeile in x erkennen
             iSum = 0
             ii3 = 0
-            ii4 = 1
+            ii4 = 0
             For ii = 1 To pNotenLinienMax
                 ' A run ends at each line numbered 1. The run before it gets the next group number
                 ' in column 5 when it holds more than one numbered line.
                 If (NotenLinieX(ArraySort(ii), 3) = 1) Then     ' Event L3
                     ii5 = ii - 1
-                    If (ii4 > 1) Then
+                    If (ii4 > 0) Then
                         If (iSum > 1) Then
                             ii3 = ii3 + 1
                             For I = ii4 To ii5

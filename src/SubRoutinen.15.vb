@@ -93,6 +93,8 @@ Partial Module SubRoutinen
 
     Public Sub EinstellungsDateinameTrennen(ByVal kompletDateiname As String)
         Dim pktZ, pktU, str3 As Integer
+        ' Dialogs under Mono give "/" paths; the program works with "\" (as in PfadDateiNameTrennen).
+        kompletDateiname = kompletDateiname.Replace("/", "\")
         pktZ = kompletDateiname.LastIndexOf("\")
         str3 = kompletDateiname.LastIndexOf("_")
         pktU = kompletDateiname.LastIndexOf(".")

@@ -167,6 +167,12 @@ Partial Module SubRoutinen
             MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !") & vbCrLf & PfadUndDateiName & vbCrLf & FehlerTexte & vbCrLf & "Error  " & ErrorToString(),
                    MsgBoxStyle.Exclamation,
                    frmZitherSprache.UebersetzenWort("Lese-Fehler !"))
+            ' No piece is left, and no name under which the half-read data could be saved over a
+            ' file (as after mnuDateiLöschen).
+            NotenblattLöschen()
+            DateiName = ""
+            DateiNameOhneExt = ""
+            PfadUndDateiName = ""
             Exit Sub
         End Try
 

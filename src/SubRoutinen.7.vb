@@ -190,7 +190,7 @@ Partial Module SubRoutinen
                 End If
             Next ZeichenId
 
-            ZeichenId = CShort(pNotenBildMax + 1)
+            ZeichenId = pNotenBildMax
             Do While Not EOF(Datei)
 
                 Input(Datei, ZeileAnfügen)
@@ -271,13 +271,13 @@ Partial Module SubRoutinen
             ' record.
             Select Case ZeileAnfügen
                 Case 0
-                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Stückdatenfehler (Erste 29 Linien fehlerhaft)")
+                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Stückdatenfehler: (Erste 29 Linien fehlerhaft)")
                 Case 1 To ZeilenMax ' Musik-Zeichen
-                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Notenfehler Notenzeile = ") & CType(ZeileAnfügen, String) & "x-Pos=" & CType(NotenBild(ZeichenId, 2), String)
+                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Notenfehler: Notenzeile=") & CType(ZeileAnfügen, String) & "x-Pos=" & CType(NotenBild(ZeichenId, 2), String)
                 Case 10 ' Text lesen
-                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Textfehler Stimme = ") & CType(Stimme, String) & frmZitherSprache.UebersetzenWort(", Feld-Nr.=") & CType(FeldNummer, String)
+                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Textfehler: Stimme=") & CType(Stimme, String) & frmZitherSprache.UebersetzenWort(", Feld-Nr.=") & CType(FeldNummer, String)
                 Case Else
-                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Falsche Zeilen-Nr zeile = ") & CType(ZeileAnfügen, String)
+                    FehlerTexte = frmZitherSprache.UebersetzenSatz("Falsche Zeilen-Nr: Zeile=") & CType(ZeileAnfügen, String)
             End Select
 
             MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !") & vbCrLf & FehlerTexte & vbCrLf & "Error  " & ErrorToString(),

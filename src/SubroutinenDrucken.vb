@@ -1068,58 +1068,59 @@ Module SubroutinenDrucken
     End Sub
 
     ''' <summary>
-    ''' Prints the raster sheet that RasterBlattRechnen laid out, as RasterBlattZeichnen shows it,
-    ''' in millimetres from the page corner less the hard margins.
+    ''' Prints the raster sheet that RasterBlattRechnen laid out, as RasterBlattZeichnen shows it:
+    ''' its millimetres from the page corner less the hard margins, turned into the default unit of
+    ''' 1/100 inch (under Mono, text in a page unit of millimetres lands in the wrong place).
     ''' </summary>
     Public Sub RasterBlattDrucken(ByVal e As PrintPageEventArgs)
         '----------------------------------------------------
         Dim RasterArrayA As Integer
         Dim x1, x2, y1, y2 As Single
+        Dim mm As Single = 100 / 25.4
 
-        Dim penR As New Pen(Color.Green, 0.2)
-        Dim penT As New Pen(Color.Red, 0.2)
-        Dim penK As New Pen(Color.Black, 0.4)
+        Dim penR As New Pen(Color.Green, 1)
+        Dim penT As New Pen(Color.Red, 1)
+        Dim penK As New Pen(Color.Black, 2)
         Dim BrushB As New SolidBrush(Color.Black)
         Dim Schrift12 As New Font("Arial", 12)
         Dim Schrift12Bold As New Font("Arial", 12, FontStyle.Bold)
 
-        e.Graphics.PageUnit = GraphicsUnit.Millimeter
         If DruckenFarbig = False Then
             penR.Color = Color.Black
             penT.Color = Color.Black
         End If
 
-        x1 = RasterArrayXa(0) - DruckBereichsAnfangX
-        y1 = RasterArrayY(0) - DruckBereichsAnfangY
+        x1 = (RasterArrayXa(0) - DruckBereichsAnfangX) * mm
+        y1 = (RasterArrayY(0) - DruckBereichsAnfangY) * mm
         e.Graphics.DrawString(RasterArrayText(0), Schrift12Bold, BrushB, x1, y1)
         RasterArrayA = 1
         Do While RasterArrayY(RasterArrayA) > 0
-            x1 = RasterArrayXa(RasterArrayA) - DruckBereichsAnfangX
-            x2 = RasterArrayXe(RasterArrayA) - DruckBereichsAnfangX
-            y1 = RasterArrayY(RasterArrayA) - DruckBereichsAnfangY
+            x1 = (RasterArrayXa(RasterArrayA) - DruckBereichsAnfangX) * mm
+            x2 = (RasterArrayXe(RasterArrayA) - DruckBereichsAnfangX) * mm
+            y1 = (RasterArrayY(RasterArrayA) - DruckBereichsAnfangY) * mm
             If RasterArrayA = 1 Then
-                e.Graphics.DrawLine(penT, x1, y1, x2 - 5, y1)
-                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12Bold, BrushB, x1 - 8, y1 - 2)
-                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12Bold, BrushB, x2 - 3, y1 - 2)
+                e.Graphics.DrawLine(penT, x1, y1, x2 - 5 * mm, y1)
+                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12Bold, BrushB, x1 - 8 * mm, y1 - 2 * mm)
+                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12Bold, BrushB, x2 - 3 * mm, y1 - 2 * mm)
             Else
                 e.Graphics.DrawLine(penR, x1, y1, x2, y1)
-                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12, BrushB, x1 - 8, y1 - 2)
+                e.Graphics.DrawString(RasterArrayText(RasterArrayA), Schrift12, BrushB, x1 - 8 * mm, y1 - 2 * mm)
             End If
             RasterArrayA += 1
         Loop
         For RasterArrayA = 50 To 54
-            x1 = RasterArrayXa(RasterArrayA) - DruckBereichsAnfangX
-            y1 = RasterArrayY(RasterArrayA) - DruckBereichsAnfangY
-            x2 = RasterArrayXa(RasterArrayA + 1) - DruckBereichsAnfangX
-            y2 = RasterArrayY(RasterArrayA + 1) - DruckBereichsAnfangY
+            x1 = (RasterArrayXa(RasterArrayA) - DruckBereichsAnfangX) * mm
+            y1 = (RasterArrayY(RasterArrayA) - DruckBereichsAnfangY) * mm
+            x2 = (RasterArrayXa(RasterArrayA + 1) - DruckBereichsAnfangX) * mm
+            y2 = (RasterArrayY(RasterArrayA + 1) - DruckBereichsAnfangY) * mm
             e.Graphics.DrawLine(penK, x1, y1, x2, y2)
         Next RasterArrayA
 
     End Sub
 
     ''' <summary>
-    ''' Prints one page of the song list of folder Pfad, laid out in millimetres like StücklistPDF:
-    ''' 50 files a page, a gap after every fifth. pStückListe (next file), StückZähler, StückTitel
+    ''' Prints one page of the song list of folder Pfad, laid out in millimetres like StücklistPDF
+    ''' and turned into the default unit of 1/100 inch: 50 files a page, a gap after every fifth. pStückListe (next file), StückZähler, StückTitel
     ''' and Blatt carry the list to the next page; after the last page they start again for the
     ''' next print.
     ''' </summary>
@@ -1142,11 +1143,11 @@ Module SubroutinenDrucken
         Dim AkkordCurrentDate As String = ""
         Dim WinkelSchrift As Single = 4.5
         Dim Okay As Boolean = False
+        Dim mm As Single = 100 / 25.4
 
         Dim schrift As New Font("Arial", 10)
         Dim schrift2 As New Font("Arial", 12)
 
-        e.Graphics.PageUnit = GraphicsUnit.Millimeter
         frmZitherSuchen.SuchTextKategorieFüllen()
         frmZitherSuchen.SuchTextLandFüllen()
         frmZitherSuchen.SuchTextRegionFüllen()
@@ -1159,13 +1160,13 @@ Module SubroutinenDrucken
         Zeile = 16
         Spalte = 15
         If StückListeMonate = 1000 Then
-            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") & Pfad & "  " & frmZitherSprache.UebersetzenWort("Alles"), schrift2, Brushes.Black, Zeile, Spalte)
+            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") & Pfad & "  " & frmZitherSprache.UebersetzenWort("Alles"), schrift2, Brushes.Black, Zeile * mm, Spalte * mm)
         Else
-            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") & Pfad & "  " & CStr(StückListeMonate) & " " & frmZitherSprache.UebersetzenWort("Monate"), schrift2, Brushes.Black, Zeile, Spalte)
+            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") & Pfad & "  " & CStr(StückListeMonate) & " " & frmZitherSprache.UebersetzenWort("Monate"), schrift2, Brushes.Black, Zeile * mm, Spalte * mm)
         End If
         Spalte = Spalte + WinkelSchrift
-        If StückListeArt = 0 Then e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & CStr(Blatt) & frmZitherSprache.UebersetzenSatz("  (gedruckt vom Programm  ") & frmZither.Text & "  " & frmZitherSprache.UebersetzenWort("am ") & CStr(Date.Today) & ")", schrift, Brushes.Black, Zeile, Spalte)
-        If StückListeArt = 1 Then e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & CStr(Blatt) & frmZitherSprache.UebersetzenSatz(" ohne Klammer/Underline  (gedruckt vom Programm  ") & frmZither.Text & "  " & frmZitherSprache.UebersetzenWort("am ") & CStr(Date.Today) & ")", schrift, Brushes.Black, Zeile, Spalte)
+        If StückListeArt = 0 Then e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & CStr(Blatt) & frmZitherSprache.UebersetzenSatz("  (gedruckt vom Programm  ") & frmZither.Text & "  " & frmZitherSprache.UebersetzenWort("am ") & CStr(Date.Today) & ")", schrift, Brushes.Black, Zeile * mm, Spalte * mm)
+        If StückListeArt = 1 Then e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & CStr(Blatt) & frmZitherSprache.UebersetzenSatz(" ohne Klammer/Underline  (gedruckt vom Programm  ") & frmZither.Text & "  " & frmZitherSprache.UebersetzenWort("am ") & CStr(Date.Today) & ")", schrift, Brushes.Black, Zeile * mm, Spalte * mm)
         Spalte = CType(Spalte + (2.5 * WinkelSchrift), Single)
 
         For DateiNr = pStückListe To FilePath.Length - 1
@@ -1201,20 +1202,20 @@ Module SubroutinenDrucken
                 StückZähler = StückZähler + 1
                 Select Case StückZähler
                     Case 1 To 9
-                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile + 4, Spalte)
+                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, (Zeile + 4) * mm, Spalte * mm)
                     Case 10 To 99
-                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile + 2, Spalte)
+                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, (Zeile + 2) * mm, Spalte * mm)
                     Case Is > 99
-                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile, Spalte)
+                        e.Graphics.DrawString(CStr(StückZähler), schrift, Brushes.Black, Zeile * mm, Spalte * mm)
                 End Select
                 If StückListeArt = 0 Then
-                    e.Graphics.DrawString(StückDateiName, schrift, Brushes.Black, Zeile + 15, Spalte)
-                    e.Graphics.DrawString(CStr(DateiDatum.Date), schrift, Brushes.Black, Zeile + 110, Spalte)
-                    e.Graphics.DrawString(SuchText, schrift, Brushes.Black, Zeile + 135, Spalte)
+                    e.Graphics.DrawString(StückDateiName, schrift, Brushes.Black, (Zeile + 15) * mm, Spalte * mm)
+                    e.Graphics.DrawString(CStr(DateiDatum.Date), schrift, Brushes.Black, (Zeile + 110) * mm, Spalte * mm)
+                    e.Graphics.DrawString(SuchText, schrift, Brushes.Black, (Zeile + 135) * mm, Spalte * mm)
                 Else
-                    e.Graphics.DrawString(StückTitelText, schrift, Brushes.Black, Zeile + 15, Spalte)
-                    e.Graphics.DrawString(CStr(DateiDatum.Date), schrift, Brushes.Black, Zeile + 90, Spalte)
-                    e.Graphics.DrawString(SuchText, schrift, Brushes.Black, Zeile + 115, Spalte)
+                    e.Graphics.DrawString(StückTitelText, schrift, Brushes.Black, (Zeile + 15) * mm, Spalte * mm)
+                    e.Graphics.DrawString(CStr(DateiDatum.Date), schrift, Brushes.Black, (Zeile + 90) * mm, Spalte * mm)
+                    e.Graphics.DrawString(SuchText, schrift, Brushes.Black, (Zeile + 115) * mm, Spalte * mm)
                 End If
                 Spalte = Spalte + WinkelSchrift
                 ' After the 50th entry the next page starts with the file after it.

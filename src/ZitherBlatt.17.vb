@@ -7,7 +7,8 @@ Partial Module ZitherBlatt
     ''' und Pausen bestimmt und jedem Eintrag in NotenBildTaktOffen zugewiesen. Der Taktstrich gehört
     ''' zum Takt, den er schliesst. Ein Taktstrich, nach dem ein anderes Taktmass beginnt, bekommt in
     ''' NotenBildTaktOffenPos Zeile und x-Position, dort zeichnet das Notenblatt die neue Taktart
-    ''' (TaktArtDazwischenSetzen). Takt 0 (Auftakt) bekommt das Mass des ersten ganzen Taktes.
+    ''' (TaktArtDazwischenSetzen). Ein Takt, dessen Summe keine Taktart ergibt, behält das Mass davor;
+    ''' Takt 0 (Auftakt) bekommt dann das Mass des ersten ganzen Taktes.
     ''' "ein" (vor dem Zitherblatt) markiert zusätzlich Takte, deren Summe keine Taktart ergibt, und
     ''' fragt; Abbrechen setzt Abbruch. "aus" rechnet nur.
     ''' </summary>
@@ -290,9 +291,10 @@ Partial Module ZitherBlatt
         Call AbschneidMasseBerechnen()
         Call RasterBlattRechnen()
 
+        ' Oben anfangen: Wert 2 der VScrollBar1 ist yOffset 0
         RasterBlattAktiv = True
         frmZither.VScrollBar1.Value = 2
-        yOffset = (frmZither.VScrollBar1.Value - 2) * GrafikScrollInkrement - yOffsetQuer
+        yOffset = 0
         Call RasterBlattZeichnen()
 
     End Sub

@@ -1711,7 +1711,7 @@ Partial Module ZitherPDF
             ' PDF.
             PDFboss.Save(dateiname)
             MsgBox(frmZitherSprache.UebersetzenSatz("PDF-Datei im Stück-Ordner gespeichert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
-            Process.Start(System.IO.Path.GetFullPath(dateiname))
+            Process.Start("xdg-open", """" & System.IO.Path.GetFullPath(dateiname) & """")
         Catch ex As Exception
             MsgBox(frmZitherSprache.UebersetzenSatz("Die PDF-Datei ist schon offen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Bitte die alte Datei zuerst schliessen"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
         End Try

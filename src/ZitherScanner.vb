@@ -208,6 +208,9 @@ Partial Public Class ZitherScanner
             Call ScannerEinstellungSchreiben()
         End If
         ScannerAktiv = False
+        ' The picture goes with the form; the next instance starts without one.
+        BildBereit = False
+        BildBedienungAktiv = False
     End Sub
 
     Private Sub PictureBox1_MouseWheel(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseWheel

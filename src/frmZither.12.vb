@@ -347,13 +347,17 @@ Partial Friend Class frmZither
     '================================================
     '   Blättern
     '================================================
+    ' Mono meldet ValueChanged schon, wenn InitializeComponent die Werte setzt: dann ist noch nichts
+    ' zu zeichnen.
     Private Sub HScrollBar1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HScrollBar1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub
         xOffset = (GrafikHScrollNull - HScrollBar1.Value) * GrafikScrollInkrement
         If ZitherBlattAktiv Then Call ZitherGrafikZeichnen(True)
         If RasterBlattAktiv Then Call RasterBlattZeichnen()
     End Sub
 
     Private Sub VScrollBar1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScrollBar1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub
         ' Während das Zitherblatt gerechnet wird, ist keine Ansicht aktiv: nichts zeichnen
         If NotenBlattAktiv Then
             ObersteZeile = VScrollBar1.Value
@@ -362,7 +366,8 @@ Partial Friend Class frmZither
             yOffset = (VScrollBar1.Value - 2) * GrafikScrollInkrement - yOffsetQuer
             Call ZitherGrafikZeichnen(True)
         ElseIf RasterBlattAktiv Then
-            yOffset = (VScrollBar1.Value - 2) * GrafikScrollInkrement - yOffsetQuer
+            ' Das Rasterblatt liegt immer quer, ohne Versatz für das Querformat
+            yOffset = (VScrollBar1.Value - 2) * GrafikScrollInkrement
             Call RasterBlattZeichnen()
         End If
     End Sub

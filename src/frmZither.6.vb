@@ -141,7 +141,7 @@ Partial Friend Class frmZither
                 MsgBox(frmZitherSprache.UebersetzenSatz("PDF-Datei im Stück-Ordner gespeichert") & vbNewLine & frmZitherSprache.UebersetzenSatz("Zum Drucken mit Weitere Einstellungen auf Tatsächliche Grösse stellen !"), vbInformation, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
                 ' Opens the saved file with the program registered for PDF. It lies inside the
                 ' Try, so a failure here shows the same message.
-                System.Diagnostics.Process.Start(System.IO.Path.GetFullPath(Mitteilung))
+                System.Diagnostics.Process.Start("xdg-open", """" & System.IO.Path.GetFullPath(Mitteilung) & """")
             Catch ex As Exception
                 ' The save fails when the old PDF is still open in a viewer, or when the voice
                 ' label contains characters not allowed in a file name.

@@ -10,6 +10,9 @@ Partial Public Class frmZitherblattDekoder
     Private PosSchritt(400) As Integer
     ' Position currently highlighted by the blinking mark.
     Private BlinkPosition As Integer
+    ' The opened picture and the copy with the marks that PictureBox1 shows.
+    Private BildOriginal As System.Drawing.Image
+    Private BildMarkiert As System.Drawing.Bitmap
 
     '================================================
     '   Anzeige und Bearbeitungs-Zustand
@@ -86,13 +89,13 @@ Partial Public Class frmZitherblattDekoder
     End Sub
 
     ''' <summary>
-    ''' "L" takes column 2 over as the shown state (the caller's Refresh wipes the old marks),
-    ''' "M" draws the marks of column 1, "B" switches the highlight of the position under the
-    ''' mouse on or off.
+    ''' "L" takes column 2 over as the shown state, "M" draws the marks of column 1, "B" switches
+    ''' the highlight of the position under the mouse on or off. The marks are drawn onto a copy
+    ''' of the picture, so repainting (scrolling, dialogs, menus) keeps them.
     ''' </summary>
     Friend Sub Markieren(ByVal Befehl As String)
         Dim Grafik As System.Drawing.Graphics
-        Dim n As Integer
+        Dim n, r As Integer
 
         Select Case Befehl
             Case "L"
@@ -103,40 +106,56 @@ Partial Public Class frmZitherblattDekoder
 
             Case "M"
                 If Not BildEingelesen Then Exit Sub
-                Grafik = PictureBox1.CreateGraphics
+                Grafik = MarkierGrafik()
+                If Grafik Is Nothing Then Exit Sub
                 For n = 1 To DekArrayMax
                     PositionZeichnen(Grafik, n)
                 Next
                 Grafik.Dispose()
+                PictureBox1.Invalidate()
 
             Case "B"
                 If Not BildEingelesen Then Exit Sub
-                Grafik = PictureBox1.CreateGraphics
-                ' The old highlight goes first: its square of the picture is repainted and the
-                ' position's own marks are drawn again.
+                ' The highlight is drawn on the screen only; repainting its square removes it.
                 If DekBlinkenEin And BlinkPosition > 0 Then
-                    Dim r As Integer = BlinkRadius() + 3
+                    r = BlinkRadius() + 3
                     PictureBox1.Invalidate(New System.Drawing.Rectangle(DekPositionX(BlinkPosition, 1) - r, DekPositionY(BlinkPosition, 1) - r, 2 * r + 1, 2 * r + 1))
-                    PictureBox1.Update()
-                    For n = 1 To DekArrayMax
-                        PositionZeichnen(Grafik, n)
-                    Next
                     DekBlinkenEin = False
                     BlinkPosition = 0
                 ElseIf DekPosGefunden > 0 And DekPosGefunden <= DekArrayMax Then
+                    Grafik = PictureBox1.CreateGraphics
                     Dim BlinkStift As New System.Drawing.Pen(System.Drawing.Color.Orange, 3)
-                    Dim r As Integer = BlinkRadius()
+                    r = BlinkRadius()
                     Grafik.DrawEllipse(BlinkStift, DekPositionX(DekPosGefunden, 1) - r, DekPositionY(DekPosGefunden, 1) - r, 2 * r, 2 * r)
+                    Grafik.Dispose()
                     DekBlinkenEin = True
                     BlinkPosition = DekPosGefunden
                 End If
-                Grafik.Dispose()
         End Select
 
     End Sub
 
+    ''' <summary>
+    ''' Graphics on the marked copy of the picture, with the marks wiped (the copy is drawn over
+    ''' from the original). A newly opened picture becomes the original and gets its copy.
+    ''' </summary>
+    Private Function MarkierGrafik() As System.Drawing.Graphics
+        Dim Grafik As System.Drawing.Graphics
+
+        If PictureBox1.Image Is Nothing Then Return Nothing
+        If PictureBox1.Image IsNot BildMarkiert Then
+            BildOriginal = PictureBox1.Image
+            BildMarkiert = New System.Drawing.Bitmap(BildOriginal.Width, BildOriginal.Height)
+            PictureBox1.Image = BildMarkiert
+        End If
+        Grafik = System.Drawing.Graphics.FromImage(BildMarkiert)
+        Grafik.DrawImage(BildOriginal, 0, 0, BildOriginal.Width, BildOriginal.Height)
+        Return Grafik
+
+    End Function
+
     Private Function BlinkRadius() As Integer
-        If (DekoderAnzeigeNeu And 64) > 0 Then Return 16 Else Return 10
+        If (DekoderAnzeigeNeu And 64) > 0 Then Return 19 Else Return 13
     End Function
 
     ''' <summary>
@@ -157,11 +176,11 @@ Partial Public Class frmZitherblattDekoder
         If x = 0 And y = 0 Then Exit Sub
 
         If (Anzeige And 64) > 0 Then
-            r = 10
-            Schrift = New System.Drawing.Font("Arial", 12, System.Drawing.FontStyle.Bold)
+            r = 14
+            Schrift = New System.Drawing.Font("Arial", 14, System.Drawing.FontStyle.Bold)
         Else
-            r = 6
-            Schrift = New System.Drawing.Font("Arial", 8, System.Drawing.FontStyle.Bold)
+            r = 9
+            Schrift = New System.Drawing.Font("Arial", 10, System.Drawing.FontStyle.Bold)
         End If
 
         If DekFehler(n) = 0 Then
@@ -181,16 +200,16 @@ Partial Public Class frmZitherblattDekoder
         End If
 
         If (Anzeige And 1) > 0 Then
-            Grafik.DrawString(CStr(n), Schrift, System.Drawing.Brushes.Blue, x + r, y - r - Schrift.Height)
+            Grafik.DrawString(CStr(n), Schrift, System.Drawing.Brushes.Blue, x + r, y - r - Schrift.Height + 2)
         End If
         If (Anzeige And 32) > 0 And DekTaktNummer(n) > 0 Then
-            Grafik.DrawString("T" & DekTaktNummer(n), Schrift, System.Drawing.Brushes.DarkMagenta, x + r, y - r - Schrift.Height)
+            Grafik.DrawString("T" & DekTaktNummer(n), Schrift, System.Drawing.Brushes.DarkMagenta, x - r - Grafik.MeasureString("T" & DekTaktNummer(n), Schrift).Width, y - r - Schrift.Height + 2)
         End If
         If (Anzeige And 128) > 0 And DekNotenWert(n, 1) > 0 Then
-            Grafik.DrawString(CStr(DekNotenWert(n, 1)), Schrift, System.Drawing.Brushes.DarkRed, x + r, y - r / 2)
+            Grafik.DrawString(CStr(DekNotenWert(n, 1)), Schrift, System.Drawing.Brushes.DarkRed, x + r + 2, y - Schrift.Height / 2)
         End If
         If (Anzeige And 512) > 0 And DekZeichenWert(n, 1) > 0 Then
-            Grafik.DrawString(ZeichenText(DekZeichenWert(n, 1)), Schrift, System.Drawing.Brushes.DarkGreen, x + r, y + r / 2)
+            Grafik.DrawString(ZeichenText(DekZeichenWert(n, 1)), Schrift, System.Drawing.Brushes.DarkGreen, x + r + 2, y + r - 2)
         End If
         If (Anzeige And 256) > 0 And DekAkkord(n, 1) <> "" Then
             Text = DekAkkord(n, 1) & AkkordZeichenText(DekSpezial(n, 1))

@@ -21,7 +21,7 @@ Public Class DruckenTests
         Zither.My.MyProject.Forms.frmZither.Close()
     End Sub
 
-    ' A small piece: one row in G major, 3/4, three notes of the first voice.
+    ' A small piece: one bar in G major, 3/4, three quarter notes of the first voice and the bar line.
     Private Sub StückSetzen()
         StückName = "Abendlied" : Komponist = "Muster"
         PfadUndDateiName = "" : DateiName = "stück.zit"
@@ -32,14 +32,18 @@ Public Class DruckenTests
         Array.Clear(NotenBildZeichenStimme, 0, NotenBildZeichenStimme.Length)
         Array.Clear(TextFeldBelegt, 0, TextFeldBelegt.Length)
         BildVorhanden = False
-        TaktartOffen = False
         AnsichtErsteStimme = True : AnsichtZweiteStimme = True : AnsichtNotenGerecht = False
         Tonart(1) = 1 : Taktart(1) = 34
-        pNotenBildMax = 3
-        For i As Short = 1 To 3
+        pNotenBildMax = 4
+        For i As Short = 1 To 4
             Sort(i) = i
-            NotenBild(i, 1) = 1 : NotenBild(i, 2) = CShort(100 + 40 * i) : NotenBild(i, 3) = CShort(10 * i)
-            NotenBild(i, 4) = 4 : NotenBild(i, 5) = 1 : NotenBild(i, 7) = CShort(i) : NotenBild(i, 9) = 1
+            NotenBild(i, 1) = 1 : NotenBild(i, 2) = CShort(100 + 40 * i)
+            If i < 4 Then
+                NotenBild(i, 3) = NotenPosY(10 + i) : NotenBild(i, 4) = 8 : NotenBild(i, 5) = 1
+                NotenBild(i, 6) = NotenMidi(10 + i) : NotenBild(i, 7) = CShort(10 + i) : NotenBild(i, 9) = 1
+            Else
+                NotenBild(i, 4) = 103
+            End If
         Next
         ' Shown on the note sheet, as after opening a piece.
         SubRoutinen.NotenblattZeichnen(ObersteZeile)
@@ -80,17 +84,21 @@ Public Class DruckenTests
         End Using
     End Sub
 
-    ' The zither-sheet PDF as mnuDruckenPDF makes it: one page, PdfFaktor from its height.
+    ' The zither sheet of the first voice on the A4 area of the PDF printer, then its PDF as
+    ' mnuDruckenPDF makes it: one page, PdfFaktor from the page height.
     <Fact>
     Public Sub ZitherblattPdfHatDenTitel()
+        DruckBereichsAnfangX = 0 : DruckBereichsAnfangY = 0
+        DruckBereichXOriginal = 210 : DruckBereichYOriginal = 297
+        ZitherBeideStimmen = "nein" : ZitherStimme = 1
+        ZitherBlatt.ZitherBlattErstellen()
+        Assert.True(ZitherBlattAktiv)
+
         Dim pdf As New PdfDocument()
         Dim page As PdfPage = pdf.AddPage()
         Dim xgr As PdfSharp.Drawing.XGraphics = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
         PdfFaktor = CInt(page.Height) / A4Höhe
         DruckenPDF = True : DruckenFarbig = True : Blatt = 1
-        ZitherBlattAktiv = True
-        ZitherBeideStimmen = "nein" : ZitherStimme = 1
-        ZitherBlatt.KonstantenZitherBlatt()
         ZitherPDF.ZitherblattPDFAusgabe(xgr)
         Dim datei As String = Path.Combine(Ordner, "stück.pdf")
         pdf.Save(datei)

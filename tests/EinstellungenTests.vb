@@ -1,0 +1,126 @@
+Imports System.Linq
+Imports System.Runtime.CompilerServices
+Imports Zither
+
+' The Instrument menu (read, program and save, refuse) and the settings it keeps, with the real
+' main form loaded. The instrument routines end with a message box; a timer closes each one and
+' keeps its title.
+Public Class EinstellungenTests
+    Implements IDisposable
+
+    Private ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), "ZitherEinstellungenTests")
+    Private ReadOnly Titel As New List(Of String)
+    Private WithEvents Meldungen As New System.Windows.Forms.Timer With {.Interval = 200}
+
+    Public Sub New()
+        Directory.CreateDirectory(Ordner)
+        NotenBlattAktiv = False : ZitherBlattAktiv = False : RasterBlattAktiv = False
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        If Not f.Visible Then f.Show()
+        DatenGeändert = False
+        ' Slots 3 and 5 start empty, so reading asks nothing about overwriting.
+        ZitherInstrument.InstrumentLöschen(3)
+        ZitherInstrument.InstrumentLöschen(5)
+        Meldungen.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Meldungen.Stop()
+        ZitherInstrument.InstrumentLöschen(3)
+        ZitherInstrument.InstrumentLöschen(5)
+        ZitherBlatt.InstrumentMaximumBerechnen()
+    End Sub
+
+    Private Sub Meldungen_Tick(sender As Object, e As EventArgs) Handles Meldungen.Tick
+        For Each m In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).
+                      Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+            Titel.Add(m.Text)
+            m.Close()
+        Next
+    End Sub
+
+    Private Shared Function Beispiel(<CallerFilePath> Optional hier As String = "") As String
+        Return Path.Combine(Path.GetDirectoryName(hier), "..", "examples", "Beispiel-Instrument.txt")
+    End Function
+
+    ' Instrument - Einlesen as the handler runs it: check, then read.
+    Private Sub Einlesen(datei As String)
+        PfadUndInstrumentDateiName = datei
+        InstrumentDateiPrüfFehler = False
+        ZitherInstrument.InstrumentDateiPrüfen()
+        If Not InstrumentDateiPrüfFehler Then ZitherInstrument.InstrumentDateiLesen()
+    End Sub
+
+    <Fact>
+    Public Sub BeispielInstrumentWirdMitSeinenSaitenEingelesen()
+        Einlesen(Beispiel())
+
+        Assert.Equal(1, InstrumentNummerVorhanden(3))
+        Assert.Equal("Beispiel-Zither", InstrumentNameZeile1(3))
+        ' c3 (midi 48) to c5 (72) are strings 1 to 25, the other tones have none.
+        Assert.Equal(Enumerable.Range(1, 25), Enumerable.Range(48, 25).Select(Function(m) CInt(ZitherSaite(m, 3))))
+        Assert.Equal(0, ZitherSaite(47, 3))
+        Assert.Equal({"C", "G", "F", "D", "A", "E", ""}, Enumerable.Range(1, 7).Select(Function(k) ZitherAkkorde(k, 3)))
+        Assert.Equal(3, Zither.My.MyProject.Forms.frmZither.vscInstrument.Maximum)
+        Assert.Equal({"Instrument-Datei"}, Titel)
+    End Sub
+
+    ' Programmieren, Notenblatt öffnen with another number, Speichern unter, then Einlesen the
+    ' new file: the same strings and chords under the new number.
+    <Fact>
+    Public Sub ProgrammiertesInstrumentLiestSichGleichWiederEin()
+        Einlesen(Beispiel())
+        ZitherInstrument.ZitherInstrumentProgrammieren()
+        Zither.My.MyProject.Forms.frmZitherMasse.txtNummer.Text = "5"
+        Zither.My.MyProject.Forms.frmZitherMasse.cmdNotenBlattOeffnen.PerformClick()
+        Assert.True(ProgrammierNotenBlattAktiv)
+        PfadUndInstrumentDateiName = Path.Combine(Ordner, "Programmiert.txt")
+        ZitherInstrument.InstrumentDateiAusgabe()
+        Assert.False(ProgrammierNotenBlattAktiv)
+
+        Einlesen(Path.Combine(Ordner, "Programmiert.txt"))
+
+        Assert.Equal(1, InstrumentNummerVorhanden(5))
+        For m = NotenTabAnfang To NotenTabEnde
+            Assert.Equal(ZitherSaite(m, 3), ZitherSaite(m, 5))
+        Next
+        For k = 1 To 12
+            Assert.Equal(ZitherAkkorde(k, 3), ZitherAkkorde(k, 5))
+        Next
+        Assert.Equal(Bereich1EndeSaite(3), Bereich1EndeSaite(5))
+    End Sub
+
+    ' A pair line without its comma: the check refuses the file with its message and nothing is
+    ' read.
+    <Fact>
+    Public Sub KaputteInstrumentDateiWirdAbgewiesen()
+        Dim zeilen = File.ReadAllLines(Beispiel()).ToList()
+        zeilen(zeilen.IndexOf("""Ton=c3"",""Saite=1""")) = """Ton=c3""""Saite=1"""
+        Dim datei = Path.Combine(Ordner, "Kaputt.txt")
+        File.WriteAllLines(datei, zeilen)
+
+        Einlesen(datei)
+
+        Assert.True(InstrumentDateiPrüfFehler)
+        Assert.Equal({"Instrument-Datei Fehler !"}, Titel)
+        Assert.Equal(0, InstrumentNummerVorhanden(3))
+    End Sub
+
+    ' Einstellungen - Korrektur Schräger Blick - Aus, kept through the settings file as closing
+    ' writes it and the start reads it.
+    <Fact>
+    Public Sub SchraegerBlickAusBleibtNachNeustart()
+        Dim datei = Path.Combine(Ordner, "Einstellungen.txt")
+        Zither.My.MyProject.Forms.frmZither.mnuEinstellungenSchrägerblickAus.PerformClick()
+        KorrekturSchrägerBlickProzent = 1.5!
+        SubRoutinen.EinstellungenSpeichern(datei)
+        ' What BedienungInit and KonstantenAllgemein set before the start reads the file.
+        KorrekturSchrägerBlickAktiv = 1 : KorrekturSchrägerBlickProzent = 1
+
+        SubRoutinen.EinstellungenLesen(datei)
+
+        Assert.Equal(0, KorrekturSchrägerBlickAktiv)
+        Assert.Equal(1.5!, KorrekturSchrägerBlickProzent)
+        KorrekturSchrägerBlickAktiv = 1 : KorrekturSchrägerBlickProzent = 1
+    End Sub
+End Class

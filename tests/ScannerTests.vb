@@ -1,0 +1,111 @@
+Imports Zither
+Imports System.Collections.Generic
+Imports System.Linq
+
+' The scanner as the main menu opens it. ScannerNoten.bmp holds two staves (top lines at y 50
+' and 180, spacing 10) with eight quarter notes each, stamped from the program's own NoteVoll
+' pattern: staff 1 from the bottom line up (E to E), staff 2 B-A-G-F | G-A-B-C.
+Public Class ScannerTests
+
+    Private Shared ReadOnly Daten As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "data"))
+
+    Private Shared Function ScannerÖffnen() As ZitherScanner
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Path.GetTempPath(), "ZitherScanner" & Guid.NewGuid().ToString("N")))
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        f.Show()
+        NeuInstallation = False
+        f.mnuDateiÖffnenScanner.PerformClick()
+        Assert.True(ScannerAktiv)
+        ' Keine Akkorde: the program's own preset, so the run asks nothing.
+        AkkordBereichVorgabe = 3
+        Return Zither.My.MyProject.Forms.ZitherScanner
+    End Function
+
+    Private Shared Sub Schliessen()
+        Zither.My.MyProject.Forms.ZitherScanner.Close()
+        DatenGeändert = False
+        Zither.My.MyProject.Forms.frmZither.Close()
+    End Sub
+
+    Private Shared Function Tonhöhen(stimme As Integer) As Integer()
+        Dim l As New List(Of Integer)
+        For i = 1 To pNotenBildMax
+            If NotenBild(Sort(i), 4) = 8 And NotenBild(Sort(i), 9) = stimme Then l.Add(NotenBild(Sort(i), 6))
+        Next
+        Return l.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub NotenLinienWerdenGefundenUndEntfernt()
+        Dim s = ScannerÖffnen()
+        ScannerPfadUndDateiName = Path.Combine(Daten, "ScannerNoten.bmp")
+        s.NotenBlattÖffnen()
+        Assert.True(BildBereit)
+        ZeilenAusgabe = 123
+        NotenLinienSuchen()
+        ' NotenZeileY is the middle line of each staff.
+        Assert.Equal(2, NotenZeileMax)
+        Assert.Equal(70, NotenZeileY(1))
+        Assert.Equal(200, NotenZeileY(2))
+        Assert.Equal(10.0F, NotenLinienAbstandBild)
+
+        NotenLinienEntfernen()
+        ' Between two notes and on the empty end of both staves.
+        For Each yOben In {50, 180}
+            For l = 0 To 4
+                For Each x In Enumerable.Range(125, 25).Concat(Enumerable.Range(570, 170))
+                    Assert.True(BildOhneLinien(x, yOben + 10 * l) > SchwelleSchwarzWeiss, "Linienpixel bei " & x & "," & (yOben + 10 * l))
+                Next
+            Next
+        Next
+        Schliessen()
+    End Sub
+
+    ' Rows 2-4-6 take the second staff only; its staff group must be counted for the spacing.
+    <Fact>
+    Public Sub ZeilenZweiVierSechsGibtDieNotenDerZweitenZeile()
+        Dim s = ScannerÖffnen()
+        ScannerPfadUndDateiName = Path.Combine(Daten, "ScannerNoten.bmp")
+        s.NotenBlattÖffnen()
+        s.mnuAusgabNotenDatenZeilen246.PerformClick()
+
+        ' MIDI numbers of the program's table NotenMidi: the middle line is 59.
+        Assert.Equal({59, 57, 55, 53, 55, 57, 59, 60}, Tonhöhen(1))
+        Assert.Equal("ScannerDatei", StatusSpeichernUnter)
+        Schliessen()
+    End Sub
+
+    <Fact>
+    Public Sub ZweiStimmenWerdenZusammengefügt()
+        Dim s = ScannerÖffnen()
+        BildStimme = 1
+        ScannerPfadUndDateiName = Path.Combine(Daten, "Stimme1.zit")
+        BildZitherDateiLesen()
+        BildStimme = 2
+        ScannerPfadUndDateiName = Path.Combine(Daten, "Stimme2.zit")
+        BildZitherDateiLesen()
+        s.mnuBearbeitenZusammenfügen.PerformClick()
+
+        Assert.Equal({52, 53, 55, 57}, Tonhöhen(1))
+        Assert.Equal({59, 57, 55, 53}, Tonhöhen(2))
+        Assert.Equal("ScannerZusammen", StatusSpeichernUnter)
+        Schliessen()
+    End Sub
+
+    <Fact>
+    Public Sub SchliessenImTestBetriebSchreibtDieEinstellungen()
+        Dim s = ScannerÖffnen()
+        ScannerNormalBetrieb = False
+        s.hscSchwellWert.Value = 120
+        s.Close()
+        Assert.False(ScannerAktiv)
+        Assert.True(File.Exists(ScannerEinstellungen))
+
+        SchwelleSchwarzWeiss = 0
+        Zither.My.MyProject.Forms.frmZither.mnuDateiÖffnenScanner.PerformClick()
+        Assert.Equal(120, SchwelleSchwarzWeiss)
+        Assert.Equal(120, Zither.My.MyProject.Forms.ZitherScanner.hscSchwellWert.Value)
+        Schliessen()
+    End Sub
+
+End Class
