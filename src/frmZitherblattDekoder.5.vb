@@ -781,7 +781,7 @@ Partial Public Class frmZitherblattDekoder
         If DekKontrolleHand Then
             DekKontrolleHand = False
             If Fehler = 0 Then
-                MsgBox("Die Dekoder-Daten sind in Ordnung." & vbCrLf & vbCrLf & "Saitenabstand = " & Format(DekSaitenAbstand, "0.0") & " Pixel", MsgBoxStyle.Information, "Dekoder-Meldung")
+                MsgBox("Die Dekoder-Daten sind in Ordnung." & vbCrLf & vbCrLf & "Saitenabstand = " & Format(DekSaitenAbstand, "0.0") & " Pixel" & vbCrLf & "Teile = " & DekTeilMax, MsgBoxStyle.Information, "Dekoder-Meldung")
             Else
                 If Fehler > 15 Then Meldung = Meldung & "..." & vbCrLf
                 MsgBox("Die Dekoder-Daten haben " & Fehler & " Fehler !" & vbCrLf & vbCrLf & Meldung, MsgBoxStyle.Exclamation, "Dekoder-Fehler")

@@ -25,6 +25,9 @@ Public Class ScannerTests
         Zither.My.MyProject.Forms.ZitherScanner.Close()
         DatenGeändert = False
         Zither.My.MyProject.Forms.frmZither.Close()
+        ' The settings folder is fixed for the whole run; the next start begins without files.
+        File.Delete(ZitherEinstellungen)
+        If Directory.Exists(PfadTest) Then Directory.Delete(PfadTest, True)
     End Sub
 
     Private Shared Function Tonhöhen(stimme As Integer) As Integer()

@@ -11,6 +11,9 @@ Public Class StartTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Ordner)
         Dim Datei As String = Path.Combine(Ordner, "Zither", "ZitherEinstellungen.txt")
 
+        Zither.My.MyProject.Forms.frmZither = Nothing
+        NeuInstallation = False
+        DatenGeändert = False
         Dim f = Zither.My.MyProject.Forms.frmZither
         f.Show()
         Assert.True(NeuInstallation)

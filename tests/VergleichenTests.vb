@@ -12,6 +12,8 @@ Public Class VergleichenTests
         ZeilenMax = 9
         NotenBlattAktiv = False
         VergleichenAktiv = False
+        ' PfadDateiNameTrennen in DateiSpeichern splits at "\" only and needs a name set before.
+        DateiName = "a.zit"
         Dim f = Zither.My.MyProject.Forms.frmZitherVergleichen
         f.chkStückDaten.Checked = True
         f.chkTonArt.Checked = True
