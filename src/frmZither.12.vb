@@ -85,6 +85,14 @@ Partial Friend Class frmZither
 
     End Sub
 
+    Private Sub mnuZitherBlattEinstellungVonOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattEinstellungVonOriginal.Click
+
+        If PersoEinstellungenAktiv Then EinstellungenVonOriginal()
+        frmZitherSprache.SpracheMenuZitherblattEinstellung()
+        If ZitherBlattAktiv Then Call ZitherBlattErstellen()
+
+    End Sub
+
     Private Sub mnuZitherBlattEinstellungVonSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattEinstellungVonSpeichern.Click
 
         CommonDialogDateiSave.FileName = EinstellungVonDateiName

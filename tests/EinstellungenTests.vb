@@ -14,9 +14,9 @@ Public Class EinstellungenTests
 
     Public Sub New()
         Directory.CreateDirectory(Ordner)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Ordner)
         NotenBlattAktiv = False : ZitherBlattAktiv = False : RasterBlattAktiv = False
-        Dim f = Zither.My.MyProject.Forms.frmZither
-        If Not f.Visible Then f.Show()
+        Zither.My.MyProject.Forms.frmZither.Show()
         DatenGeändert = False
         ' Slots 3 and 5 start empty, so reading asks nothing about overwriting.
         ZitherInstrument.InstrumentLöschen(3)
@@ -28,7 +28,10 @@ Public Class EinstellungenTests
         Meldungen.Stop()
         ZitherInstrument.InstrumentLöschen(3)
         ZitherInstrument.InstrumentLöschen(5)
-        ZitherBlatt.InstrumentMaximumBerechnen()
+        DatenGeändert = False
+        Zither.My.MyProject.Forms.frmZither.Close()
+        ' The next main form is made with no view active (its scroll bars would draw while made).
+        NotenBlattAktiv = False : ZitherBlattAktiv = False : RasterBlattAktiv = False
     End Sub
 
     Private Sub Meldungen_Tick(sender As Object, e As EventArgs) Handles Meldungen.Tick
