@@ -424,10 +424,6 @@ Partial Module BildUntersuchen
 
         Dim myPictureBox As Graphics
 
-        ' Graphics from CreateGraphics are not kept by the control. A repaint of PictureBox1 wipes
-        ' what is drawn here.
-        myPictureBox = ZitherScanner.PictureBox1.CreateGraphics
-
         'PictureBox1 löschen
         pSchwarz = New Pen(Color.Black)
         pMarkiert = New Pen(Color.Orange)
@@ -450,6 +446,9 @@ Partial Module BildUntersuchen
         ZitherScanner.PictureBox1.Left = ZitherScanner.Panel1.Left
         ZitherScanner.PictureBox1.Top = ZitherScanner.Panel1.Top
 
+        ' Graphics from CreateGraphics are not kept by the control. A repaint of PictureBox1 wipes
+        ' what is drawn here. They are taken after the resize above, so they cover the new size.
+        myPictureBox = ZitherScanner.PictureBox1.CreateGraphics
         myPictureBox.Clear(Color.White)
 
         yZeichnenMin = BildOffsetY   'Oberste Pixelzeile (linker oberer Punkt)

@@ -1329,5 +1329,51 @@ Module ZitherText
         End If
 
     End Sub
+    ''' <summary>
+    ''' A click into one of the six boxes selects its field for editing. An unused field is put on
+    ''' the sheet by the next click there (TextBearbeitenClick, "TextAbQuelle" with the Cross
+    ''' cursor). The box lies over the sheet, so a click into the selected field while a handle is
+    ''' armed goes on to TextBearbeitenClick.
+    ''' </summary>
+    Sub TextFeldAnklicken(ByVal Stimme As Short, ByVal Nummer As Short, ByVal Feld As TextBox, ByVal e As MouseEventArgs)
+        If TextBearbeitenAktiv And TextStimme = Stimme And TextFeldNummer = Nummer And TextFeldBelegt(Stimme, Nummer) = 1 Then
+            If TextMausStatus <> "FeldBereit" And TextMausStatus <> "TextBearbeiten" Then
+                TextBearbeitenClick(TextFeldMausPunkt(Feld, e))
+                Exit Sub
+            End If
+        End If
+        TextStimme = Stimme
+        TextFeldNummer = Nummer
+        TextBearbeitenAktiv = True
+        BildBearbeitenAktiv = False
+        TrennLinieBearbeitenAktiv = False
+        If TextFeldBelegt(Stimme, Nummer) = 0 Then
+            TextMausStatus = "TextAbQuelle"
+            frmZither.panNotenblatt.Cursor = Cursors.Cross
+        Else
+            TextMausStatus = "FeldBereit"
+        End If
+    End Sub
+    ''' <summary>
+    ''' Mouse over a box: the handles of the selected field are tested as on the sheet.
+    ''' </summary>
+    Sub TextFeldMausBewegen(ByVal Feld As TextBox, ByVal e As MouseEventArgs)
+        If TextBearbeitenAktiv Then
+            TextBearbeitenMove(TextFeldMausPunkt(Feld, e))
+        End If
+    End Sub
+    ''' <summary>
+    ''' The boxes belong to the form: the mouse position in the box as a position on the sheet panel.
+    ''' </summary>
+    Function TextFeldMausPunkt(ByVal Feld As TextBox, ByVal e As MouseEventArgs) As MouseEventArgs
+        Return New MouseEventArgs(e.Button, e.Clicks, Feld.Left + e.X - frmZither.panNotenblatt.Left, Feld.Top + e.Y - frmZither.panNotenblatt.Top, e.Delta)
+    End Function
+    ''' <summary>
+    ''' Text typed into a box; DateiSpeichern writes it with the piece.
+    ''' </summary>
+    Sub TextFeldTextÜbernehmen(ByVal Stimme As Short, ByVal Nummer As Short, ByVal Text As String)
+        TextFeldText(Stimme, Nummer) = Text
+        DatenGeändert = True
+    End Sub
 
 End Module
