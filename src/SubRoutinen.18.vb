@@ -51,7 +51,6 @@ Partial Module SubRoutinen
                     ' Notenblatt-Text: zuerst den Text in der Liste wählen (ListBox2_Click)
                     If ZeichenQuelleWert(pZeichenGefunden) = 120 Then
                         NotenTextNummer = 0
-                        NotenTextAktiv = True
                         frmZither.ListBox2.Visible = True
                     End If
                 Else

@@ -15,6 +15,7 @@ Partial Public Class ZitherScanner
 
         Me.Show()
         ScannerAktiv = True
+        frmZitherSprache.SprachUmschaltungZitherScanner()
         ScannerNormalBetrieb = True            'False = Test-Betrieb mit Test-Menüs und Test-Dateien
         ScannerAusgabeDatei = Not ScannerNormalBetrieb   'nur im Test eine Kopie als (sc)-Datei schreiben
 
@@ -52,6 +53,10 @@ Partial Public Class ZitherScanner
         MausAktion = 0
         BildBereit = False
         BildBedienungAktiv = False
+        ' A picture of an earlier scanner window is not taken over.
+        BildNeu = Nothing
+        BildKorr = Nothing
+        PictureBox1.Image = Nothing
         NeuZeichnenStart = False
         NeuMarkierenStart = False
         ZeilenAusgabe = 0
@@ -177,6 +182,7 @@ Partial Public Class ZitherScanner
         Dim i As Integer
         Dim w As Integer
         Dim NotenPosition As Integer
+        Dim NameOhneExt As String
 
         Array.Clear(NotenBild, 0, NotenBild.Length)
         Array.Clear(Sort, 0, Sort.Length)
@@ -254,7 +260,10 @@ Partial Public Class ZitherScanner
         AlleMenuEnabled()
 
         NotenBlattRetten()
-        PfadUndDateiName = ScannerPfad & ScannerDateiNameOhneExt & ".zit"
+        ' Joined voices are named after voice 1, as in AusgabeDatei.
+        NameOhneExt = ScannerDateiNameOhneExt
+        If BildStimme = 12 And BildDateiName1 > "" Then NameOhneExt = BildDateiName1
+        PfadUndDateiName = ScannerPfad & NameOhneExt & ".zit"
         PfadDateiNameTrennen()
         TitelSchreiben()
         AnsichtOriginalEinschalten()

@@ -1369,6 +1369,17 @@ Module ZitherText
         Return New MouseEventArgs(e.Button, e.Clicks, Feld.Left + e.X - frmZither.panNotenblatt.Left, Feld.Top + e.Y - frmZither.panNotenblatt.Top, e.Delta)
     End Function
     ''' <summary>
+    ''' A click on the picture selects it (frame); BildFeldBearbeitenMove/Click then find its
+    ''' upper left corner and move it.
+    ''' </summary>
+    Sub BildFeldAnklicken()
+        BildBearbeitenAktiv = True
+        TextBearbeitenAktiv = False
+        TrennLinieBearbeitenAktiv = False
+        frmZither.picBild.BorderStyle = BorderStyle.FixedSingle
+        BildMausStatus = "BildSuchen"
+    End Sub
+    ''' <summary>
     ''' Text typed into a box; DateiSpeichern writes it with the piece.
     ''' </summary>
     Sub TextFeldTextÜbernehmen(ByVal Stimme As Short, ByVal Nummer As Short, ByVal Text As String)

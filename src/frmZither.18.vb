@@ -190,11 +190,7 @@ Partial Friend Class frmZither
 
     ' Mit dem Rahmen ist das Bild gewählt: links an der oberen Ecke fassen und neu setzen
     Private Sub picBild_MouseClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles picBild.MouseClick
-        BildBearbeitenAktiv = True
-        TextBearbeitenAktiv = False
-        TrennLinieBearbeitenAktiv = False
-        picBild.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        BildMausStatus = "BildSuchen"
+        BildFeldAnklicken()
     End Sub
 
     '================================================

@@ -86,7 +86,7 @@ Partial Public Class frmZitherKontrolle
     ''' chords; -1 (key not possible) gives "xxx", a voice without notes "-".
     ''' </summary>
     Private Sub ListeAnzeigen()
-        Dim breiteKolonne1 As Integer = 300
+        Dim breiteKolonne1 As Integer = 240
         Dim breiteKolonne As Integer
         Dim i, k As Integer
         Dim iStimme As Integer

@@ -55,7 +55,7 @@ Public Class frmZitherVergleichen
         Dim i, n As Short
         Dim Zeile As Short
         Dim FTeil, Reihe As Short
-        Dim Satz(13) As Object
+        Dim Satz(13) As String
 
         For i = 0 To 22
             VergleichStück(nr, i) = Nothing
@@ -88,8 +88,10 @@ Public Class frmZitherVergleichen
             Datei = CShort(FreeFile())
             FileOpen(Datei, dateiName, OpenMode.Input)
 
+            ' Each value is read as its text, so both files give the same form for equal values.
             For i = 1 To VergleichStückMax
-                Input(Datei, VergleichStück(nr, i))
+                Input(Datei, Satz(0))
+                VergleichStück(nr, i) = Satz(0)
             Next i
             For Zeile = 1 To VergleichTonTaktMax
                 Input(Datei, VergleichTonart(nr, Zeile))
@@ -109,7 +111,7 @@ Public Class frmZitherVergleichen
                         Next i
                         Input(Datei, VergleichNoten(nr, n, 9)) ' Stimme
                     Case 10 ' Text, Bild oder Notentext
-                        Satz(1) = Zeile
+                        Satz(1) = CStr(Zeile)
                         For i = 2 To 13
                             Input(Datei, Satz(i))
                         Next i

@@ -26,7 +26,7 @@ Public Class VergleichenTests
 
     ' A small piece of three notes in row 1, written with the program's DateiSpeichern.
     Private Sub StückSetzen()
-        StückName = "Lied" : Komponist = "Muster"
+        StückName = "Lied" : Komponist = "Muster" : ZitherBeideStimmen = "nein"
         Array.Clear(Tonart, 0, Tonart.Length)
         Array.Clear(Taktart, 0, Taktart.Length)
         Array.Clear(NotenBild, 0, NotenBild.Length)
