@@ -47,8 +47,9 @@ Public Class BearbeitenTests
         End If
     End Sub
 
-    ' One line in C major, 4/4, as read from a file: part 1 C D E F (index 11..14), part 2 G G
-    ' (15), part 3 A A A A (16); the second voice C3 (4), D3 (5) and G3 (8) in halves.
+    ' One line in C major, 4/4, as read from a file (a bar line first): part 1 C D E F (index
+    ' 11..14) over C3 E3 G3 C3 (4, 6, 8), part 2 G G (15) over G3 D3 (8, 5), part 3 A A A A (16)
+    ' over F3 A3 (7, 9).
     Private Shared Sub StückSetzen(Optional akkorde As Boolean = True)
         Array.Clear(NotenBild, 0, NotenBild.Length)
         Array.Clear(NotenBildFehler, 0, NotenBildFehler.Length)
@@ -57,10 +58,10 @@ Public Class BearbeitenTests
             Tonart(z) = 0 : Taktart(z) = 44
         Next
         n = 0
-        Eintrag(85, 0, 111, 0)
+        Eintrag(85, 0, 111, 0) : Eintrag(92, 0, 103, 0)
         If akkorde Then Eintrag(99, -1, 67, 0)
         Eintrag(100, 11, 8, 1) : Eintrag(160, 12, 8, 1) : Eintrag(220, 13, 8, 1) : Eintrag(280, 14, 8, 1)
-        Eintrag(101, 4, 16, 2) : Eintrag(221, 8, 16, 2)
+        Eintrag(101, 4, 8, 2) : Eintrag(161, 6, 8, 2) : Eintrag(221, 8, 8, 2) : Eintrag(281, 4, 8, 2)
         Eintrag(335, 0, 103, 0)
         Eintrag(345, 0, 112, 0)
         If akkorde Then Eintrag(359, -1, 71, 0)
@@ -69,7 +70,7 @@ Public Class BearbeitenTests
         Eintrag(595, 0, 103, 0)
         Eintrag(605, 0, 113, 0)
         Eintrag(620, 16, 8, 1) : Eintrag(680, 16, 8, 1) : Eintrag(740, 16, 8, 1) : Eintrag(800, 16, 8, 1)
-        Eintrag(621, 4, 16, 2) : Eintrag(741, 8, 16, 2)
+        Eintrag(621, 7, 8, 2) : Eintrag(681, 9, 8, 2) : Eintrag(741, 7, 8, 2) : Eintrag(801, 9, 8, 2)
         Eintrag(855, 0, 103, 0)
         pNotenBildMax = n
         pNotenBild = CShort(n + 1)
@@ -183,7 +184,8 @@ Public Class BearbeitenTests
     Public Sub KontrolleZähltDieNoteOhneSaite()
         StückSetzen()
         For z As Integer = 1 To ZeilenMax : Tonart(z) = -1 : Next
-        NotenBild(3, 3) = CShort(NotenPosY(17) + 1) : NotenBild(3, 6) = NotenMidi(17) : NotenBild(3, 7) = 17
+        Dim c = Enumerable.Range(1, pNotenBildMax).First(Function(i) NotenBild(i, 9) = 1)
+        NotenBild(c, 3) = CShort(NotenPosY(17) + 1) : NotenBild(c, 6) = NotenMidi(17) : NotenBild(c, 7) = 17
         SubRoutinen.NotenBlattRetten()
         KontrollAnsicht = 1
         Dim k = Zither.My.MyProject.Forms.frmZitherKontrolle
