@@ -5,6 +5,9 @@ Public Class frmZitherVergleichen
 
     Private Sub frmZitherVergleichen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         frmZitherSprache.SprachUmschaltungVergleichen()
+        ' As frmZitherSuchen: at half the main window's height, 50 pixels higher.
+        Me.Top = frmZither.Top + (frmZither.Height / 2) - 50
+        Me.Left = frmZither.Left
     End Sub
     ''' <summary>
     ''' File → Vergleichen. File 1 is the loaded piece as it is on disk (the menu entry is enabled
