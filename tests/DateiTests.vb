@@ -234,4 +234,34 @@ Public Class DateiTests
         InstrumentNummer = InstrumentNummerDefault
     End Sub
 
+    ' Datei - Suchen with one Kategorie checked: the piece carrying it is copied into TempSearch,
+    ' the piece with another Kategorie is not, and the open dialog starts there (closed: Cancel).
+    <Fact>
+    Public Sub SuchenFindetStückNachKategorieUndNichtDasAndere()
+        ' A fresh folder: one left by a run with or without MONO_IOMAP may not delete in the other.
+        Dim suchOrdner = Path.Combine(Ordner, Path.GetRandomFileName())
+        Directory.CreateDirectory(suchOrdner)
+        SubRoutinen.NotenblattLöschen()
+        ZitherText.TextFeldArrayInit()
+        StückName = "Volkslied" : SuchBitIstwert = &H200   ' Kategorie 2
+        PfadUndDateiName = Path.Combine(suchOrdner, "volkslied.zit") : SubRoutinen.DateiSpeichern()
+        StückName = "Sonate" : SuchBitIstwert = &H800      ' Kategorie 4
+        PfadUndDateiName = Path.Combine(suchOrdner, "sonate.zit") : SubRoutinen.DateiSpeichern()
+        Pfad = suchOrdner & Path.DirectorySeparatorChar
+        SuchTextKategorie = "1: Volksmusik" & vbCrLf & "2: Lieder" & vbCrLf & "3: Schlager" & vbCrLf & "4: Klassik" & vbCrLf
+        Dim meldungen As New MeldungenSchliessen
+        meldungen.Start()
+
+        Zither.My.MyProject.Forms.frmZither.mnuDateiSuchen.PerformClick()
+        Zither.My.MyProject.Forms.frmZitherSuchen.CheckedListBoxKategorie.SetItemChecked(1, True)
+        Zither.My.MyProject.Forms.frmZitherSuchen.butOK.PerformClick()
+
+        meldungen.Stop()
+        Assert.True(File.Exists(PfadSuchen & "volkslied.zit"))
+        Assert.False(File.Exists(PfadSuchen & "sonate.zit"))
+        Assert.Equal(PfadSuchen, Zither.My.MyProject.Forms.frmZither.CommonDialogDateiOpen.InitialDirectory)
+        Assert.Equal({"Suchen", "Open"}, meldungen.Titel)
+        Directory.Delete(suchOrdner, True)
+    End Sub
+
 End Class

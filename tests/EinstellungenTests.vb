@@ -9,8 +9,8 @@ Public Class EinstellungenTests
     Implements IDisposable
 
     Private ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), "ZitherEinstellungenTests")
-    Private ReadOnly Titel As New List(Of String)
-    Private WithEvents Meldungen As New System.Windows.Forms.Timer With {.Interval = 200}
+    Private ReadOnly Meldungen As New MeldungenSchliessen
+    Private ReadOnly Titel As List(Of String) = Meldungen.Titel
 
     Public Sub New()
         Directory.CreateDirectory(Ordner)
@@ -32,14 +32,6 @@ Public Class EinstellungenTests
         Zither.My.MyProject.Forms.frmZither.Close()
         ' The next main form is made with no view active (its scroll bars would draw while made).
         NotenBlattAktiv = False : ZitherBlattAktiv = False : RasterBlattAktiv = False
-    End Sub
-
-    Private Sub Meldungen_Tick(sender As Object, e As EventArgs) Handles Meldungen.Tick
-        For Each m In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).
-                      Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-            Titel.Add(m.Text)
-            m.Close()
-        Next
     End Sub
 
     Private Shared Function Beispiel(<CallerFilePath> Optional hier As String = "") As String
