@@ -34,6 +34,7 @@ Partial Module SubRoutinen
         BildVorhanden = False
         ZitherText.BildPosInitAusserhalb()
         NotenText_Text = ""
+        VergleichenAktiv = False
 
         Try
             Datei = CType(FreeFile(), Short)

@@ -260,6 +260,7 @@ Partial Module SubRoutinen
         FarbeErsteStimme = Color.Black
         FarbeZweiteStimme = Color.Blue
         FehlerFarbe = Color.DarkRed
+        VergleichFehlerFarbe = Color.Red
         HörenFarbe = Color.DarkGreen
         FarbeSuchOeffnen = Color.Red
         TaktNummerFarbe = Color.DarkMagenta
