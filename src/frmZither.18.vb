@@ -212,7 +212,7 @@ Partial Friend Class frmZither
     End Sub
 
     ' panNotenblatt_MouseMove meldet das Zeichen unter der Maus; die Erklärung steht darüber
-    ' für 20 Takte (2 Sekunden)
+    ' für 20 Timer-Ticks (2 Sekunden)
     Private Sub tmrZeichenErklärung_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrZeichenErklärung.Tick
         If ZeichenErklärungAktiv And StatusStückBearbeiten And optZeichenQuelle.Checked Then
             If Not lblZeichenErklärung.Visible Or lblZeichenErklärung.Text <> ZeichenErklärungText(ZeichenPosition) Then
