@@ -200,47 +200,38 @@ Partial Friend Class frmZither
     ''' The single-voice views start from the original note sheet and then draw one voice only.
     ''' Only the original view is edited.
     ''' </summary>
-    Private Sub mnuAnsichtErsteStimmeOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnsichtErsteStimmeOriginal.Click
+    Private Sub AnsichtStimmeZeigen(ByVal ErsteStimme As Boolean, ByVal ZweiteStimme As Boolean, ByVal NotenGerecht As Boolean)
 
         AnsichtOriginalEinschalten()
-        AnsichtErsteStimme = True
-        AnsichtZweiteStimme = False
-        AnsichtNotenGerecht = False
+        AnsichtErsteStimme = ErsteStimme
+        AnsichtZweiteStimme = ZweiteStimme
+        AnsichtNotenGerecht = NotenGerecht
         StatusStückBearbeiten = False
         NotenblattZeichnen(ObersteZeile)
+
+    End Sub
+
+    Private Sub mnuAnsichtErsteStimmeOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnsichtErsteStimmeOriginal.Click
+
+        AnsichtStimmeZeigen(True, False, False)
 
     End Sub
 
     Private Sub mnuAnsichtZweiteStimmeOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnsichtZweiteStimmeOriginal.Click
 
-        AnsichtOriginalEinschalten()
-        AnsichtErsteStimme = False
-        AnsichtZweiteStimme = True
-        AnsichtNotenGerecht = False
-        StatusStückBearbeiten = False
-        NotenblattZeichnen(ObersteZeile)
+        AnsichtStimmeZeigen(False, True, False)
 
     End Sub
 
     Private Sub mnuAnsichtErsteStimmeNotenGerecht_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnsichtErsteStimmeNotenGerecht.Click
 
-        AnsichtOriginalEinschalten()
-        AnsichtErsteStimme = True
-        AnsichtZweiteStimme = False
-        AnsichtNotenGerecht = True
-        StatusStückBearbeiten = False
-        NotenblattZeichnen(ObersteZeile)
+        AnsichtStimmeZeigen(True, False, True)
 
     End Sub
 
     Private Sub mnuAnsichtZweiteStimmeNotenGerecht_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnsichtZweiteStimmeNotenGerecht.Click
 
-        AnsichtOriginalEinschalten()
-        AnsichtErsteStimme = False
-        AnsichtZweiteStimme = True
-        AnsichtNotenGerecht = True
-        StatusStückBearbeiten = False
-        NotenblattZeichnen(ObersteZeile)
+        AnsichtStimmeZeigen(False, True, True)
 
     End Sub
 
