@@ -279,88 +279,44 @@ Partial Friend Class frmZither
     '    Tonart
     '=========================================
     ' Wie mnuTonartADur_Click: Anzahl Vorzeichen mit Vorzeichen, # positiv, b negativ
-    Private Sub mnuTonartBDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartBDur.Click
+    Private Sub TonartSetzen(ByVal Anzahl As Short)
         Dim Counter As Short
 
         For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = -2
+            Tonart(Counter) = Anzahl
         Next Counter
 
         NotenblattZeichnen(ObersteZeile)
 
         DatenGeändert = True
+    End Sub
+
+    Private Sub mnuTonartBDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartBDur.Click
+        TonartSetzen(-2)
     End Sub
 
     Private Sub mnuTonartCDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartCDur.Click
-        Dim Counter As Short
-
-        For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = 0
-        Next Counter
-
-        NotenblattZeichnen(ObersteZeile)
-
-        DatenGeändert = True
+        TonartSetzen(0)
     End Sub
 
     Private Sub mnuTonartDDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartDDur.Click
-        Dim Counter As Short
-
-        For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = 2
-        Next Counter
-
-        NotenblattZeichnen(ObersteZeile)
-
-        DatenGeändert = True
+        TonartSetzen(2)
     End Sub
 
     Private Sub mnuTonartEDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartEDur.Click
-        Dim Counter As Short
-
-        For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = 4
-        Next Counter
-
-        NotenblattZeichnen(ObersteZeile)
-
-        DatenGeändert = True
+        TonartSetzen(4)
     End Sub
 
     Private Sub mnuTonartEsDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartEsDur.Click
-        Dim Counter As Short
-
-        For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = -3
-        Next Counter
-
-        NotenblattZeichnen(ObersteZeile)
-
-        DatenGeändert = True
+        TonartSetzen(-3)
     End Sub
 
     Private Sub mnuTonartFDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartFDur.Click
-        Dim Counter As Short
-
-        For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = -1
-        Next Counter
-
-        NotenblattZeichnen(ObersteZeile)
-
-        DatenGeändert = True
+        TonartSetzen(-1)
     End Sub
 
     Private Sub mnuTonartGDur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTonartGDur.Click
-        Dim Counter As Short
-
-        For Counter = ObersteZeile To ZeilenMax
-            Tonart(Counter) = 1
-        Next Counter
-
-        NotenblattZeichnen(ObersteZeile)
-
-        DatenGeändert = True
+        TonartSetzen(1)
     End Sub
 
     '=========================================

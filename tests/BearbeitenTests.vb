@@ -112,6 +112,20 @@ Public Class BearbeitenTests
         Assert.True(TransponierenAktiv)
     End Sub
 
+    ' Tonart -> Es-Dur: three flats on every row from the top row in view, the notes stay.
+    <Fact>
+    Public Sub TonartEsDurSetztDreiBeAufJedeZeile()
+        StückSetzen()
+        Dim vorher = Noten()
+        ObersteZeile = 1 : DatenGeändert = False
+
+        f.mnuTonartEsDur.PerformClick()
+
+        Assert.True(Enumerable.Range(1, ZeilenMax).All(Function(z) Tonart(z) = -3))
+        Assert.Equal(vorher, Noten())
+        Assert.True(DatenGeändert)
+    End Sub
+
     ' Transponieren -> zurück zum Original brings back the sheet as opened.
     <Fact>
     Public Sub OriginalStelltDasStückWiederHer()
