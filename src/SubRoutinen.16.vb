@@ -231,7 +231,7 @@ Partial Module SubRoutinen
         NotenBlattBearbeitenAktiv = False
         TiefHoch1Aktiv = False
         TiefHoch2Aktiv = False
-        XML_NichtGerastert = False
+        If SuchStatus <> "OrdnerKorr" Then Call XML_RasterKontrolle("DateiLesen") Else XML_NichtGerastert = False
         ObersteZeile = 1
         AlleMenuEnabled()
         NotenBlattRetten()

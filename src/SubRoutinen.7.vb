@@ -4,6 +4,9 @@ Partial Module SubRoutinen
          Dim Stimme As Integer
          Dim MusikZeichen As Integer
 
+        ' This flag is forced to 1 before writing, so the settings file always stores 1 for it,
+        ' whatever it held before.
+        KorrekturSchrägerBlickAktiv = 1
         ' Personal settings are swapped back to the saved originals first, so the file holds the
         ' original values and an empty person name.
         If PersoEinstellungenAktiv = True Then EinstellungenVonOriginal()

@@ -444,6 +444,44 @@ Partial Public Class ZitherScanner
         ZeilenBereichAktiv = True
     End Sub
 
+    ' Akkord Lage: 1 oben, 2 unten, 3 keine, 4 Bassnoten; kursiv as after the question in AkkordYAbweichungBestimmen.
+    Private Sub AkkordLageSetzen(ByVal Bereich As Integer, ByVal Kursiv As Boolean)
+        AkkordBereichVorgabe = Bereich
+        If Kursiv Then AkkordSchräge = AkkordKursivSchräge Else AkkordSchräge = 0
+    End Sub
+
+    Private Sub mnuAusgabeAkkordLageOben_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAkkordLageOben.Click
+        Call AkkordLageSetzen(1, False)
+    End Sub
+
+    Private Sub mnuAusgabeAkkordLageObenKursiv_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAkkordLageObenKursiv.Click
+        Call AkkordLageSetzen(1, True)
+    End Sub
+
+    Private Sub mnuAusgabeAkkordLageUnten_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAkkordLageUnten.Click
+        Call AkkordLageSetzen(2, False)
+    End Sub
+
+    Private Sub mnuAusgabeAkkordLageUntenKursiv_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAkkordLageUntenKursiv.Click
+        Call AkkordLageSetzen(2, True)
+    End Sub
+
+    Private Sub mnuAusgabeAkkordLageKeine_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAkkordLageKeine.Click
+        Call AkkordLageSetzen(3, False)
+    End Sub
+
+    Private Sub mnuAusgabeAkkordLageBassNoten_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAkkordLageBassNoten.Click
+        Call AkkordLageSetzen(4, False)
+    End Sub
+
+    Private Sub mnuAusgabeNotenTypNormal_Click(sender As Object, e As EventArgs) Handles mnuAusgabeNotenTypNormal.Click
+        ScannerNotenTypVorgabe = 1
+    End Sub
+
+    Private Sub mnuAusgabeNotenTypChorNoten_Click(sender As Object, e As EventArgs) Handles mnuAusgabeNotenTypChorNoten.Click
+        ScannerNotenTypVorgabe = 2
+    End Sub
+
     Private Sub mnuAusgabeAbbrechen_Click(sender As Object, e As EventArgs) Handles mnuAusgabeAbbrechen.Click
         Abbruch = True
     End Sub

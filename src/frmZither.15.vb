@@ -37,6 +37,10 @@ Partial Friend Class frmZither
 
     Private Sub mnuDruckenDruckvorschauAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenDruckvorschauAus.Click
         DruckVorschauEin = 0
+        ' Mono's preview leaves its own PrintController on the document: print to the printer again.
+        For Each Dokument As PrintDocument In {PrintZitherblatt, PrintNotenblatt, PrintRasterblatt, PrintStückListe}
+            Dokument.PrintController = New StandardPrintController()
+        Next
         frmZitherSprache.SpracheMenuDruckvorschau()
     End Sub
 

@@ -206,7 +206,11 @@ Partial Friend Class frmZither
             frmZitherBeschreibung.Close()
         End If
         frmZitherBeschreibung.Show()
-        frmZitherBeschreibung.rtbBeschreibung.Text = My.Computer.FileSystem.ReadAllText(System.IO.Path.Combine(Application.StartupPath, "Hilfe", HilfeDatei))
+        ' The text of the chosen language (Bedienung_F.txt, Bedienung_E.txt), else the German one.
+        Dim Datei As String = System.IO.Path.Combine(Application.StartupPath, "Hilfe", HilfeDatei)
+        Dim DateiSprache As String = Datei.Replace(".txt", "_" & Sprache & ".txt")
+        If Sprache <> "D" And My.Computer.FileSystem.FileExists(DateiSprache) Then Datei = DateiSprache
+        frmZitherBeschreibung.rtbBeschreibung.Text = My.Computer.FileSystem.ReadAllText(Datei)
     End Sub
 
 End Class

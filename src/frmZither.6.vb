@@ -322,7 +322,7 @@ Partial Friend Class frmZither
         ' always gets one appended.
         If TextBox_NotenText.Text.Length >= 2 Then pos = TextBox_NotenText.Text.IndexOf(vbNewLine, TextBox_NotenText.Text.Length - 2)
         If pos = -1 Then TextBox_NotenText.Text += vbNewLine
-        NotenText_Text = TextBox_NotenText.Text
+        NotenText_Text = TextBox_NotenText.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf) 'Mono: Zeilen nur mit LF
         Try
 
             If NotenText_Text <> "" Then
@@ -362,7 +362,7 @@ Partial Friend Class frmZither
         ' is written.
         If TextBox_NotenText.Text.Length >= 2 Then dh = TextBox_NotenText.Text.IndexOf(vbNewLine, TextBox_NotenText.Text.Length - 2)
         If dh = -1 Then TextBox_NotenText.Text += vbNewLine
-        NotenText_Text = TextBox_NotenText.Text
+        NotenText_Text = TextBox_NotenText.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf) 'Mono: Zeilen nur mit LF
         TextBox_NotenText.Visible = False
         ListBox2.Visible = False
         NotenTextListBoxFüllen()

@@ -792,38 +792,27 @@ Partial Public Class frmZitherblattDekoder
     End Sub
 
     ''' <summary>
-    ''' Groups the positions into time steps: each note or rest starts a step unless it is a
-    ''' note that lies beside the note before it (about the same height on the sheet), which is
-    ''' then played at the same time.
+    ''' Puts every note and rest into a time step of its own, in the clicked order. The program's
+    ''' own zither sheet draws a rising or falling run side by side at one height, so the height
+    ''' tells nothing of notes played together: they come together by Zusammenfügen of the voices.
     ''' </summary>
     Private Sub SchritteBilden()
-        Dim n, LetzteNote As Integer
-        Dim Toleranz As Double
+        Dim n As Integer
 
-        ' Notes played together sit side by side on the sheet, at the same height.
-        Toleranz = DekSaitenAbstand / 5
-        If Toleranz < 4 Then Toleranz = 4
         Array.Clear(PosSchritt, 0, PosSchritt.Length)
         SchrittMax = 0
-        LetzteNote = 0
         For n = 1 To DekArrayMax
             If Not Gelöscht(n) Then
                 If DekNotenWert(n, 2) > 0 Then
-                    If LetzteNote > 0 AndAlso PosSchritt(LetzteNote) = SchrittMax AndAlso Math.Abs(DekPositionY(n, 2) - DekPositionY(LetzteNote, 2)) <= Toleranz Then
-                        PosSchritt(n) = SchrittMax
-                    Else
-                        SchrittMax = SchrittMax + 1
-                        SchrittPos(SchrittMax) = n
-                        SchrittWert(SchrittMax) = DekNotenWert(n, 2)
-                        PosSchritt(n) = SchrittMax
-                    End If
-                    LetzteNote = n
+                    SchrittMax = SchrittMax + 1
+                    SchrittPos(SchrittMax) = n
+                    SchrittWert(SchrittMax) = DekNotenWert(n, 2)
+                    PosSchritt(n) = SchrittMax
                 ElseIf DekZeichenWert(n, 2) >= 2 And DekZeichenWert(n, 2) <= 32 Then
                     SchrittMax = SchrittMax + 1
                     SchrittPos(SchrittMax) = n
                     SchrittWert(SchrittMax) = DekZeichenWert(n, 2)
                     PosSchritt(n) = SchrittMax
-                    LetzteNote = 0
                 End If
             End If
         Next
@@ -870,6 +859,23 @@ Partial Public Class frmZitherblattDekoder
         Return (TaktCode \ 10) * 32 / (TaktCode Mod 10)
     End Function
 
+    ''' <summary>
+    ''' Bar length without a chosen time: the first of 4/4, 3/4, 2/4 and 3/8 whose bar lines all
+    ''' fall between two steps (the last bar may be short), else 4/4.
+    ''' </summary>
+    Private Function TaktLängeVonWerten() As Integer
+        Dim s, Summe As Integer
+        For Each Länge As Integer In New Integer() {32, 24, 16, 12}
+            Summe = 0
+            For s = 1 To SchrittMax
+                If (Summe + SchrittWert(s) - 1) \ Länge > Summe \ Länge Then Exit For
+                Summe = Summe + SchrittWert(s)
+            Next
+            If s > SchrittMax Then Return Länge
+        Next
+        Return 32
+    End Function
+
     Private Function TaktartVonLänge(ByVal Länge As Integer) As Integer
         Select Case Länge
             Case 8
@@ -898,7 +904,7 @@ Partial Public Class frmZitherblattDekoder
     ''' Marks the bar starts in DekTaktStrich (at the first note or rest of a bar) and numbers the
     ''' bars in DekTaktNummer. A bass chord (chord sign 0, x, Akk-Bogen, or bass on beats 1+4 or
     ''' 1+5) stands on beat 1 of a bar. Without such chords the bars follow the chosen time
-    ''' (DekTaktWahl, else 4/4). The time of each part is the most frequent sum of the full bars;
+    ''' (DekTaktWahl, else the one the values fill). The time of each part is the most frequent sum of the full bars;
     ''' an upbeat and the last bar do not count.
     ''' </summary>
     Friend Sub TaktartBerechnen()
@@ -949,7 +955,7 @@ Partial Public Class frmZitherblattDekoder
                 End If
             Next
         Else
-            If DekTaktWahl > 0 Then Länge = TaktLänge(DekTaktWahl) Else Länge = 32
+            If DekTaktWahl > 0 Then Länge = TaktLänge(DekTaktWahl) Else Länge = TaktLängeVonWerten()
             Summe = 0
             TaktMax = 1
             TaktSchritt(1) = 1

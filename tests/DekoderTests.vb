@@ -117,16 +117,37 @@ Public Class DekoderTests
         Assert.Equal(34, DekTaktart(1))
     End Sub
 
+    ' The zither sheet draws a run side by side at one height: C D E F | G G | A A A A | G.
     <Fact>
-    Public Sub NebeneinanderLiegendeNotenZählenEinmal()
+    Public Sub LaufAufEinerHöheGibtEinzelneSchritteUndTakte()
         Dim f = Dekoder()
-        Position(2, 13, 170, 8, "C")
-        Position(3, 17, 171, 8)     ' beside the first, played together
-        Position(4, 15, 234, 16)
-        Position(5, 13, 362, 8, "C")
-        Position(6, 15, 426, 16)
+        For Each Saite In New Integer() {13, 15, 17, 18}
+            Position(DekArrayMax + 1, Saite, 170, 8)
+        Next
+        Position(6, 20, 234, 16)
+        Position(7, 20, 362, 16)
+        For y = 490 To 682 Step 64
+            Position(DekArrayMax + 1, 22, y, 8)
+        Next
+        Position(12, 20, 746, 32)
         f.TaktartBerechnen()
+
+        Assert.Equal(44, DekTaktart(1))
+        Assert.Equal({1, 0, 0, 0, 2, 0, 3, 0, 0, 0, 4}, DekTaktNummer.Skip(2).Take(11).ToArray())
+    End Sub
+
+    ' 3/4 without bass chords, G B | D B | A C E | D: the values give the bars and the time.
+    <Fact>
+    Public Sub DreiViertelOhneBassAusDenWerten()
+        Dim f = Dekoder()
+        Position(2, 20, 170, 16) : Position(3, 24, 170, 8)
+        Position(4, 27, 234, 16) : Position(5, 24, 234, 8)
+        Position(6, 22, 362, 8) : Position(7, 25, 362, 8) : Position(8, 29, 362, 8)
+        Position(9, 27, 426, 24)
+        f.TaktartBerechnen()
+
         Assert.Equal(34, DekTaktart(1))
+        Assert.Equal({1, 0, 2, 0, 3, 0, 0, 4}, DekTaktNummer.Skip(2).Take(8).ToArray())
     End Sub
 
     <Fact>

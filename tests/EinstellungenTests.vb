@@ -101,20 +101,20 @@ Public Class EinstellungenTests
         Assert.Equal(0, InstrumentNummerVorhanden(3))
     End Sub
 
-    ' Einstellungen - Korrektur Schräger Blick - Aus, kept through the settings file as closing
-    ' writes it and the start reads it.
+    ' Einstellungen - Korrektur Schräger Blick: closing writes the correction on (as the first
+    ' commit does) and keeps the percentage; the start reads both back.
     <Fact>
-    Public Sub SchraegerBlickAusBleibtNachNeustart()
+    Public Sub SchraegerBlickNachNeustartEinMitProzent()
         Dim datei = Path.Combine(Ordner, "Einstellungen.txt")
         Zither.My.MyProject.Forms.frmZither.mnuEinstellungenSchrägerblickAus.PerformClick()
         KorrekturSchrägerBlickProzent = 1.5!
         SubRoutinen.EinstellungenSpeichern(datei)
         ' What BedienungInit and KonstantenAllgemein set before the start reads the file.
-        KorrekturSchrägerBlickAktiv = 1 : KorrekturSchrägerBlickProzent = 1
+        KorrekturSchrägerBlickAktiv = 0 : KorrekturSchrägerBlickProzent = 1
 
         SubRoutinen.EinstellungenLesen(datei)
 
-        Assert.Equal(0, KorrekturSchrägerBlickAktiv)
+        Assert.Equal(1, KorrekturSchrägerBlickAktiv)
         Assert.Equal(1.5!, KorrekturSchrägerBlickProzent)
         KorrekturSchrägerBlickAktiv = 1 : KorrekturSchrägerBlickProzent = 1
     End Sub
