@@ -207,7 +207,7 @@ Partial Friend Class frmZither
         End If
         frmZitherBeschreibung.Show()
         ' The text of the chosen language (Bedienung_F.txt, Bedienung_E.txt), else the German one.
-        Dim Datei As String = System.IO.Path.Combine(Application.StartupPath, "Hilfe", HilfeDatei)
+        Dim Datei As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(GetType(frmZither).Assembly.Location), "Hilfe", HilfeDatei)
         Dim DateiSprache As String = Datei.Replace(".txt", "_" & Sprache & ".txt")
         If Sprache <> "D" And My.Computer.FileSystem.FileExists(DateiSprache) Then Datei = DateiSprache
         frmZitherBeschreibung.rtbBeschreibung.Text = My.Computer.FileSystem.ReadAllText(Datei)

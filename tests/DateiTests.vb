@@ -219,6 +219,28 @@ Public Class DateiTests
         Assert.Equal("DateiAnfügen", StatusSpeichernUnter)
     End Sub
 
+    ' A song file with notes off the 10-grid: reading says so and enables Bearbeiten - Noten
+    ' Rastern (the timer of the main form), which puts the notes on the grid.
+    <Fact>
+    Public Sub NotenNebenDemRasterWerdenGerastert()
+        Dim Meldungen As New MeldungenSchliessen
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        PfadUndDateiName = ZitDatei("neben.zit", "Neben", 0, 44, 1, 0, "1,104,-4,8,1,60,11,1", "1,147,-2,8,1,62,10,1", "1,180,0,103,0,0,0,0")
+        Meldungen.Start()
+        SubRoutinen.DateiLesen()
+        For i = 1 To 100
+            If f.mnuNotenblattBearbeitenRastern.Enabled Then Exit For
+            System.Windows.Forms.Application.DoEvents() : Threading.Thread.Sleep(20)
+        Next
+        f.mnuNotenblattBearbeitenRastern.PerformClick()
+        Meldungen.Stop()
+
+        Assert.Contains("Notenblatt-Fehler", Meldungen.Titel)
+        Assert.False(XML_NichtGerastert)
+        Assert.All(Enumerable.Range(1, pNotenBildMax), Sub(i) Assert.Equal(0, NotenBild(i, 2) Mod 10))
+        DatenGeändert = False
+    End Sub
+
     ' In the batch correction of frmZitherSuchen every file is saved right after reading, so a
     ' missing instrument must neither be asked about nor switched there.
     <Fact>

@@ -118,4 +118,20 @@ Public Class EinstellungenTests
         Assert.Equal(1.5!, KorrekturSchrägerBlickProzent)
         KorrekturSchrägerBlickAktiv = 1 : KorrekturSchrägerBlickProzent = 1
     End Sub
+
+    ' Hilfe in the chosen language; the decoder topic exists in German only.
+    <Fact>
+    Public Sub HilfeInDerGewähltenSprache()
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        Sprache = "E"
+        Try
+            f.mnuHilfeBedienung.PerformClick()
+            Assert.StartsWith("Operation", Zither.My.MyProject.Forms.frmZitherBeschreibung.rtbBeschreibung.Text)
+            f.mnuHilfeZitherDekoder.PerformClick()
+            Assert.StartsWith("Zither-Dekoder", Zither.My.MyProject.Forms.frmZitherBeschreibung.rtbBeschreibung.Text)
+        Finally
+            Sprache = "D"
+            Zither.My.MyProject.Forms.frmZitherBeschreibung.Close()
+        End Try
+    End Sub
 End Class

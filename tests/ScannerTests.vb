@@ -16,8 +16,8 @@ Public Class ScannerTests
         NeuInstallation = False
         f.mnuDateiÖffnenScanner.PerformClick()
         Assert.True(ScannerAktiv)
-        ' Keine Akkorde: the program's own preset, so the run asks nothing.
-        AkkordBereichVorgabe = 3
+        ' Ausgabe - Akkord Lage - Keine, so the run asks nothing.
+        Zither.My.MyProject.Forms.ZitherScanner.mnuAusgabeAkkordLageKeine.PerformClick()
         Return Zither.My.MyProject.Forms.ZitherScanner
     End Function
 
@@ -75,6 +75,22 @@ Public Class ScannerTests
         ' MIDI numbers of the program's table NotenMidi: the middle line is 59.
         Assert.Equal({59, 57, 55, 53, 55, 57, 59, 60}, Tonhöhen(1))
         Assert.Equal("ScannerDatei", StatusSpeichernUnter)
+        Schliessen()
+    End Sub
+
+    ' Ausgabe - Akkord Lage - Unten kursiv and Noten-Typ - Normal are what the next run reads.
+    <Fact>
+    Public Sub AkkordLageUndNotenTypGeltenFürDenNächstenLauf()
+        Dim s = ScannerÖffnen()
+        ScannerPfadUndDateiName = Path.Combine(Daten, "ScannerNoten.bmp")
+        s.NotenBlattÖffnen()
+        s.mnuAusgabeAkkordLageUntenKursiv.PerformClick()
+        s.mnuAusgabeNotenTypNormal.PerformClick()
+        s.mnuAusgabNotenDatenZeilen246.PerformClick()
+
+        Assert.Equal(2, AkkordBereich)
+        Assert.Equal(AkkordKursivSchräge, AkkordSchräge)
+        Assert.Equal(1, ScannerNotenTyp)
         Schliessen()
     End Sub
 
