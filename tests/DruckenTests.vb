@@ -122,4 +122,26 @@ Public Class DruckenTests
         Assert.Contains("Walzer", text)
         Assert.Contains("Polka", text)
     End Sub
+
+    ' Drucken after a preview (Mono's preview leaves its PreviewPrintController on the document)
+    ' and Druckvorschau Aus: the page reaches the printer, a new CUPS job.
+    <Fact>
+    Public Sub DruckNachVorschauErreichtDenDrucker()
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        f.PrintNotenblatt.PrintController = New PreviewPrintController()
+        f.mnuDruckenDruckvorschauAus.PerformClick()
+        Dim vorher = CupsAuftraege()
+        f.mnuDruckenSchwarzWeiss.PerformClick()
+        Assert.Equal(vorher + 1, CupsAuftraege())
+        f.mnuDruckenDruckvorschauEin.PerformClick()
+    End Sub
+
+    Private Function CupsAuftraege() As Integer
+        Dim info As New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(info)
+            Dim text As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+        End Using
+    End Function
 End Class

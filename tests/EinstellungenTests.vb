@@ -134,4 +134,13 @@ Public Class EinstellungenTests
             Zither.My.MyProject.Forms.frmZitherBeschreibung.Close()
         End Try
     End Sub
+
+    ' Einstellungen - Notenblatt-Text: lines typed under Mono (LF only) become one entry each.
+    <Fact>
+    Public Sub NotenTextZeilenWerdenEinzelneEinträge()
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        f.TextBox_NotenText.Text = "Refrain" & vbLf & "Coda" & vbLf & "Fine"
+        f.mnuEinstellungenNotenTextSchliessen.PerformClick()
+        Assert.Equal({"Refrain", "Coda", "Fine", ""}, f.ListBox2.Items.Cast(Of String)().Take(4))
+    End Sub
 End Class
