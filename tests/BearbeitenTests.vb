@@ -202,12 +202,9 @@ Public Class BearbeitenTests
         NotenBild(c, 3) = CShort(NotenPosY(17) + 1) : NotenBild(c, 6) = NotenMidi(17) : NotenBild(c, 7) = 17
         SubRoutinen.NotenBlattRetten()
         KontrollAnsicht = 1
-        ' A new window, as at the program's first click (Mono may leave the one that the main
-        ' form's language switch made unable to show after other tests).
-        Zither.My.MyProject.Forms.frmZitherKontrolle.Dispose()
+        Dim k = Zither.My.MyProject.Forms.frmZitherKontrolle
 
         f.mnuZitherBlattKontrolle.PerformClick()
-        Dim k = Zither.My.MyProject.Forms.frmZitherKontrolle
 
         Dim Zelle = Function(nr As Integer) k.ListView1.Items.Cast(Of System.Windows.Forms.ListViewItem)() _
                         .First(Function(it) it.Text.StartsWith("Nr." & nr & ":") And it.Text.EndsWith(StimmeBezeichnung1)).SubItems(1).Text

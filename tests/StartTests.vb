@@ -1,6 +1,18 @@
+Imports System.Linq
+Imports System.Collections.Generic
 Imports Zither
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestCollectionOrderer("ZitherTests.KlassenNachName", "Zither.Tests")>
+
+' The test classes share the program's default forms and globals in one process: they run in the
+' order of their names, so every run takes the same path.
+Public Class KlassenNachName
+    Implements ITestCollectionOrderer
+    Public Function OrderTestCollections(Sammlungen As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return Sammlungen.OrderBy(Function(c) c.DisplayName, StringComparer.Ordinal)
+    End Function
+End Class
 
 Public Class StartTests
     ' The start as the program runs it: the main form's default instance loads through its Load
