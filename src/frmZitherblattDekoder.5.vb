@@ -1271,7 +1271,7 @@ Partial Public Class frmZitherblattDekoder
     End Sub
 
     ''' <summary>
-    ''' Sets the value of a time step: all its notes, or its rest.
+    ''' Sets the value of a time step: its note, or its rest.
     ''' </summary>
     Private Sub SchrittWertSetzen(ByVal s As Integer, ByVal Wert As Integer)
         Dim n As Integer
@@ -1465,7 +1465,6 @@ Partial Public Class frmZitherblattDekoder
 
     ' Layout state of NotenZeilenAufbauen and its helpers.
     Private KZeile, KxLetzte, KxNächste, KAbstandTaktstrich As Integer
-    Private KLetzterPos As Integer
     Private KTaktStrichX As Integer
     Private KVoll As Boolean
     Private KVorzeichen(30) As Integer
@@ -1533,7 +1532,6 @@ Partial Public Class frmZitherblattDekoder
         KxLetzte = 0
         KxNächste = DekxAnf
         KTaktStrichX = 0
-        KLetzterPos = 0
         Array.Clear(KVorzeichen, 0, KVorzeichen.Length)
         If DekStimme = 2 Then Stimme = 2 Else Stimme = 1
         Teil = 1
@@ -1598,7 +1596,6 @@ Partial Public Class frmZitherblattDekoder
                     End If
                     KxLetzte = x
                     KxNächste = x + DekxAbstNoten
-                    KLetzterPos = 0
 
                     If TeilZeichen > 0 Then
                         Eintrag(x - 5, -NotenPosY(0) + 5, TeilZeichen, 0, 0, 0, 0, 0)
@@ -1623,8 +1620,6 @@ Partial Public Class frmZitherblattDekoder
                     Pos = DekVorzeichenTonart(Midi, 1)
                     Vz = DekVorzeichenTonart(Midi, 2)
                     x = KxLetzte
-                    ' A second note of the same step one position or less away moves one raster right.
-                    If KLetzterPos > 0 And Math.Abs(Pos - KLetzterPos) < 2 Then x = x + xRaster
                     ' An accidental is written only where the bar so far (key signature and
                     ' earlier accidentals) gives another alteration; -2 is the natural sign.
                     If KVorzeichen(Pos) = 0 Then KVorzeichen(Pos) = DekVorzeichenTonart(Midi, 3) + 10
@@ -1635,7 +1630,6 @@ Partial Public Class frmZitherblattDekoder
                     End If
                     If Wert = 32 Then c5 = -Stimme Else c5 = Stimme
                     Eintrag(x, NotenPosY(Pos) + 1, Wert, c5, NotenMidi(Pos), Pos, Midi, Stimme)
-                    KLetzterPos = Pos
                     If DekZeichenWert(n, 2) = 51 Then Triole = 1
                 End If
 
