@@ -155,6 +155,8 @@ Partial Module XMLRoutinen
                     End Select
 
                 Next NotNr11
+                ' No entry but signs follows: the rest is placed in the second pass.
+                If NotNr11 > pNotenBildMax Then Exit For
 
                 NotenExistiert = False
 

@@ -241,6 +241,33 @@ Public Class DateiTests
         DatenGeändert = False
     End Sub
 
+    ' Twelve eighths 15 apart (close and off the grid): Noten Rastern puts them on the grid in
+    ' their order from the start of the line, the bar lines between them, none left of the sheet.
+    <Fact>
+    Public Sub NaheNotenWerdenVomZeilenanfangGerastert()
+        Dim Meldungen As New MeldungenSchliessen
+        Dim f = Zither.My.MyProject.Forms.frmZither
+        Dim zeilen As New List(Of String)
+        For n = 0 To 7 : zeilen.Add("1," & (103 + 15 * n) & ",-4,8,1,60,11,1") : Next
+        zeilen.Add("1,230,0,103,0,0,0,0")
+        For n = 0 To 3 : zeilen.Add("1," & (243 + 15 * n) & ",-2,8,1,62,10,1") : Next
+        zeilen.Add("1,320,0,103,0,0,0,0")
+        PfadUndDateiName = ZitDatei("nahe.zit", "Nahe", 0, 44, 1, 0, zeilen.ToArray())
+        Meldungen.Start()
+        SubRoutinen.DateiLesen()
+        For i = 1 To 100
+            If f.mnuNotenblattBearbeitenRastern.Enabled Then Exit For
+            System.Windows.Forms.Application.DoEvents() : Threading.Thread.Sleep(20)
+        Next
+        Assert.True(XML_ZuKleineAbstände)
+        f.mnuNotenblattBearbeitenRastern.PerformClick()
+        Meldungen.Stop()
+
+        Dim x = Enumerable.Range(1, pNotenBildMax).Select(Function(i) CInt(NotenBild(Sort(i), 2))).ToArray()
+        Assert.Equal(New Integer() {80, 100, 120, 140, 160, 180, 200, 220, 235, 250, 270, 290, 310, 325}, x)
+        DatenGeändert = False
+    End Sub
+
     ' In the batch correction of frmZitherSuchen every file is saved right after reading, so a
     ' missing instrument must neither be asked about nor switched there.
     <Fact>
