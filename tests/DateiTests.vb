@@ -219,13 +219,12 @@ Public Class DateiTests
         Assert.Equal("DateiAnfügen", StatusSpeichernUnter)
     End Sub
 
-    ' A song file with notes off the 10-grid: reading says so and enables Bearbeiten - Noten
-    ' Rastern (the timer of the main form), which puts the notes on the grid.
-    <Fact>
-    Public Sub NotenNebenDemRasterWerdenGerastert()
+    ' Reads the song file, waits until the timer of the main form enables Bearbeiten - Noten
+    ' Rastern, and clicks it; the messages shown on the way are closed and returned.
+    Private Function LesenUndRastern(datei As String) As MeldungenSchliessen
         Dim Meldungen As New MeldungenSchliessen
         Dim f = Zither.My.MyProject.Forms.frmZither
-        PfadUndDateiName = ZitDatei("neben.zit", "Neben", 0, 44, 1, 0, "1,104,-4,8,1,60,11,1", "1,147,-2,8,1,62,10,1", "1,180,0,103,0,0,0,0")
+        PfadUndDateiName = datei
         Meldungen.Start()
         SubRoutinen.DateiLesen()
         For i = 1 To 100
@@ -234,6 +233,14 @@ Public Class DateiTests
         Next
         f.mnuNotenblattBearbeitenRastern.PerformClick()
         Meldungen.Stop()
+        Return Meldungen
+    End Function
+
+    ' A song file with notes off the 10-grid: reading says so and enables Bearbeiten - Noten
+    ' Rastern, which puts the notes on the grid.
+    <Fact>
+    Public Sub NotenNebenDemRasterWerdenGerastert()
+        Dim Meldungen = LesenUndRastern(ZitDatei("neben.zit", "Neben", 0, 44, 1, 0, "1,104,-4,8,1,60,11,1", "1,147,-2,8,1,62,10,1", "1,180,0,103,0,0,0,0"))
 
         Assert.Contains("Notenblatt-Fehler", Meldungen.Titel)
         Assert.False(XML_NichtGerastert)
@@ -245,24 +252,14 @@ Public Class DateiTests
     ' their order from the start of the line, the bar lines between them, none left of the sheet.
     <Fact>
     Public Sub NaheNotenWerdenVomZeilenanfangGerastert()
-        Dim Meldungen As New MeldungenSchliessen
-        Dim f = Zither.My.MyProject.Forms.frmZither
         Dim zeilen As New List(Of String)
         For n = 0 To 7 : zeilen.Add("1," & (103 + 15 * n) & ",-4,8,1,60,11,1") : Next
         zeilen.Add("1,230,0,103,0,0,0,0")
         For n = 0 To 3 : zeilen.Add("1," & (243 + 15 * n) & ",-2,8,1,62,10,1") : Next
         zeilen.Add("1,320,0,103,0,0,0,0")
-        PfadUndDateiName = ZitDatei("nahe.zit", "Nahe", 0, 44, 1, 0, zeilen.ToArray())
-        Meldungen.Start()
-        SubRoutinen.DateiLesen()
-        For i = 1 To 100
-            If f.mnuNotenblattBearbeitenRastern.Enabled Then Exit For
-            System.Windows.Forms.Application.DoEvents() : Threading.Thread.Sleep(20)
-        Next
-        Assert.True(XML_ZuKleineAbstände)
-        f.mnuNotenblattBearbeitenRastern.PerformClick()
-        Meldungen.Stop()
+        LesenUndRastern(ZitDatei("nahe.zit", "Nahe", 0, 44, 1, 0, zeilen.ToArray()))
 
+        Assert.True(XML_ZuKleineAbstände)
         Dim x = Enumerable.Range(1, pNotenBildMax).Select(Function(i) CInt(NotenBild(Sort(i), 2))).ToArray()
         Assert.Equal(New Integer() {80, 100, 120, 140, 160, 180, 200, 220, 235, 250, 270, 290, 310, 325}, x)
         DatenGeändert = False
