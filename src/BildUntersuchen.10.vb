@@ -471,6 +471,8 @@ Partial Module BildUntersuchen
                             PunktArray(i, 3) = BereichSumme
                             PunktArray(i, 4) = KopfGröße
 
+                        Else
+                            MusterUnfertig = "f"
                         End If
 
                     Loop Until MusterUnfertig = "f"
@@ -746,6 +748,11 @@ Else
 						BildY = HalsArray(i, 4) + FahneVergleichsRand
 						FahnenwechselY = BildY
 						KopfEnde = HalsArray(HalsAnfang, 2)
+						If BildOhneLinien(BildX, BildY) <= SchwelleSchwarzWeiss Then
+							BildFarbeSchwarz = True
+						Else
+							BildFarbeSchwarz = False
+						End If
 						
 						For y1 = BildY To KopfEnde Step -1
 							BildFarbeAlt = BildFarbeSchwarz
@@ -802,6 +809,11 @@ Else
 						BildY = HalsArray(i, 4) + FahneVergleichsRand
 						FahnenwechselY = BildY
 						KopfEnde = HalsArray(HalsAnfang, 2)
+						If BildOhneLinien(BildX, BildY) <= SchwelleSchwarzWeiss Then
+							BildFarbeSchwarz = True
+						Else
+							BildFarbeSchwarz = False
+						End If
 						
 						For y1 = BildY To KopfEnde Step -1
 							BildFarbeAlt = BildFarbeSchwarz
