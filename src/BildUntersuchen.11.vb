@@ -380,6 +380,7 @@ nxt:
             If yy2 > 0 Then
                 X = yy2
                 NotenKopfXX = X
+                NotenKopfYChanged = Yy
                 For NotenKopfYY = Yy To 2 Step -1
                     ' The stem ends at the first row where the stem pixel, both its neighbours and
                     ' the pixel back toward the head are all lighter than GrauWertWeiss -
@@ -485,6 +486,7 @@ nxt:
             If yy2 > 0 Then
                 X = yy2
                 NotenKopfXX = X
+                NotenKopfYChanged = Yy
                 For NotenKopfYY = Yy To BildHöhe - 3
                     If BildOhneLinien(NotenKopfXX, NotenKopfYY) > GrauWertWeiss - GrauToleranz And
                                         BildOhneLinien(NotenKopfXX - 1, NotenKopfYY) > GrauWertWeiss - GrauToleranz And
@@ -602,7 +604,7 @@ nxt:
                         HalsArray(NT, 2) = HalsArray(NT, 6)
                         HalsArray(NT, 4) = HalsArray(NT, 7)
 
-                        HalsArray(NT, 5) = -HalsArray(NT, 5)
+                        HalsArray(NT, 5) = -Abs(HalsArray(NT, 5))
                         HalsArray(NT, 6) = 0
                         HalsArray(NT, 7) = 0
                     End If
