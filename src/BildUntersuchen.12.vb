@@ -791,8 +791,9 @@ Partial Module BildUntersuchen
                     yDiff = Math.Abs(LinienPixelPos(h, 1) - LinienPixelPos(h - 1, 1))
 
                     ' Fortlauf
-                    If a > 1 Or yDiff > 1 Then
+                    If a > 1 Or yDiff > 1 Or h = LinienPixelPosMax Then
                         nLinienAnsatzMerker = h - 1
+                        If a <= 1 And yDiff <= 1 Then nLinienAnsatzMerker = h
                         ' Only runs spanning at least MaxLinienRand columns are recorded. Index 1
                         ' holds the start point and index 2 the end point.
                         If LinienPixelPos(nLinienAnsatzMerker, 0) - LinienPixelPos(n, 0) >= MaxLinienRand Then
