@@ -43,6 +43,7 @@ Partial Module BildUntersuchen
                         If h > 0 Then
 
                             z = 0
+                            j = TaktZaehler
                             Do
                                 ' A bar line of the same code in the first group means nothing has
                                 ' to be carried over.
