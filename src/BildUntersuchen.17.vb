@@ -734,16 +734,15 @@ Partial Module BildUntersuchen
                                                 End If
                                             End If
 
-                                        Loop Until Gefunden = True And NotenBlattArray(ArraySort(LeereLeitzeile), 4) = 103 ' Anfang der akualisierten Kästchen gefunden
+                                        Loop Until NotenBlattArray(ArraySort(LeereLeitzeile), 4) = 103 Or LeereLeitzeile >= NotenBlattArrayMax ' Anfang der akualisierten Kästchen gefunden
 
                                     End If
                                 End If
 
 
-                                ' The cursors only advance while below NotenBlattArrayMax, so at
-                                ' the end they stay on the last entry and only the loop conditions
-                                ' can end the loops.
-                                If ZweiteLeereLeitzeile < NotenBlattArrayMax Then ZweiteLeereLeitzeile = ZweiteLeereLeitzeile + 1
+                                ' The cursors only advance while below NotenBlattArrayMax; at the
+                                ' last entry the second cursor leaves its loop.
+                                If ZweiteLeereLeitzeile < NotenBlattArrayMax Then ZweiteLeereLeitzeile = ZweiteLeereLeitzeile + 1 Else Exit Do
 
                             Loop Until NotenBlattArray(ArraySort(ZweiteLeereLeitzeile - 1), 4) = 103 ' Anfang der akualisierten Kästchen gefunden
                         End If
