@@ -613,16 +613,12 @@ Partial Module BildUntersuchen
 		Zeile = 0
 		AkkordMaxAkt = 0
 
-		For d = 1 To XML_BassMax
-			' A group closes when the bar number rises or at the last entry; it covers the entries
+		For d = 1 To XML_BassMax + 1
+			' A group closes when the bar number rises or after the last entry; it covers the entries
 			' before d.
-			If XML_BassTaktNummer(d) > TaktBess Or d = XML_BassMax Then
-				If d < XML_BassMax Then
+			If d > XML_BassMax OrElse XML_BassTaktNummer(d) > TaktBess Then
+				If d <= XML_BassMax Then
 					TaktBess = XML_BassTaktNummer(d)
-				Else
-					' On the last entry TaktBess is raised by one so that TaktBess - 1 below still
-					' names the last bar.
-					TaktBess = XML_BassTaktNummer(d) + 1
 				End If
 				If Zeile > 0 Then SpalteOffset = Zeile + 1
 				Zeile = d - 1
@@ -636,7 +632,7 @@ Partial Module BildUntersuchen
 					Zeitdifferenz = ZeitWert - Notenwert
 
 					ZeitGang = 0
-					XML_Tonart = XML_BassTonart(d)
+					XML_Tonart = XML_BassTonart(System.Math.Min(d, XML_BassMax))
 					XML_TonartOffset = XMLRoutinen.XML_TonartOffsetRechnen()
 					System.Array.Clear(XML_TaktBassNoten, 0, XML_TaktBassNoten.Length)
 					For Spalte = SpalteOffset To Zeile
@@ -653,9 +649,8 @@ Partial Module BildUntersuchen
 					' Growth stops two below the array length; later bars then reuse the last
 					' slot.
 					If AkkordMaxAkt < XML_ResultatAkkordTaktnummer.Length - 2 Then AkkordMaxAkt = AkkordMaxAkt + 1
-					' TaktBess already holds the new bar's number, so TaktBess - 1 is the bar just
-					' collected.
-					BassAkkordBestimmen(TaktBess - 1, 0, AkkordMaxAkt)
+					' The bar just collected is the bar of its last entry.
+					BassAkkordBestimmen(XML_BassTaktNummer(Zeile), 0, AkkordMaxAkt)
 
 				End If
 			End If
