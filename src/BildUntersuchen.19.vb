@@ -207,12 +207,14 @@ Partial Module BildUntersuchen
                             ZeilenAusgabeKorr(iZeile) = iZeileKorr
                         End If
                     Case 1245                                                    ' Zeile 1,2,4,5
-                        ' Each group of three scan lines starting at 1, 4, 7 and so on shares one
-                        ' output line.
+                        ' Scan lines 1 and 2, 4 and 5 and so on share one output line. Every third
+                        ' scan line is left out.
                         If (iZeile Mod 3) = 1 Then
                             iZeileKorr = iZeileKorr + 1
                         End If
-                        ZeilenAusgabeKorr(iZeile) = iZeileKorr
+                        If (iZeile Mod 3) <> 0 Then
+                            ZeilenAusgabeKorr(iZeile) = iZeileKorr
+                        End If
                     Case 246                                                    ' Zeile 2,4,6
                         If (iZeile Mod 2) = 0 Then
                             iZeileKorr = iZeileKorr + 1
