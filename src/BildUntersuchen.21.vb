@@ -10,6 +10,7 @@ Partial Module BildUntersuchen
         Dim ueberschneideBreite, ueberschneideHoehe, z As Integer
         Dim z1, z2, z3, z4, notenZeilenAnzahl As Integer
         Dim suchGenauigkeitKorr, SuchFaktor As Single
+        Dim eingabeWert As Double
         Dim akkordBereichZeichnen, SchleifenKontrolle, musterPunktGefunden As Boolean
         Dim zeilenBereichX0, zeilenBereichX1 As Integer
         Dim zeilenBereichY0, zeilenBereichY1 As Integer
@@ -58,14 +59,14 @@ Partial Module BildUntersuchen
                 zeilenBereichY1 = CInt(NotenZeileY(z) + 7 * NotenLinienAbstandBild)
 
                 ' A text box value replaces the passed parameter. The check compares text, so any
-                ' value sorting after "0" is converted, and non-numeric text throws there.
-                If ZitherScanner.tbxSuchGenauigkeit.Text > "0" Then suchGenauigkeit = ZitherScanner.tbxSuchGenauigkeit.Text
+                ' value sorting after "0" is converted when it is a number; other text is ignored.
+                If ZitherScanner.tbxSuchGenauigkeit.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxSuchGenauigkeit.Text, eingabeWert) Then suchGenauigkeit = CInt(eingabeWert)
 
-                If ZitherScanner.tbxSuchbreite.Text > "0" Then
+                If ZitherScanner.tbxSuchbreite.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxSuchbreite.Text, eingabeWert) Then
                     ' With the fixed box checked, the entered width is used as it is; otherwise it
                     ' can only lower suchBreite. Either way the scan then starts at x 0 and covers
                     ' suchBreite pixels.
-                    If ZitherScanner.ckbSuchbreiteFix.Checked Then suchBreite = ZitherScanner.tbxSuchbreite.Text Else If suchBreite > ZitherScanner.tbxSuchbreite.Text Then suchBreite = ZitherScanner.tbxSuchbreite.Text
+                    If ZitherScanner.ckbSuchbreiteFix.Checked Then suchBreite = CInt(eingabeWert) Else If suchBreite > eingabeWert Then suchBreite = CInt(eingabeWert)
                     zeilenBereichX0 = 0
                     zeilenBereichX1 = BildBreite
                 End If
@@ -97,7 +98,7 @@ Partial Module BildUntersuchen
 
 
                 SuchFaktor = 1
-                If ZitherScanner.tbxSuchFaktor.Text > "0" Then SuchFaktor = ZitherScanner.tbxSuchFaktor.Text
+                If ZitherScanner.tbxSuchFaktor.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxSuchFaktor.Text, eingabeWert) Then SuchFaktor = CSng(eingabeWert)
 
                 ResultatMin = CInt(SuchFaktor * ResultatMin)
 
@@ -550,13 +551,14 @@ Partial Module BildUntersuchen
         Dim z4, z_Pixel_abgebrochene_suchen As Integer
         Dim SchleifenKontrolle As Boolean
         Dim suchGenauigkeitKorr, SuchFaktor As Single
+        Dim eingabeWert As Double
         Dim SchleifenFaktor As Single = 1.2
 
         suchGenauigkeitKorr = suchGenauigkeit * KorrFaktorSuchGenauigkeit
 
         ResultatMin = CInt(suchGenauigkeitKorr * xMusterKorrMax * yMusterKorrMax * 2.55)
         SuchFaktor = 1
-        If ZitherScanner.tbxSuchFaktor.Text > "0" Then SuchFaktor = ZitherScanner.tbxSuchFaktor.Text
+        If ZitherScanner.tbxSuchFaktor.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxSuchFaktor.Text, eingabeWert) Then SuchFaktor = CSng(eingabeWert)
 
         ' SchleifenFaktor widens the limit for both the early exit and the acceptance test below.
         ResultatMin = CInt(SuchFaktor * ResultatMin * SchleifenFaktor)
