@@ -45,8 +45,8 @@ Partial Module BildUntersuchen
         Dim grauWertSicher As Integer
         grauWertSicher = GrauWertWeiss - GrauToleranzMusterAusgabe
 
-        ' If no pixel passes the threshold, all four bounds stay -1, and the crop is built from
-        ' the margins alone.
+        ' If no pixel passes the threshold, all four bounds stay -1 after the scans, and the whole
+        ' image is kept without margins.
         oben = -1
         For j = 0 To yMusterKopieMax
             For i = 0 To xMusterKopieMax
@@ -92,6 +92,15 @@ Partial Module BildUntersuchen
             Next j
             If rechts > -1 Then Exit For
         Next i
+
+        If links = -1 Then
+            links = 0
+            oben = 0
+            rechts = xMusterKopieMax
+            unten = yMusterKopieMax
+            xRand = 0
+            yRand = 0
+        End If
 
         Dim tfX As Boolean
         Dim tfY As Boolean
