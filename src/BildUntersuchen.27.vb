@@ -117,10 +117,9 @@ Partial Module BildUntersuchen
             yEnd = yAnf + MusterKorrFaktor
             y1 = y1 + 1
         Loop Until Math.Round(yEnd) > yMusterKopieMax
-        ' x1 and y1 count the cells written, so the maxima are one past the last computed column
-        ' and row.
-        xMusterKorrMax = x1
-        yMusterKorrMax = y1
+        ' x1 and y1 count the cells written, so the maxima are the last computed column and row.
+        xMusterKorrMax = x1 - 1
+        yMusterKorrMax = y1 - 1
 
     End Sub
 
@@ -260,9 +259,11 @@ Partial Module BildUntersuchen
                         Input(FileNr, DummyEingabe)
                         Input(FileNr, DummyStr2) 'Textstring
                 End Select
-                ' Every record takes a row, including text records and unknown codes. Text records
-                ' therefore leave an all-zero row, and BildNotenBildMax counts it.
-                Zaehler = Zaehler + 1
+                ' Only note records (codes 1 to 9) take a row. Text records and unknown codes
+                ' leave no row, so BildNotenBildMax counts only note rows.
+                If AbbruchCode >= 1 And AbbruchCode <= 9 Then
+                    Zaehler = Zaehler + 1
+                End If
             Loop
 
             FileClose(FileNr)
@@ -297,8 +298,8 @@ Partial Module BildUntersuchen
                     BildNotenBildSti1(ZaehlerNote, ZaehlerNote2) = BildNotenBild(Zaehler, ZaehlerNote2)
                 Next
                 ' Only rows with voice 0 or 1 advance the index. A row with a higher voice is
-                ' copied but then overwritten by the next row. The all-zero rows left by text
-                ' records pass this test.
+                ' copied but then overwritten by the next row. Rows with voice 0 also pass this
+                ' test.
                 If BildNotenBildSti1(ZaehlerNote, 9) <= 1 Then
                     ZaehlerNote = ZaehlerNote + 1
                 End If
