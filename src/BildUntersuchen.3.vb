@@ -29,15 +29,15 @@ Partial Module BildUntersuchen
 
             ' Clamping keeps the scans inside the image: at most 10 columns to the left and right,
             ' and 30 rows plus one up and down.
+            ' Flats are probed two columns further left than sharps and naturals.
+            If MusterGefundenName(Z) = "Vorzb" Or MusterGefundenName(Z) = "VorzbTA" Then X = X - 2
             If X < VorzRandAbstand Then X = VorzRandAbstand
             If X > BildBreite - VorzRandAbstand Then X = BildBreite - VorzRandAbstand
-            If Y < VorzRandAbstandV Then Y = VorzRandAbstandV
+            If Y < VorzRandAbstandV + 1 Then Y = VorzRandAbstandV + 1
             If Y > BildHöhe - VorzRandAbstandV Then Y = BildHöhe - VorzRandAbstandV
 
             Tabulatur = False
             If AlterText = "VorzKreuzTA" Or AlterText = "VorzbTA" Or AlterText = "VorzAuflTA" Then Tabulatur = True
-            ' Flats are probed two columns further left than sharps and naturals.
-            If MusterGefundenName(Z) = "Vorzb" Or MusterGefundenName(Z) = "VorzbTA" Then X = X - 2
 
             G1 = 0
             YS = Y
