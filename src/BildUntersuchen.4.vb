@@ -161,7 +161,7 @@ Partial Module BildUntersuchen
                     yOberenten = CInt(yHoch - (2 * NotenLinienAbstandBild) - 2)
                     yUnterNoten = CInt(yHoch + (2 * NotenLinienAbstandBild) + 2)
                     xLinks = CInt(yNote - (2 * NotenLinienAbstandBild))
-                    If xLinks < 2 Then xLinks = 2
+                    If xLinks < 2 + BindebogenMindestAnzahl Then xLinks = 2 + BindebogenMindestAnzahl
                     xRechts2 = CInt(yNote + (2 * NotenLinienAbstandBild) - BindebogenMindestAnzahl)
                     If xRechts2 > BildHöhe - 2 Then xRechts2 = BildHöhe - 2
                     'Nach links/oben suchen
