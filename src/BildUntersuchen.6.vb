@@ -353,7 +353,7 @@ Partial Module BildUntersuchen
                     If AkkordxMax - AkkLinienTemp(Akk1, 2) > AkkordLinie Then
                         If Abs(AkkLinienTemp(Akk1, 3) - AkkLinienTemp(Akk1, 4)) < AkkordAbstand Then
                             'GerWaagreche halbe Länge
-                            If AkkLinienTemp(Akk1, 1) + AkkordLinie - AkkordxMin <= AkkordLinie And AkkordxMax - AkkLinienTemp(Akk1, 2) - AkkordLinie <= AkkordLinie Then
+                            If AkkLinienTemp(Akk1, 1) - AkkordLinie - AkkordxMin <= AkkordLinie And AkkordxMax - AkkLinienTemp(Akk1, 2) - AkkordLinie <= AkkordLinie Then
                                 Call AkkordBewertungSpeichern(AkkLinienAnzahl, Akk1, "GWHM")
                             End If
                         End If
