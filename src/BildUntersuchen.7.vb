@@ -191,9 +191,9 @@ Partial Module BildUntersuchen
             ' At least zeichenAnzahl = 3 points on the circle make the arc.
             If anzTrefferY >= zeichenAnzahl Then
                 If anzLP >= anzLM Then
-                    AkkordBewertungSpeichern(Schritt, i, "BL")
+                    AkkordBewertungSpeichern(Schritt, 0, "BL")
                 Else
-                    AkkordBewertungSpeichern(Schritt, i, "BR")
+                    AkkordBewertungSpeichern(Schritt, 0, "BR")
                 End If
             End If
             ' Looks for unused straight lines (column 5 not -1). On the left-bow side, a line
@@ -214,7 +214,7 @@ Partial Module BildUntersuchen
                 For j = 2 To AkkLinienTempMax
                     If AkkLinienTemp(j, 5) <> -1 Then
                         If AkkLinienTemp(j, 1) - AkkordxMin <= doppelIntervall And AkkLinienTemp(j, 2) - AkkordxMin <= doppelIntervall Then
-                            If AkkLinienTemp(j, 3) - AkkordyMin <= yAbstand And AkkLinienTemp(j, 4) - AkkordyMax <= yAbstand Then
+                            If AkkLinienTemp(j, 3) - AkkordyMin <= yAbstand And AkkordyMax - AkkLinienTemp(j, 4) <= yAbstand Then
                                 AkkordBewertungSpeichern(Schritt, j, "GGSL")
                             End If
                         End If
