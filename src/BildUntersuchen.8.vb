@@ -184,7 +184,7 @@ Partial Module BildUntersuchen
                         ' Akkord-Feld sperren
 
                         For Akkordy = (AkkordyMin - AkkordSperrRandy) To (AkkordyMax + AkkordSperrRandy)
-                            For Akkordx = (AkkordxMin - AkkordSperrRandx) To (AkkordxMax + AkkordSperrRandx)
+                            For Akkordx = Math.Max(0, AkkordxMin - AkkordSperrRandx) To (AkkordxMax + AkkordSperrRandx)
                                 PixelGesperrt(Akkordx, Akkordy) = CByte(PixelGesperrt(Akkordx, Akkordy) Or 1)
                             Next Akkordx
                         Next Akkordy
@@ -224,10 +224,10 @@ Partial Module BildUntersuchen
                     If Buchstabe = "F" Then AkkordBuchstaben(Akkord) = "Fis"
                 Case 3
                     If Buchstabe = "F" Then AkkordBuchstaben(Akkord) = "Fis"
-                    If Buchstabe = "C" Then AkkordBuchstaben(Akkord) = "CIs"
+                    If Buchstabe = "C" Then AkkordBuchstaben(Akkord) = "Cis"
                 Case 4
                     If Buchstabe = "F" Then AkkordBuchstaben(Akkord) = "Fis"
-                    If Buchstabe = "C" Then AkkordBuchstaben(Akkord) = "CIs"
+                    If Buchstabe = "C" Then AkkordBuchstaben(Akkord) = "Cis"
                     If Buchstabe = "G" Then AkkordBuchstaben(Akkord) = "Gis"
             End Select
         Next Akkord
@@ -512,6 +512,7 @@ Partial Module BildUntersuchen
             ' chords to its right are never removed here.
             If AkkordBuchstaben(Akkord1) <> "x" And AkkordBuchstaben(Akkord1) <> "m" Then
                 AkkordZeile = AkkordDaten(Akkord1, 1)
+                Notenx = 0
                 For NotenBlatt = 1 To NotenBlattArrayMax
                     If NotenBlattArray(ArraySort(NotenBlatt), 1) = AkkordZeile Then 'richtige Zeile
                         If NotenBlattArray(ArraySort(NotenBlatt), 4) >= 2 And NotenBlattArray(ArraySort(NotenBlatt), 4) <= 32 Then ' Note
