@@ -217,6 +217,7 @@ Partial Module BildUntersuchen
         ' Local, so it restarts at 0 on every call and the table is refilled from entry 1.
         Dim TaktStrichNummer As Integer
         Dim TaktStrichNummerGefunden As Integer
+        Dim TaktStrichPrüfNummer As Integer
         Dim TaktStrichMitteX As Integer
         Dim TaktStrichMitteY As Integer
         Dim TaktStrichWeisseLückeMaxAbstand As Integer
@@ -503,9 +504,11 @@ Partial Module BildUntersuchen
                                             ' ===========================================================
 
                                             ' Anfang und Ende der Prüfung
-                                            TaktStrichX = TaktStrich(TaktStrichNummer, 1)
-                                            TaktStrichOben = CInt(TaktStrich(TaktStrichNummer, 2) - NotenLinienAbstandBild * 2)
-                                            TaktStrichUnten = CInt(TaktStrich(TaktStrichNummer, 2) + NotenLinienAbstandBild * 2)
+                                            TaktStrichPrüfNummer = TaktStrichNummer
+                                            If Suchweise = 2 And TaktStrichNummerGefunden > 0 Then TaktStrichPrüfNummer = TaktStrichNummerGefunden
+                                            TaktStrichX = TaktStrich(TaktStrichPrüfNummer, 1)
+                                            TaktStrichOben = CInt(TaktStrich(TaktStrichPrüfNummer, 2) - NotenLinienAbstandBild * 2)
+                                            TaktStrichUnten = CInt(TaktStrich(TaktStrichPrüfNummer, 2) + NotenLinienAbstandBild * 2)
 
                                             ' With spacing 20 the check covers 81 rows and ST4 =
                                             ' 76. ST5 may therefore miss at most 5 rows before the
@@ -572,7 +575,7 @@ Partial Module BildUntersuchen
                                                 Next TaktStrichY
                                             Else
                                                 ' Wieder löschen
-                                                TaktStrich(TaktStrichNummer, 4) = 0
+                                                TaktStrich(TaktStrichPrüfNummer, 4) = 0
                                             End If
                                         End If
                                     End If
@@ -619,9 +622,8 @@ Partial Module BildUntersuchen
 
         For Z = 1 To TaktStrichMax
             TaktStrichY = TaktStrichTemp(Z, 3)
-            ' Only x below 2000 is picked. An entry at x ≥ 2000 is never copied back, and its slot
-            ' stays all zero.
-            TaktStrichX = 2000
+            ' Any x below Integer.MaxValue can be picked, so every entry is copied back.
+            TaktStrichX = Integer.MaxValue
             Z1 = 0
             For ZX = 1 To TaktStrichMax
                 If TaktStrichTemp(ZX, 3) = TaktStrichY Then
