@@ -60,6 +60,7 @@ Partial Module BildUntersuchen
             ' The high byte of the height is 128 or more when the stored height is negative. In
             ' BMP this means the rows are stored from top to bottom.
             BildStartOben = True
+            BildHöhe = -BildHöhe
         End If
 
         '24-Bit-"Adresse" = Farbtiefe
@@ -391,7 +392,7 @@ Partial Module BildUntersuchen
                 ByteZuWert = Bild(pArray) + Bild(pArray + 1) * 256 + Bild(pArray + 2) * 65536
 
             Case 4
-                ByteZuWert = Bild(pArray) + Bild(pArray + 1) * 256 + Bild(pArray + 2) * 65536 + Bild(pArray + 3) * 16777216
+                ByteZuWert = Bild(pArray) + Bild(pArray + 1) * 256 + Bild(pArray + 2) * 65536 + (CInt(Bild(pArray + 3)) << 24)
 
         End Select
 
@@ -542,6 +543,7 @@ Partial Module BildUntersuchen
                                     myBrush = New SolidBrush(Color.FromArgb(250, 0, 0))
                                     myPictureBox.FillRectangle(myBrush, (xZeichnen - BildOffsetX) * Lupe, (yZeichnenLupe) * Lupe, Lupe, Lupe)
                                 End If
+                                myBrush.Dispose()
                                 myPictureBox.DrawRectangle(pSchwarz, (xZeichnen - BildOffsetX) * Lupe, (yZeichnenLupe) * Lupe, Lupe, Lupe)
 
                             End If
@@ -593,6 +595,14 @@ Partial Module BildUntersuchen
 
         'Bildrand zeichnen
         myPictureBox.DrawRectangle(pMusterKorr, (0 - BildOffsetX) * Lupe, (0 - BildOffsetY) * Lupe, BildBreite * Lupe, BildHöhe * Lupe)
+
+        pSchwarz.Dispose()
+        pMarkiert.Dispose()
+        pWeiss.Dispose()
+        pMusterKorr.Dispose()
+        pMusterKorrMarkiert.Dispose()
+        pMusterGrün.Dispose()
+        myPictureBox.Dispose()
 
         'Bildlaufleisten wieder einschalten
         ZitherScanner.hscSchwellWert.Enabled = True
