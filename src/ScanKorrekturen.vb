@@ -25,7 +25,7 @@ Module ScanKorrekturen
         If BildAnzahlStimme3Plus > 0 Then
             If MsgBox(frmZitherSprache.UebersetzenSatz("Es hat mehr als 2 Stimmen") & vbCrLf &
                               frmZitherSprache.UebersetzenSatz("--> Sollen diese Noten entfernt werden?"),
-                              vbYesNo + vbQuestion + vbCritical, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = vbYes Then
+                              vbYesNo + vbQuestion, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = vbYes Then
                 ' Notes of voice 3 and higher are removed only if the user answers Yes.
                 Call StimmenReduzieren()
             End If
@@ -109,6 +109,7 @@ Module ScanKorrekturen
                                                             ptA64 = k
                                                         Else
                                                             ptE64 = k
+                                                            If ptA64 = 0 Then Exit For
                                                             ptAbTaktmitte = (BildNotenBild(BildSort(ptA64), 2) + BildNotenBild(BildSort(ptE64), 2)) / 2
                                                             ' TaktstrichEinfügen appends beyond the range fixed
                                                             ' above, so the new bar line is not visited here. It
@@ -155,6 +156,7 @@ Module ScanKorrekturen
         Dim ptAenderung As Integer = BildNotenBildMax
         Dim ptEnde As Integer
         Dim taktZeile As Integer
+        Dim ersteZeilePos As Integer
         For i As Integer = 1 To BildNotenBildMax
             ' Entries up to ptEnde belong to a bar already handled, so each bar is processed at
             ' most once.
@@ -163,21 +165,24 @@ Module ScanKorrekturen
                     If BildNotenBild(BildSort(i), 13) < 0 Then
                         'Informationen über zugehörige Taktzeile und Position der oberen Note
                         notenZeilePos = 0
+                        ersteZeilePos = i
                         For j As Integer = i To 1 Step -1
                             If BildNotenBild(BildSort(j), 1) > 0 Then
+                                If BildNotenBild(BildSort(j), 1) <> BildNotenBild(BildSort(i), 1) Then Exit For
+                                ersteZeilePos = j
                                 If BildNotenBild(BildSort(j), 4) = 103 Then
                                     notenZeilePos = j
                                     Exit For
                                 End If
                             End If
                         Next
-                        ' With no bar line before this entry, the bar starts at the first sorted
-                        ' entry and the marker goes 5 px left of it. Otherwise the marker goes 3
-                        ' px right of the bar line.
+                        ' With no bar line before this entry on its line, the bar starts at the
+                        ' first sorted entry of that line and the marker goes 5 px left of it.
+                        ' Otherwise the marker goes 3 px right of the bar line.
                         If notenZeilePos = 0 Then
-                            notenX = BildNotenBild(BildSort(1), 2) - 5
-                            taktZeile = BildNotenBild(BildSort(1), 1)
-                            notenZeilePos = 1
+                            notenX = BildNotenBild(BildSort(ersteZeilePos), 2) - 5
+                            taktZeile = BildNotenBild(BildSort(ersteZeilePos), 1)
+                            notenZeilePos = ersteZeilePos
                         Else
                             notenX = BildNotenBild(BildSort(notenZeilePos), 2) + 3
                             taktZeile = BildNotenBild(BildSort(notenZeilePos), 1)
@@ -691,11 +696,11 @@ Module ScanKorrekturen
         Dim taktMax As Integer
         Dim taktId As Integer
         Dim Taktart As Integer
-        For n As Integer = 1 To BildNotenBildMax
-            ' The last entry forces zeileAkt one past the current line, so the final line gets
-            ' classified too.
-            If n = BildNotenBildMax Then taktendeFlag = True
-            If BildNotenBild(BildSort(n), 1) > 0 Or taktendeFlag = True Then
+        For n As Integer = 1 To BildNotenBildMax + 1
+            ' One step past the last entry forces zeileAkt one past the current line, so the
+            ' final line gets classified too.
+            If n = BildNotenBildMax + 1 Then taktendeFlag = True
+            If taktendeFlag = True OrElse BildNotenBild(BildSort(n), 1) > 0 Then
                 If taktendeFlag = True Then
                     zeileAkt = zeileAkt + 1
                 Else
@@ -789,7 +794,7 @@ Module ScanKorrekturen
                     zeileBearbeitet = zeileAkt 'Aktuelle Zeile übernehmen
                     NotenAnzahlMax = 1
                 End If
-                If BildNotenBild(BildSort(n), 4) = 103 Then 'PT Takt
+                If taktendeFlag = False AndAlso BildNotenBild(BildSort(n), 4) = 103 Then 'PT Takt
                     If n = BildNotenBildMax Then
                         ptEndeZeileSort = BildNotenBildMax
                     Else
@@ -849,7 +854,7 @@ Module ScanKorrekturen
                     Next
                     'Noten lesen und in die jeweilige Stelle schreiben
                     For i = ptAnfangZeileSort To ptEndeZeileSort
-                        If BildNotenBild(BildSort(n), 1) > 0 Then
+                        If BildNotenBild(BildSort(i), 1) > 0 Then
                             If BildNotenBild(BildSort(i), 5) <> 0 Then
                                 nGeschrieben = 0 'note noch nicht geschriebn
                                 ' Per bar, notes are split into three groups by value (2 to 12, 16
@@ -1080,6 +1085,7 @@ Module ScanKorrekturen
         Dim zeile As Integer
         Dim x As Integer
         Dim xPos As Integer = 690
+        Dim letzterEintrag As Integer = BildNotenBildMax
         For n = 1 To BildNotenBildMax
             zeile = BildNotenBild(BildSort(n), 1)
             x = BildNotenBild(BildSort(n), 2)
@@ -1091,8 +1097,8 @@ Module ScanKorrekturen
                 Case 103
                     taktanzahl = 0
             End Select
-            ' A line ends where the next sorted entry has a higher line number.
-            If BildNotenBild(BildSort(n + 1), 1) > zeile Then
+            ' A line ends where the next sorted entry has a higher line number, or at the last entry.
+            If n = letzterEintrag OrElse BildNotenBild(BildSort(n + 1), 1) > zeile Then
                 If taktanzahl > 0 Then
                     ' The closing bar line is placed at the fixed x 690, and the sort below puts
                     ' it in order.
