@@ -113,7 +113,7 @@ Partial Public Class frmZitherSprache
         Sätze(66, 1) = "Datei konnte nicht gelesen werden !" : Sätze(66, 2) = "Le fichier ne peut être lu !" : Sätze(66, 3) = "File could not be read !"
         Sätze(67, 1) = "--> falsche oder fehlerhafte Datei !" : Sätze(67, 2) = "--> fichier fausse ou erronée !" : Sätze(67, 3) = "--> False Or erroneous file !"
         ' Row 68 states that the appended file does not fit on the music sheet.
-        Sätze(68, 1) = "Die Datei zum Anfügen hat zuwenig Platz auf dem Notenblatt !" : Sätze(68, 2) = "Le fichier en ajout a suffisamment d'espace sur la feuille de musique !" : Sätze(68, 3) = "The file for appending has not enough space on the music sheet !"
+        Sätze(68, 1) = "Die Datei zum Anfügen hat zuwenig Platz auf dem Notenblatt !" : Sätze(68, 2) = "Le fichier en ajout n'a pas suffisamment d'espace sur la feuille de musique !" : Sätze(68, 3) = "The file for appending has not enough space on the music sheet !"
         Sätze(69, 1) = "Datei konnte nicht gespeichert werden !" : Sätze(69, 2) = "Fichier n'a pas pu être sauvé !" : Sätze(69, 3) = "File could not be saved !"
         ' Rows 69 and 70 go together as a failed save and a retry hint, and row 185 adds write
         ' protection as a cause.
