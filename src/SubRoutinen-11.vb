@@ -369,6 +369,8 @@ Partial Module SubRoutinen
         gPapierkorb.DrawLine(PP, 12 + xTemp, 36 + yTemp, 24 + xTemp, 36 + yTemp)
         gPapierkorb.DrawLine(PP, 24 + xTemp, 36 + yTemp, 36 + xTemp, 0 + yTemp)
         gPapierkorb.DrawLine(PP, 36 + xTemp, 0 + yTemp, 0 + xTemp, 0 + yTemp)
+        PP.Dispose()
+        gPapierkorb.Dispose()
 
         frmZither.lblPapierkorbText.Visible = True
 
@@ -400,6 +402,9 @@ Partial Module SubRoutinen
 
 
         myBrush.Color = System.Drawing.Color.Black
+        myBrush.Dispose()
+        BuchstabenGrösse.Dispose()
+        gZeilenNummer.Dispose()
 
     End Sub
 
