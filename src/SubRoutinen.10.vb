@@ -145,6 +145,18 @@ Partial Module SubRoutinen
         '  Takt umwandeln
         z = pNotenBildMax + 1
         For y = 1 To pNotenBildMax
+            If Taktart(NotenBild(Sort(y), 1)) = 68 And TransponierenTaktAufteilung(Sort(y), 1) > 0 Then z = z + 2
+        Next y
+        If z > pNotenBildMax + 1 And z > SpeicherVoll Then
+            If TransponierenKontrolleAktiv = False Then
+                MsgBox(frmZitherSprache.UebersetzenSatz("Notenblatt-Speicher voll !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenSatz("Fehler Takt-Transponieren"))
+            Else
+                TransponierenKontrolleMisslungen = True
+            End If
+            Exit Sub
+        End If
+        z = pNotenBildMax + 1
+        For y = 1 To pNotenBildMax
             Zeile = NotenBild(Sort(y), 1)
             If Taktart(Zeile) = 68 Then
                 If TransponierenTaktAufteilung(Sort(y), 1) > 0 Then
