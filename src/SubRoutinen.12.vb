@@ -332,7 +332,7 @@ Partial Module SubRoutinen
                         ' and steps back toward 1 until the row reaches the target. It then steps
                         ' forward once, and FaktorErhöht makes that next pass the last.
                         If yPosition >= xStandard * ZusammenFaktor Then     'Zeile paßt in Notenblatt
-                            zTaktAktuell = zTaktAktuell + 1
+                            If zTaktAktuell < 14 Then zTaktAktuell = zTaktAktuell + 1
                             FaktorErhöht = True
                         Else     'um ein Faktorstufen zurückschalten
                             If zTaktAktuell > 1 Then
