@@ -371,7 +371,7 @@ Partial Module SubRoutinen
                                                             VZ(ni, 5) = 0
 
                                                         Else
-                                                            VergleichPosition = Vorzeichen 'nachfolgendes Vorzeichen merken
+                                                            VergleichPosition = ni 'nachfolgendes Vorzeichen merken
                                                         End If
 
                                                     End If
