@@ -78,7 +78,7 @@ Partial Module SubRoutinen
         Dim KompStartsoll As Integer
         Dim KompEndeSoll As Integer
         Dim WiederholungTaktNrArray(11) As Integer
-        Dim WdhStartMögl(200) As Boolean
+        Dim WdhStartMögl(pNotenBildMax) As Boolean
         Dim WdhTeilGef As Boolean = False
         Dim TaktVergleichMin As Integer
         Dim TaktVergleichMax As Integer
@@ -173,7 +173,7 @@ Partial Module SubRoutinen
             End Select
             ' A 103 entry gets the new number, so each bar line belongs to the bar it opens.
             ' Entries before the first 103 are bar 0. Bar numbers index WdhStartMögl, which has
-            ' slots 0 to 200.
+            ' a slot for every possible bar number.
             NotenBildKomprimieren(Sort(i), 2) = NeuerTakt
             NotenBild(Sort(i), 13) = NeuerTakt
             If Takt = -1 Then
