@@ -128,10 +128,10 @@ Partial Module SubRoutinen
             End If
         Next i
 
-        ' Needs at least one entry with column 2 equal to 1. With none, anzTakte is 0, the
-        ' division gives infinity and CInt throws. Example: last scale position 800 over 4 bars
+        ' With no entry with column 2 equal to 1, the divisor is taken as 1 and the length is 20.
+        ' Example: last scale position 800 over 4 bars
         ' gives Floor(200) + 20 = 220.
-        LeerTaktlänge = CInt(Math.Floor(letztMasstab / anzTakte) + 20)
+        LeerTaktlänge = CInt(Math.Floor(letztMasstab / Math.Max(anzTakte, 1)) + 20)
 
         For i = 1 To pNotenBildMax
             ' The test is on the entry index Sort(i), not on screen position, so every entry
@@ -219,14 +219,17 @@ Partial Module SubRoutinen
 
         frmZither.ListBox2.Items.Clear()
 
-        ' Always 20 items. Only lines ended by vbCrLf are listed, and the rest are padded with
-        ' empty strings.
+        ' Always 20 items. Lines ended by vbCrLf and a final unterminated line are listed, and
+        ' the rest are padded with empty strings.
         For i = 1 To 20
             pkt = NotenText_Text.IndexOf(vbCrLf, pkt0)
             If pkt > -1 Then
                 teilText = NotenText_Text.Substring(pkt0, pkt - pkt0)
                 frmZither.ListBox2.Items.Add(teilText)
                 pkt0 = pkt + 2
+            ElseIf pkt0 < NotenText_Text.Length Then
+                frmZither.ListBox2.Items.Add(NotenText_Text.Substring(pkt0))
+                pkt0 = NotenText_Text.Length
             Else
                 frmZither.ListBox2.Items.Add("")
             End If
