@@ -38,6 +38,10 @@ Partial Module SubRoutinen
             End If
         Next i
 
+        myPen.Dispose()
+        myPen1.Dispose()
+        myGraphics.Dispose()
+
     End Sub
 
     Public Sub NotenblattZeichnen(ByRef obZeile As Short)
@@ -49,6 +53,7 @@ Partial Module SubRoutinen
         NotenMasseVergrössern()
         ' The old picture is cleared first, otherwise the new drawing lands on top of it.
         myGraphics.Clear(frmZither.panNotenblatt.BackColor)
+        myGraphics.Dispose()
         NotenBlattGrafik(obZeile)
 
         frmZitherSprache.SpracheTitelNotenblatt()
@@ -229,6 +234,7 @@ Partial Module SubRoutinen
                             xZeichen = VergleichNoten(1, i, 2) + NotenBlattLinkerRand
                             xZeichen = xZeichen + xBreit
                             yZeichen = VergleichNoten(1, i, 3) + ZeileMitteY
+                            l = VergleichTonart(1, iZ)
 
                             ' Symbol 120 carries an extra value in column 6; all other symbols get
                             ' 0.
@@ -490,6 +496,15 @@ Partial Module SubRoutinen
                 myGraphics.DrawString(cOrtung, Font1, myBrush, x, (ZeileY(3) + 6) * VGFaktor)
             End If
         End If
+
+        myBrush.Dispose()
+        myBrush1.Dispose()
+        Font1.Dispose()
+        FontDyn.Dispose()
+        Font15.Dispose()
+        Font9.Dispose()
+        HellGrauPen.Dispose()
+        myGraphics.Dispose()
 
         NotenBlattAktiv = True
 
