@@ -72,6 +72,9 @@ Partial Module SubRoutinen
         frmZither.lblAkkorde.Text = StimmeBezeichnung2
         frmZither.lblAkkorde.ForeColor = FarbeZweiteStimme
 
+        nPen.Dispose()
+        nGraphics.Dispose()
+
 
     End Sub
     Sub NoteZeichnen(ByRef wert As Short, ByRef richtung As Short, ByRef notenPos As Short)
@@ -239,6 +242,11 @@ Partial Module SubRoutinen
                 nGraphics.DrawLine(tPen, (piX - (2 * NoteRadiusX)), ZeileMitteY + NotenPosY(notenPos - 3) * VGFaktor, piX + (2 * NoteRadiusX), ZeileMitteY + NotenPosY(notenPos - 3) * VGFaktor)
                 nGraphics.DrawLine(tPen, (piX - (2 * NoteRadiusX)), ZeileMitteY + NotenPosY(notenPos - 5) * VGFaktor, piX + (2 * NoteRadiusX), ZeileMitteY + NotenPosY(notenPos - 5) * VGFaktor)
         End Select
+
+        sFontType.Dispose()
+        nBrush.Dispose()
+        tPen.Dispose()
+        nGraphics.Dispose()
 
 
     End Sub
