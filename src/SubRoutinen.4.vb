@@ -95,6 +95,7 @@ Partial Module SubRoutinen
 			
 			' On the zither sheet part numbers use the small bold Font2; otherwise they use Font1
 			' at note size.
+			Font3.Dispose()
 			Font3 = Font2
 			
 			' The circle shrinks in step with the font, 10 to 14; a TeilKreisRadius of 7 gives 5.
@@ -114,6 +115,7 @@ Partial Module SubRoutinen
 			' stays in place. With ZeileMitteY 100, yZeichen 120 and VGFaktor 1.5, y becomes 130.
 			yZeichenSkaliert = ZeileMitteY + (yZeichen - ZeileMitteY) * VGFaktor
 			
+			Font3.Dispose()
 			Font3 = Font1
 			
 			TeilRadius = TeilKreisRadius
@@ -220,6 +222,7 @@ Partial Module SubRoutinen
 								' uses b_XDelta.
 								Grafik.DrawString("#", Font4, Pinsel, xZeichenSkaliert - ZeichenDaten(i, 2) + TeilNrUntenDelta, yZeichenSkaliert - ZeichenDaten(i, 3))
 							End If
+							Exit For
 							
 						Case 111 To 114
 							Stift.Width = ZeichenDaten(i, 4)
@@ -309,18 +312,22 @@ Partial Module SubRoutinen
 								If (NotenTextSchriftFett = 0) And (NotenTextSchriftSchräg = 0) Then
 									Dim Font8 As New System.Drawing.Font(NotenTextSchriftName, NotenTextSchriftGrösseSkaliert)
 									Grafik.DrawString(TextAusgabe, Font8, Pinsel, xZeichenSkaliert + ZeichenDaten(i, 2), yZeichenSkaliert + ZeichenDaten(i, 3))
+									Font8.Dispose()
 								End If
 								If (NotenTextSchriftFett = 1) And (NotenTextSchriftSchräg = 0) Then
 									Dim Font8 As New System.Drawing.Font(NotenTextSchriftName, NotenTextSchriftGrösseSkaliert, System.Drawing.FontStyle.Bold)
 									Grafik.DrawString(TextAusgabe, Font8, Pinsel, xZeichenSkaliert + ZeichenDaten(i, 2), yZeichenSkaliert + ZeichenDaten(i, 3))
+									Font8.Dispose()
 								End If
 								If (NotenTextSchriftFett = 0) And (NotenTextSchriftSchräg = 1) Then
 									Dim Font8 As New System.Drawing.Font(NotenTextSchriftName, NotenTextSchriftGrösseSkaliert, System.Drawing.FontStyle.Italic)
 									Grafik.DrawString(TextAusgabe, Font8, Pinsel, xZeichenSkaliert + ZeichenDaten(i, 2), yZeichenSkaliert + ZeichenDaten(i, 3))
+									Font8.Dispose()
 								End If
 								If (NotenTextSchriftFett = 1) And (NotenTextSchriftSchräg = 1) Then
 									Dim Font8 As New System.Drawing.Font(NotenTextSchriftName, NotenTextSchriftGrösseSkaliert, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic)
 									Grafik.DrawString(TextAusgabe, Font8, Pinsel, xZeichenSkaliert + ZeichenDaten(i, 2), yZeichenSkaliert + ZeichenDaten(i, 3))
+									Font8.Dispose()
 								End If
 							End If
 							Exit For
@@ -331,6 +338,15 @@ Partial Module SubRoutinen
 		End If
 		
 		If i = 0 Or i > ZeichenDatenMax Then wert = wert
+		Font1.Dispose()
+		Font2.Dispose()
+		Font4.Dispose()
+		Font5.Dispose()
+		Font6.Dispose()
+		Font7.Dispose()
+		Pinsel.Dispose()
+		Stift.Dispose()
+		Grafik.Dispose()
 	End Sub
 	
 	
