@@ -58,6 +58,10 @@ Partial Module SubRoutinen
         ' This is copied after SpracheNotenBlatt, so the chord label takes lblZeichen's color as
         ' it stands once the language routine has run.
         frmZither.lblAkkorde.ForeColor = frmZither.lblZeichen.ForeColor ' Textfarbe der Akkorde (ganz unten) so setzen wie (oben) der Zeichen
+        BleistiftText.Dispose()
+        ZeichenSchrift.Dispose()
+        Stift.Dispose()
+        grafik.Dispose()
     End Sub
     '--------------------------------------------------------------------------------
     Friend Sub NotenBlattInit()
@@ -418,6 +422,9 @@ Partial Module SubRoutinen
                     grafik.DrawString("1", TaktartSchrift, BleistiftText, xTonartSymbol, (yTonartSymbol + YUnterAbstand))
             End Select
         Next TaktartIndex
+        TaktartSchrift.Dispose()
+        BleistiftText.Dispose()
+        grafik.Dispose()
     End Sub
     '-------------------------------------------------------------------------
     Friend Sub TaktArtDazwischenSetzen(ByVal tktArt As Integer, ByVal zeile As Integer, ByVal xPos As Integer)
@@ -487,5 +494,8 @@ Partial Module SubRoutinen
                 End Select
             End If
         Next TaktartIndex
+        TaktartSchrift.Dispose()
+        BleistiftText.Dispose()
+        grafik.Dispose()
     End Sub
 End Module
