@@ -147,7 +147,7 @@ Partial Module SubRoutinen
                                     v = ii
                                 End If
                             Else
-                                If NotenBild(Sort(ii), 5) = 0 Then
+                                If NotenBild(Sort(ii), 5) = 0 And NotenBild(Sort(ii), 9) = 0 Then
                                     If NotenBild(Sort(ii), 4) > 1 And NotenBild(Sort(ii), 4) < 33 Then
                                         If Math.Abs(NotenBildSortX(Sort(ii)) - NotenBildSortX(Sort(i))) < AbstandMin Then
                                             AbstandMin = Math.Abs(NotenBildSortX(Sort(ii)) - NotenBildSortX(Sort(i)))
@@ -315,7 +315,7 @@ Partial Module SubRoutinen
                                     Exit For
                                 End If
                             Else
-                                If NotenBild(Sort(ii), 4) > 1 And NotenBild(Sort(ii), 4) < 33 Then ZeitTaktArray(Sort(i)) = ZeitTaktArray(Sort(ii)) + NotenBild(Sort(ii), 4) * iv : Exit For
+                                If NotenBild(Sort(ii), 4) > 1 And NotenBild(Sort(ii), 4) < 33 Then ZeitTaktArray(Sort(i)) = ZeitTaktArray(Sort(ii)) + If(NotenBildTriolen(Sort(ii), 1) > 0, If(iv = 1, NotenBildTriolen(Sort(ii), 2), NotenBildTriolen(Sort(ii), 3)), NotenBild(Sort(ii), 4) * iv) : Exit For
                             End If
                         Next ii
                     ' Codes 121 and 122 keep their time unchanged.
