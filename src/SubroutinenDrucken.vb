@@ -189,20 +189,20 @@ Module SubroutinenDrucken
                 NoteStift.Width = 1 / skal
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote + NotenLinienAbstand / 2)
             Case 19
-                NoteStift.Width = 1
+                NoteStift.Width = 1 / skal
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote + NotenLinienAbstand / 2)
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand + NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote + NotenLinienAbstand + NotenLinienAbstand / 2)
             Case 20
-                NoteStift.Width = 1
+                NoteStift.Width = 1 / skal
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand, xNote + 2 * RadiusX, yNote + NotenLinienAbstand)
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand + NotenLinienAbstand, xNote + 2 * RadiusX, yNote + NotenLinienAbstand + NotenLinienAbstand)
             Case 21
-                NoteStift.Width = 1
+                NoteStift.Width = 1 / skal
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote + NotenLinienAbstand / 2)
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + NotenLinienAbstand + NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote + NotenLinienAbstand + NotenLinienAbstand / 2)
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote + 2 * NotenLinienAbstand + NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote + 2 * NotenLinienAbstand + NotenLinienAbstand / 2)
             Case 1
-                NoteStift.Width = 1
+                NoteStift.Width = 1 / skal
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote - NotenLinienAbstand - NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote - NotenLinienAbstand - NotenLinienAbstand / 2)
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote - NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote - NotenLinienAbstand / 2)
             Case 2
@@ -212,6 +212,10 @@ Module SubroutinenDrucken
                 NoteStift.Width = 1 / skal
                 e.Graphics.DrawLine(NoteStift, xNote - 2 * RadiusX, yNote - NotenLinienAbstand / 2, xNote + 2 * RadiusX, yNote - NotenLinienAbstand / 2)
         End Select
+
+        NoteStift.Dispose()
+        NoteBrush.Dispose()
+        NotenFont.Dispose()
 
     End Sub
 
@@ -237,6 +241,8 @@ Module SubroutinenDrucken
         Dim SchriftTempo As New Font("Arial Narrow", 14, FontStyle.Bold)
         Dim SchriftZusatz As New Font("Georgia", 11, FontStyle.Bold Or FontStyle.Italic)
         Dim SchriftText = frmZither.ListBox2.Font
+
+        SchriftKlein.Dispose()
 
         ' On the zither sheet, pen widths are divided by 4 and the marks are smaller. When
         ' printing, skal 1 keeps widths as stored in ZeichenDaten.
@@ -529,6 +535,14 @@ Module SubroutinenDrucken
                 End If
             Next
         End If
+
+        ZeichenStift.Dispose()
+        ZeichenBrush.Dispose()
+        SchriftTonart.Dispose()
+        SchriftGross.Dispose()
+        SchriftStandart.Dispose()
+        SchriftTempo.Dispose()
+        SchriftZusatz.Dispose()
 
     End Sub
 
