@@ -223,7 +223,8 @@ Partial Module TestRoutinen
             pBewertung = 1
             For n = 1 To AkkLinienTempKompletMax
                 zeile = " Bewertung="
-                m = CInt(AkkLinienBewertungKomplet(pBewertung, 1))
+                m = 0
+                If pBewertung <= AkkLinienBewertungKompletMax Then m = CInt(AkkLinienBewertungKomplet(pBewertung, 1))
                 ' A chord is attached only to a line whose function is 44, on the same staff line,
                 ' with the chord x strictly between xa and xe. Only then does pAkk move to the
                 ' next chord.
@@ -238,16 +239,17 @@ Partial Module TestRoutinen
                     End If
                 End If
                 ' All ratings whose line index equals n are appended, separated by ";". The loop
-                ' stops at the first entry of a later line or at AkkLinienBewertungKompletMax.
+                ' stops at the first entry of a later line or after AkkLinienBewertungKompletMax.
                 If n = m Then
                     Do
                         zeile = zeile & AkkLinienBewertungKomplet(pBewertung, 2)
                         pBewertung = pBewertung + 1
+                        If pBewertung > AkkLinienBewertungKompletMax Then Exit Do
                         m = CInt(AkkLinienBewertungKomplet(pBewertung, 1))
                         If n = m Then
                             zeile = zeile & ";"
                         End If
-                    Loop Until m > n Or pBewertung >= AkkLinienBewertungKompletMax
+                    Loop Until m > n
                 End If
                 WriteLine(dateiNummer, n & " xa=" & AkkLinienTempKomplet(n, 1) & " xe=" & AkkLinienTempKomplet(n, 2) & " ya=" & AkkLinienTempKomplet(n, 3) & " ye=" & AkkLinienTempKomplet(n, 4) & " Funktion=" & AkkLinienTempKomplet(n, 5) & " Zeile=" & AkkLinienTempKomplet(n, 6) & zeile)
             Next
