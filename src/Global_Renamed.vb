@@ -1487,7 +1487,7 @@ Module Global_Renamed
     Public BildTaktartSti2(9) As Integer
     Public GruppenResultatName(10) As String
     Public GruppenResultat(10, 10) As Integer
-    Public StatistikDatenName(30) As String
-    Public StatistikDatenWerte(30, 3) As Integer
+    Public StatistikDatenName(32) As String
+    Public StatistikDatenWerte(32, 3) As Integer
 
 End Module

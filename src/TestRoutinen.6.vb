@@ -76,7 +76,7 @@ Partial Module TestRoutinen
 
             FileOpen(Datei, PfadTest & "Statistik-Daten.txt", OpenMode.Output)
 
-            For Laufvariable = 1 To 27
+            For Laufvariable = 1 To 32
 
                 If StatistikDatenName(Laufvariable) > "" Then
 
