@@ -449,6 +449,7 @@ Partial Module TestRoutinen
             ' Above Lupe 2 the field numbers switch to the 14 pt bold font and the frame pen to
             ' width 2. ArialF7Rot is overwritten here, so its own 8 pt font is never used for
             ' these numbers.
+            ArialF7Rot.Dispose()
             If Lupe > 2 Then
                 ArialF7Rot = ArialF14Fett
                 Pinsel.Width = 2
@@ -540,6 +541,13 @@ Partial Module TestRoutinen
                 Next A
             End If
         End If
+        Graph.Dispose()
+        Blau.Dispose()
+        Türkis.Dispose()
+        Pinsel.Dispose()
+        If ArialF7Rot IsNot ArialF14Fett AndAlso ArialF7Rot IsNot ArialF9Rot Then ArialF7Rot.Dispose()
+        ArialF14Fett.Dispose()
+        ArialF9Rot.Dispose()
     End Sub
 
 End Module
