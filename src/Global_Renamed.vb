@@ -1419,7 +1419,7 @@ Module Global_Renamed
     Public NotenZeileY(30) As Integer
     Public NotenZeileSchräge(30) As Single
     Public Textfelder(300, 4) As Integer
-    Public MusterRahmen(30, 4) As Integer
+    Public MusterRahmen(32, 4) As Integer
     Public MusterGefundenName(2000) As String
     Public MusterGefundenPosition(2000, 15) As Integer
     Public MusterKorrektur(100, 100) As Integer

@@ -20,6 +20,7 @@ Partial Module TestRoutinen
         ' leaves no frames from an earlier run. The height test above runs first, so an image
         ' under 150 rows keeps the old MusterRahmen contents.
         Array.Clear(MusterRahmen, 0, MusterRahmen.Length)
+        MusterRahmenMax = 0
 
         ' A width of zero for NoteVoll is taken as "no patterns loaded"; only this one size is
         ' tested. The test comes before the checkbox, so the message appears even when drawing is
@@ -805,11 +806,12 @@ Partial Module TestRoutinen
         '-------------------------------------------
 
         AbstandX = AbstandX + MusterRahmen(Muster, 3) + xSchritt
-        ' After index 32 nothing is left to draw. MusterRahmenMax is written here only when the
-        ' edge has been passed; otherwise the method ends without setting it.
+        ' After index 32 nothing is left to draw. MusterRahmenMax is set to the count drawn,
+        ' whether or not the edge has been passed.
         If AbstandX > BildBreite - 30 Then
             MusterRahmenMax = Muster
             Exit Sub
         End If
+        MusterRahmenMax = Muster
     End Sub
 End Module
