@@ -167,6 +167,8 @@ Partial Module TestRoutinen
             End If
 
         Next
+        myPen.Dispose()
+        cg.Dispose()
 
     End Sub
 
