@@ -54,7 +54,7 @@ Partial Module XMLRoutinen
                 If XML_Zeile > "" Then
                     XML_Laenge = Len(XML_Zeile)
                     If XML_Laenge > 250 Then
-                        If MsgBox(frmZitherSprache.UebersetzenSatz("Das ist keine unkomprimierte MusicXML-Datei !") + vbNewLine + frmZitherSprache.UebersetzenSatz("Es hat zu lange Zeilen") + vbNewLine + frmZitherSprache.UebersetzenSatz("--> Wollen sie trotzdem weitermachen?"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Fehler")) = MsgBoxResult.No Then
+                        If MsgBox(frmZitherSprache.UebersetzenSatz("Das ist keine unkomprimierte MusicXML-Datei !") + vbNewLine + frmZitherSprache.UebersetzenSatz("Es hat zu lange Zeilen") + vbNewLine + frmZitherSprache.UebersetzenSatz("--> Wollen sie trotzdem weitermachen?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Fehler")) = MsgBoxResult.No Then
                             XML_Abbruch = True
                             Exit While
                         End If
@@ -80,7 +80,7 @@ Partial Module XMLRoutinen
                 ' closing tag on the same line. XML_PosVorher is the ">" that ends the first tag,
                 ' and the text between them is the element content. In <step>C</step> they are 5
                 ' and 7, giving "C".
-                If XML_Akkoladenposition > -1 Then XML_PosNachher = XML_Zeile.IndexOf("<", XML_Akkoladenposition + 1)
+                If XML_Akkoladenposition > -1 Then XML_PosNachher = XML_Zeile.IndexOf("<", XML_Akkoladenposition + 1) Else XML_PosNachher = -1
 
                 XML_Kopfdaten = ""
                 ' The tag name ends at the first space when that space lies between "<" and ">",
