@@ -558,7 +558,8 @@ Partial Module XMLRoutinen
                                             End If
                                             K += 1
                                         Loop Until K > 6
-                                        If StimmeFrei = True Then T = 2
+                                        If StimmeFrei = True And T <> 1 Then T = 2
+                                        If M = XML_MelodieTeilNummer2 And T = 1 Then T = 2
                                     End If
                                     'Nur 1.+2. Stimme aufnehmen - Stimme zur Seite schieben
                                     If T > 2 Then JJ = False
