@@ -188,7 +188,7 @@ Partial Module XMLRoutinen
                     End If
                 End If
                 '
-                If XML_TaktNummer(XML_Zähler1) >= XML_TaktNummerAnfang And XML_TaktNummer(XML_Zähler1) < XML_TaktNummerEnde Then
+                If XML_TaktNummer(XML_Zähler1) >= XML_TaktNummerAnfang And XML_TaktNummer(XML_Zähler1) <= XML_TaktNummerEnde Then
                     If WartezeitBeendet = False Then WartezeitAktiviert = True
                 End If
                 If XML_TaktNummer(XML_Zähler1) = XML_TaktNummerEnde + 1 Then
@@ -645,8 +645,7 @@ Partial Module XMLRoutinen
                         If TonartWechselGesetzt Then
                             WiederholungsStartX = TaktStrichXBisher
                             TaktStrichAnzeige = TonartWechselAnzeige
-                        End If
-                        If TaktStrichX = 0 Then
+                        ElseIf TaktStrichX = 0 Then
                             WiederholungsStartX = 65
                             TaktStrichAnzeige = 1
                         End If
