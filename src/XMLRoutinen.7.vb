@@ -184,6 +184,7 @@ Partial Module XMLRoutinen
                         NotenArtText = "B"
 
                     End If
+                    NotenArtTextb = ""
                     If NotenBild(Sort(NotNr11), 4) > 1 And NotenBild(Sort(NotNr11), 4) < 33 Then
                         NotenArtTextb = NotenArtText & "NP"
                     End If
