@@ -6,11 +6,14 @@ Partial Module XMLRoutinen
         Dim Notenpfad As String = ""
         Dim verarbeitetInfo As String = ""
         Dim einmalig As Boolean
-        Dim schrift1 As New System.Drawing.Font("Microsoft Sans Serif", 9)
-        Dim schrift2 As New System.Drawing.Font("Microsoft Sans Serif", 10)
+        Dim alteSchrift As System.Drawing.Font = frmZither.lblXML_DateiInfo.Font
+        Dim neueSchrift As System.Drawing.Font
 
         ' Smaller font when more than four parts must fit and the zoom is under 120 percent.
-        If XML_TeilListeMax > 4 And VergrösserungProzent < 120 Then frmZither.lblXML_DateiInfo.Font = schrift1 Else frmZither.lblXML_DateiInfo.Font = schrift2
+        If XML_TeilListeMax > 4 And VergrösserungProzent < 120 Then neueSchrift = New System.Drawing.Font("Microsoft Sans Serif", 9) Else neueSchrift = New System.Drawing.Font("Microsoft Sans Serif", 10)
+        frmZither.lblXML_DateiInfo.Font = neueSchrift
+        ' The previous font is released unless it is the one inherited from the parent.
+        If frmZither.lblXML_DateiInfo.Parent IsNot Nothing AndAlso alteSchrift IsNot frmZither.lblXML_DateiInfo.Parent.Font Then alteSchrift.Dispose()
         frmZither.lblXML_DateiInfo.Visible = True
         frmZither.lblXML_DateiInfo.Text = ""
         frmZither.lblXML_DateiInfo.Text += frmZitherSprache.UebersetzenWort("XML-Datei-Info") & "   (" & frmZitherSprache.UebersetzenSatz("Anzahl Noten pro Stimme") & ")" & vbCrLf
@@ -137,6 +140,7 @@ Partial Module XMLRoutinen
                                     ' Pitch class 1..12 shifted by the accidental; a flat on C
                                     ' gives 0, which wraps to 12.
                                     If i < 1 Then i = i + 12
+                                    If i > 12 Then i = i - 12
                                     XML_TaktBassNoten(i) += 1 'Zähle Töne zwischen Zeitzeiger 1 und 2
                                 End If
                             End If
@@ -147,8 +151,8 @@ Partial Module XMLRoutinen
                         If varVenstriche < XML_ResultatAkkordTaktnummer.Length - 2 Then varVenstriche += 1
                         zeitAkkord = 0
                         ' The window ends at the first entry of the new bar, so its chord belongs
-                        ' to bar takt - 1.
-                        XML_AkkordBestimmen(takt - 1, zeitAkkord, varVenstriche)
+                        ' to the bar of the window's first entry.
+                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, varVenstriche)
 
                         'Errechnung 2. Hälfte Takt:
                         Array.Clear(XML_TaktBassNoten, 0, XML_TaktBassNoten.Length)
@@ -158,6 +162,7 @@ Partial Module XMLRoutinen
                                 If XML_BassNote(k) <> "" Then
                                     i = (XML_TonNummerNormiert(XML_BassNote(k)) + XML_BassVorzKorr)
                                     If i < 1 Then i = i + 12
+                                    If i > 12 Then i = i - 12
                                     XML_TaktBassNoten(i) += 1 'Zähle Töne zwischen Zeitzeiger 1 und 2
                                 End If
                             End If
@@ -167,7 +172,7 @@ Partial Module XMLRoutinen
                         ' Offset of the second half within the bar, so it can be matched later
                         ' against note times relative to the bar's first note.
                         zeitAkkord = zeitMitte - zeitEins
-                        XML_AkkordBestimmen(takt - 1, zeitAkkord, varVenstriche)
+                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, varVenstriche)
                     Else
                         Array.Clear(XML_TaktBassNoten, 0, XML_TaktBassNoten.Length)
                         For k = indexEins To indexZwei
@@ -176,6 +181,7 @@ Partial Module XMLRoutinen
                                 If XML_BassNote(k) <> "" Then
                                     i = (XML_TonNummerNormiert(XML_BassNote(k)) + XML_BassVorzKorr)
                                     If i < 1 Then i = i + 12
+                                    If i > 12 Then i = i - 12
                                     XML_TaktBassNoten(i) += 1 'Zähle Töne zwischen Zeitzeiger 1 und 2
                                 End If
                             End If
@@ -183,7 +189,7 @@ Partial Module XMLRoutinen
 
                         If varVenstriche < XML_ResultatAkkordTaktnummer.Length - 2 Then varVenstriche += 1
                         zeitAkkord = 0
-                        XML_AkkordBestimmen(takt - 1, zeitAkkord, varVenstriche)
+                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, varVenstriche)
                     End If
                 End If
             End If
@@ -216,7 +222,10 @@ Partial Module XMLRoutinen
                         ' Search forward for the first entry whose time since the bar's first note
                         ' reaches the chord's offset.
                         For varAkkordSeltenheit = j1 + 1 To XML_StückBildMax
-                            If XML_ResultatAkkordTaktnummer(varVenstriche) = XML_TaktNummer(j1) Then
+                            ' Only the first entry of a bar carries its number yet, so the search stops at
+                            ' the next numbered bar.
+                            If XML_TaktNummer(varAkkordSeltenheit) > 0 AndAlso XML_TaktNummer(varAkkordSeltenheit) <> XML_ResultatAkkordTaktnummer(varVenstriche) Then Exit For
+                            If XML_TaktNummer(varAkkordSeltenheit) = 0 OrElse XML_TaktNummer(varAkkordSeltenheit) = XML_ResultatAkkordTaktnummer(varVenstriche) Then
                                 If XML_ZeitTakt1(varAkkordSeltenheit) - zeitEins >= XML_ResultatAkkordZeitTakt(varVenstriche) Then
                                     If XML_ResultatAkkordBuchstabe(varVenstriche) <> akkordBuchstabePrevious Or XML_ResultatAkkordZusatz(varVenstriche) <> akkordZusatzPrevious Then
                                         If XML_ResultatAkkordBuchstabe(varVenstriche) <> "" Then
