@@ -254,6 +254,7 @@ Partial Module XMLRoutinen
                                 XML_NotenWertSave(index) = BindeBogenWert
                                 XML_DiverseWerteÜbernehmen(BindeBogenNummerMelodie, index)
                                 XML_BindebogenSave(index) = 0
+                                XML_BindebogenSave(BindeBogenNummerMelodie) = 0
                                 ' Remembers the absorbed partner row so that it is skipped when
                                 ' the loop reaches it. Only one partner is held per voice.
                                 ZeilenMerker = BindeBogenNummerMelodie
@@ -405,7 +406,7 @@ Partial Module XMLRoutinen
                         If XML_StimmeSave(index) = 2 And XML_NotenWertSave(index) > 0 Then
                             For index2 = index + 1 To XML_StückBildMax
                                 If XML_ZeichenWertSave(index2) > 1 And XML_ZeichenWertSave(index2) < 33 Then
-                                    If XML_StimmeSave(index2) < 2 Then
+                                    If XML_StimmeSave(index2) < 2 And Array.IndexOf(OffBlockenZeichenwerte, index2, 1, Zähler) < 0 Then
                                         If XML_TaktNummerSave(index2) = 0 Then
                                             If Zähler < OffBlocken.Length - 1 Then
                                                 Zähler += 1
