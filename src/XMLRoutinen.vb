@@ -74,7 +74,7 @@ Partial Module XMLRoutinen
                 End If
 
                 ' An out-of-range number leaves the part number at 0.
-                If CInt(T1) >= 1 And CInt(T1) <= XML_TeilListeMax Then
+                If IsNumeric(T1) AndAlso CInt(T1) >= 1 AndAlso CInt(T1) <= XML_TeilListeMax Then
                     XML_MelodieTeilNummer1 = CInt(T1)
                 Else
                     XML_Meldung =
@@ -83,7 +83,7 @@ Partial Module XMLRoutinen
                     MsgBox(XML_Meldung, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("XML-Meldung"))
                 End If
                 If Not T2 = "" Then
-                    If CInt(T2) >= 1 And CInt(T2) <= XML_TeilListeMax Then
+                    If IsNumeric(T2) AndAlso CInt(T2) >= 1 AndAlso CInt(T2) <= XML_TeilListeMax Then
                         XML_MelodieTeilNummer2 = CInt(T2)
                     Else
                         XML_Meldung =
@@ -112,8 +112,9 @@ Partial Module XMLRoutinen
                                  frmZitherSprache.UebersetzenSatz("--> Bass Teil-Nummer eingeben !"),
                                  frmZitherSprache.UebersetzenWort("XML-Meldung"), XML_BassTeilNummer, frmZither.Left + 560, frmZither.Top + 280)
                     If Not Eingabe = "" Then
-                        If Eingabe >= "1" And Eingabe <= CStr(XML_TeilListeMax) Then
-                            XML_BassTeilNummer = CInt(Eingabe)
+                        Dim BassNummer As Integer
+                        If Integer.TryParse(Eingabe, BassNummer) AndAlso BassNummer >= 1 AndAlso BassNummer <= XML_TeilListeMax Then
+                            XML_BassTeilNummer = BassNummer
                         Else
                             XML_Meldung =
                                 frmZitherSprache.UebersetzenWort("Eingabe-Fehler !") & vbNewLine &
