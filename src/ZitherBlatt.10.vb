@@ -139,6 +139,13 @@ Partial Module ZitherBlatt
             End If
         End If
 
+        myBrushMarkiert.Dispose()
+        myBrushNormal.Dispose()
+        MeinFont14Fett.Dispose()
+        MeinFont14Normal.Dispose()
+        MeinFont10Kursiv.Dispose()
+        MeinFont12Normal.Dispose()
+        MeinFont14Fat.Dispose()
 
     End Sub
 
@@ -278,6 +285,11 @@ Partial Module ZitherBlatt
             Next
         End If
 
+        MeinStift.Dispose()
+        MeinSolidBrushRot.Dispose()
+        MeinFont14Fett.Dispose()
+        MeinFont10Normal.Dispose()
+        MeinGraphics.Dispose()
 
     End Sub
 
