@@ -414,7 +414,7 @@ Partial Module ZitherBlatt
                                         End If
                                     End If
                                     PausenZeitAnzahl = PausenZeitAnzahl - 1
-                                    If Zählzeit < 6 Then Zählzeit = Zählzeit + 1
+                                    If Zählzeit < 6 OrElse (notenBildSchlag98 AndAlso Zählzeit < 9) Then Zählzeit = Zählzeit + 1
                                 Loop Until Zählzeit > BegleitSchlagMaximum Or PausenZeitAnzahl <= 0
                                 If PausenZeitAnzahl > 0 Then PausenZeitVorher = PausenZeitVorher + 1
                             Loop Until PausenZeitAnzahl <= 0
@@ -590,6 +590,7 @@ Partial Module ZitherBlatt
                     ' Longer names map to single letters past H (K, M, N, O, P, Q), so the +32
                     ' lowercase pairing still works. The case of the first letter chooses the
                     ' suffix.
+                    AkkordBuchstabeInt = 0
                     Select Case col
                         Case "Es" : AkkordBuchstabeInt = 79 : AkkordBuchstabe(i, 3) = ""
                         Case "As" : AkkordBuchstabeInt = 75 : AkkordBuchstabe(i, 3) = ""
@@ -605,8 +606,10 @@ Partial Module ZitherBlatt
                         Case "cis" : AkkordBuchstabeInt = 77 : AkkordBuchstabe(i, 3) = "m"
                         Case "gis" : AkkordBuchstabeInt = 81 : AkkordBuchstabe(i, 3) = "m"
                     End Select
-                    AkkordBuchstabe(i, 1) = Chr(AkkordBuchstabeInt)
-                    AkkordBuchstabe(i, 2) = Chr(AkkordBuchstabeInt + 32)
+                    If AkkordBuchstabeInt > 0 Then
+                        AkkordBuchstabe(i, 1) = Chr(AkkordBuchstabeInt)
+                        AkkordBuchstabe(i, 2) = Chr(AkkordBuchstabeInt + 32)
+                    End If
                 End If
             End If
         Next
