@@ -124,7 +124,7 @@ Partial Module ZitherBlatt
                             ' Removes the slant percentage from the mouse position before storing,
                             ' since the line is drawn at TrennLinieX enlarged by
                             ' KorrekturSchrägerBlickProzent.
-                            TrennLinieX = x - (x * KorrekturSchrägerBlickProzent / 100)
+                            TrennLinieX = x / (1 + KorrekturSchrägerBlickProzent / 100)
                         Else
                             TrennLinieX = x
                         End If
@@ -498,8 +498,7 @@ Partial Module ZitherBlatt
                     For n = ii To nn
                         ' The whole run gets one shift: the largest x overlap converted to y along
                         ' the slope. For example, an overlap of 2 mm with dYdX 0.5 gives 4 mm. A
-                        ' run still open at pBlattDatenMax is not closed inside this loop and gets
-                        ' no shift.
+                        ' run still open at pBlattDatenMax is closed after this loop.
                         BlattDatenVerschiebungY(n) = GrenzAbstand / dYdX
                     Next
                     ii = 0
@@ -508,6 +507,11 @@ Partial Module ZitherBlatt
                 End If
             End If
         Next
+        If ii > 0 Then
+            For n = ii To pBlattDatenMax
+                BlattDatenVerschiebungY(n) = GrenzAbstand / dYdX
+            Next
+        End If
 
         ' Ecken am Anfang und am Ende der verschobenen Bereiche berechnen
         ii = 0
