@@ -557,7 +557,7 @@ Partial Module ZitherBlatt
                     If AkkordHauptZeichenY(iTakt, Akk) + CharGrössexAkk > yAkkOverlappingOben Then yAkkOverlappingOben = AkkordHauptZeichenY(iTakt, Akk) + CharGrössexAkk
                     'xAkkOverLapping bei 2 stelligen Akkordzeichen
                     If AkkordHauptZeichenText(iTakt, Akk).Length > 1 Then
-                        If AkkordHauptZeichenX(iTakt, Akk) + CharGrössexMoll > xAkkOverLappingOben Then xAkkOverLappingOben = AkkordHauptZeichenX(iTakt, Akk) + 1.8 * CharGrössexMoll
+                        If AkkordHauptZeichenX(iTakt, Akk) + 1.8 * CharGrössexMoll > xAkkOverLappingOben Then xAkkOverLappingOben = AkkordHauptZeichenX(iTakt, Akk) + 1.8 * CharGrössexMoll
                     Else
                         If AkkordHauptZeichenX(iTakt, Akk) + CharGrössexMoll > xAkkOverLappingOben Then xAkkOverLappingOben = AkkordHauptZeichenX(iTakt, Akk) + CharGrössexMoll
                     End If
@@ -568,8 +568,8 @@ Partial Module ZitherBlatt
                     ' The marks "j" and "k" widen the box by only 0.5 in height and 1 in width,
                     ' not by a full character.
                     If AkkordUnterZeichenText(iTakt, Akk) = "j" Or AkkordUnterZeichenText(iTakt, Akk) = "k" Then
-                        If AkkordUnterZeichenY(iTakt, Akk) + CharGrössexAkk > yAkkOverlappingOben Then yAkkOverlappingOben = AkkordUnterZeichenY(iTakt, Akk) + 0.5
-                        If AkkordUnterZeichenX(iTakt, Akk) + CharGrössexMoll > xAkkOverLappingOben Then xAkkOverLappingOben = AkkordUnterZeichenX(iTakt, Akk) + 1
+                        If AkkordUnterZeichenY(iTakt, Akk) + 0.5 > yAkkOverlappingOben Then yAkkOverlappingOben = AkkordUnterZeichenY(iTakt, Akk) + 0.5
+                        If AkkordUnterZeichenX(iTakt, Akk) + 1 > xAkkOverLappingOben Then xAkkOverLappingOben = AkkordUnterZeichenX(iTakt, Akk) + 1
                     Else
                         If AkkordUnterZeichenY(iTakt, Akk) + CharGrössexAkk > yAkkOverlappingOben Then yAkkOverlappingOben = AkkordUnterZeichenY(iTakt, Akk) + CharGrössexAkk
                         If AkkordUnterZeichenX(iTakt, Akk) + CharGrössexMoll > xAkkOverLappingOben Then xAkkOverLappingOben = AkkordUnterZeichenX(iTakt, Akk) + CharGrössexMoll
@@ -643,6 +643,7 @@ Partial Module ZitherBlatt
                 End If
             End If
         Next iTakt
+        zeichen_Graphics.Dispose()
     End Sub
 
 End Module
