@@ -56,7 +56,7 @@ Partial Module ZitherBlatt
                         End If
                     End If
                     If Len(AkkordHauptZeichenText(p, x)) = 2 Then
-                        MinX = MinX + 1.5 * vMultiplikator
+                        MinX = MinX + 1.7 * vMultiplikator
                     End If
                 Next
             End If
