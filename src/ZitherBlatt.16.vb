@@ -199,7 +199,7 @@ Partial Module ZitherBlatt
                         ' The 2nd ending must lie within three sort positions on either side of
                         ' the closing sign. The i > 3 guard keeps the backward window at index 1
                         ' or more.
-                        For j = i To i + 3
+                        For j = i To Math.Min(i + 3, pNotenBildMax)
                             If NotenBild(Sort(j), 4) = 122 Then WiederholCheck = True
                         Next
                         If i > 3 Then
@@ -243,7 +243,7 @@ Partial Module ZitherBlatt
                     ' This uses the same three-position window, looking here for the closing sign
                     ' 105 next to the 2nd ending.
                     WiederholCheck = False
-                    For j = i To i + 3
+                    For j = i To Math.Min(i + 3, pNotenBildMax)
                         If NotenBild(Sort(j), 4) = 105 Then WiederholCheck = True
                     Next
                     If i > 3 Then
@@ -463,6 +463,8 @@ Partial Module ZitherBlatt
             y2 = (RasterArrayY(RasterArrayA + 1) - yOffset + yTopOffset) * Kontroll
             g.DrawLine(penK, x1, y1, x2, y2)
         Next RasterArrayA
+        Schrift12Bold.Dispose() : Schrift12.Dispose() : BrushB.Dispose()
+        penK.Dispose() : penT.Dispose() : penR.Dispose() : g.Dispose()
     End Sub
 
 
