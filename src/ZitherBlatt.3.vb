@@ -518,14 +518,14 @@ Partial Module ZitherBlatt
                             End Select
 
                             If NotenBildAkkordbogen(Sort(b), NotenBildZeile) = 0 Then
-                                If NotenBildAkkorde(b, NotenBildZeile) >= "A" And NotenBildAkkorde(b, NotenBildZeile) <= "H" Then AkkAn = False
+                                If NotenBildAkkorde(Sort(b), NotenBildZeile) >= "A" And NotenBildAkkorde(Sort(b), NotenBildZeile) <= "H" Then AkkAn = False
                             End If
 
                             ' An arc mark 106 writes back the letter read before the stroke step
                             ' and sets AkkAn. That stops gap filling and clears the later off-beat
                             ' slots.
                             If NotenBildAkkordbogen(Sort(b), NotenBildZeile) = 106 Then
-                                NotenBildAkkorde(b, NotenBildZeile) = Akkord
+                                NotenBildAkkorde(Sort(b), NotenBildZeile) = Akkord
                                 AkkAn = True
                             End If
                         Next NotenBildZeile
