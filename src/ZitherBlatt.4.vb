@@ -678,7 +678,7 @@ Partial Module ZitherBlatt
                 Warnung = MsgBox(frmZitherSprache.UebersetzenSatz("Saite nicht vorhanden --> andere Tonart oder anderes Instrument wählen !") &
                                  vbCrLf &
                                  frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Noten sind nach 'Abbrechen' rot markiert !"),
-                                 vbOKCancel + vbCritical + vbQuestion,
+                                 vbOKCancel + vbCritical,
                                  frmZitherSprache.UebersetzenWort("Zither-Blatt Problem"))
                 If Warnung = vbCancel Then
                     Abbruch = True
