@@ -153,7 +153,7 @@ Partial Module ZitherBlatt
 								' This is at least one note step. The raise is the smaller of this
 								' and LinieAufMax.
 								dLinieAufMaxZähler = (ZwischenKorrX - 1) * ZNotenSchritt
-								If Bereich2AnfangSaite(InstrumentNummer) > 0 Then
+								If Bereich2AnfangSaite(InstrumentNummer) > 0 And System.Math.Min(zSeite, zzSeite) >= Bereich2AnfangSaite(InstrumentNummer) Then
 									SaitenAbstand = SteigungZ * SaitenAbstand2
 								Else
 									SaitenAbstand = SteigungZ * SaitenAbstand1
