@@ -510,7 +510,7 @@ Partial Module ZitherBlatt
                             pfeilende = pfeilende + schritt
                             endeOk = False
                             ' Arrow 2 moves back toward the start, one step per pass.
-                            PfeilPositionen_s(i) = fp - pfeilende
+                            PfeilPositionen_s(i) = fp - pfeilende - pfeileingang
                         Else
 
                             endeOk = True
@@ -542,7 +542,10 @@ Partial Module ZitherBlatt
 
         ' Millimetre values are converted with PixelProMillimeter and moved right by xma (2 mm).
         ' Drawing through CreateGraphics is lost on the next repaint of the panel.
-        zitherLerngrafik.FillRectangle(pinsel, (xa + xma) * ges, ya * ges, (xe + xma) * ges - xa * ges, ye * ges - ya * ges)
+        zitherLerngrafik.FillRectangle(pinsel, (xa + xma) * ges, ya * ges, (xe - xa) * ges, ye * ges - ya * ges)
+        pinsel.Dispose()
+        stift.Dispose()
+        zitherLerngrafik.Dispose()
 
     End Sub
 
