@@ -237,6 +237,13 @@ Partial Module ZitherBlatt
 
         End If
 
+        SchriftartKennzeichen.Dispose()
+        SchriftartText.Dispose()
+        SchriftartTitel.Dispose()
+        Pinsel.Dispose()
+        Stift.Dispose()
+        g.Dispose()
+
     End Sub
 
     Public Sub ZitherblattDrucken(e As PrintPageEventArgs)
