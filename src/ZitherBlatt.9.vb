@@ -959,6 +959,13 @@ Schnittstelle12:
                     x = x + 1
                 Loop Until x > 6
             End If
+            AkkordFont1.Dispose()
+            AkkordFont2.Dispose()
+            AkkordFont3.Dispose()
+            AkkordFont4.Dispose()
+            AkkordFont5.Dispose()
+            AkkordFont6.Dispose()
+            AkkordFont7.Dispose()
         Next b
         'FARBE Noten farbig
         pZitherNotenFarbe = 1
@@ -1002,6 +1009,8 @@ Schnittstelle12:
                 Call ZeichenDrucken(119, e, 0, 0)
             End If
 
+            Dim xNoteHaupt As Single = xNote
+            Dim yNoteHaupt As Single = yNote
             If ZitherBeideStimmen = "zwei" Then
                 NotenWert = CInt(BlattDaten(b, 7)) 'Notenwert   / Bindebogen
                 If NotenWert > 0 Then
@@ -1058,6 +1067,8 @@ Schnittstelle12:
                 End If
             End If
 
+            xNote = xNoteHaupt
+            yNote = yNoteHaupt
             'Taktenummerierung alle
 
             If TaktNummerAnzeige > 0 Then
@@ -1083,11 +1094,20 @@ Schnittstelle12:
                     Else
                         e.Graphics.DrawString(CStr(CInt(BlattDatenTaktNummer(b))), AkkTaktFont, SolidBrush1, xNote - 4, yNote - TakterhöhenVerstärkungY)
                     End If
+                    AkkTaktFont.Dispose()
                 End If
 
             End If
         Next b
 
+        Pen1.Dispose()
+        SolidBrush1.Dispose()
+        SolidBrush2.Dispose()
+        BindeBogenFont1.Dispose()
+        BindeBogenFont2.Dispose()
+        WarmAbendFont.Dispose()
+        StimmeFont.Dispose()
+        TriolenFont.Dispose()
     End Sub
 
 
