@@ -698,7 +698,7 @@ Partial Module ZitherBlatt
 
                         ' Triolen nicht im 1. oder 2. Ton
                         If NotenBildTriolen(Sort(Pos1), 1) <= 1 Or (NotenBildTriolen(Sort(Pos1), 1) > 1 And NoteNummer = 102) Then
-                            If NotenBild(Sort(Pos1), 8) = NotenBild(Sort(Pos0), 8) Then
+                            If Pos0 > 0 AndAlso Pos1 > 0 AndAlso NotenBild(Sort(Pos1), 8) = NotenBild(Sort(Pos0), 8) Then
                                 If NotenBildBindebogen(Sort(Pos0)) = "bbe" Then
                                     NotenBildBindebogen(Sort(Pos0)) = "bbea"
                                 Else
