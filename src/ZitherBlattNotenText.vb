@@ -539,7 +539,7 @@ Partial Module ZitherBlatt
                 yFeld = ySt + VLinieHeight - 2 + VLinieHeight
 
 
-                Grafik.FillRectangle(backBrush, xFeld * RundungQ, yFeld * RundungQ, NotenBreite / 2 + PausenZahl * NotenBreite * RundungQ, 4 * RundungQ)
+                Grafik.FillRectangle(backBrush, xFeld * RundungQ, yFeld * RundungQ, (NotenBreite / 2 + PausenZahl * NotenBreite) * RundungQ, 4 * RundungQ)
             End If
 
 
@@ -855,6 +855,12 @@ Partial Module ZitherBlatt
 
 
             End If
+            FontAkkord.Dispose()
+            FontAkkord1.Dispose()
+            FontAkkordKlein.Dispose()
+            FontAkkordVor.Dispose()
+            FontAkkordGross.Dispose()
+            FontAkkordX.Dispose()
         Next
 
         ' Noten
@@ -938,6 +944,8 @@ Partial Module ZitherBlatt
                 If BlattDatenTaktNummer(TaktNoteIndex) > 0 Then
 
                     backBrush.Color = TaktNummerFarbe
+                    xNote = (BlattDaten(TaktNoteIndex, 5) + xOffset) * RundungQ
+                    yNote = (BlattDaten(TaktNoteIndex, 6) + yTextLine + BlattDatenVerschiebungY(TaktNoteIndex)) * RundungQ
                     ' Font Grösse für taktNummer, im Allgemeinen  = Akkord Grösse = 1 für die Info Zeichen für Finger und der Bund sind kleiner als die Akkordzeichen
                     Dim i8 As Integer = AkkordZeichenGrösse(TaktNoteIndex) + 1
                     ' The bar number font is the chord size plus one, capped at 11. Chord size 12
@@ -953,12 +961,23 @@ Partial Module ZitherBlatt
                         Grafik.DrawString(CStr(BlattDatenTaktNummer(TaktNoteIndex)), FontTaktNummer, backBrush, xNote - 4.0 * RundungQ, (yNote - (AkkordTaktNummerY * RundungQ)))
 
                     End If
+                    FontTaktNummer.Dispose()
                 End If
             End If
 
             '--------------------------------- TaktNummer Ende ----------------------------------------------------------------------------------
 
         Next
+
+        FontTriole.Dispose()
+        FontAkkordText.Dispose()
+        FontWiederholZeichen.Dispose()
+        FontBogen.Dispose()
+        backFont.Dispose()
+        RoterBrush.Dispose()
+        backBrush.Dispose()
+        Pen.Dispose()
+        Grafik.Dispose()
 
     End Sub
 End Module
