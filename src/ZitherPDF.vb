@@ -1133,7 +1133,7 @@ Partial Module ZitherPDF
                             gfx.DrawString(Chr(wert), schriftBarré, ZeichenFarbePDFpinsel, ((Xzeichen - ZeichenDaten(k, 2)) * PdfFaktor), CType(((Yzeichen - ZeichenDaten(k, 3) + BarréHöhe)) * PdfFaktor, Double))
                             Exit For
                         Case 65 To 72, 109   'Akkordzeichen einzeln gezeichnet
-                            gfx.DrawString(Chr(wert), schrift, ZeichenFarbePDFpinsel, (Xzeichen - ZeichenDaten(k, 2)), CType((Yzeichen - ZeichenDaten(k, 3)), Double))
+                            gfx.DrawString(Chr(wert), schrift, ZeichenFarbePDFpinsel, ((Xzeichen - ZeichenDaten(k, 2)) * PdfFaktor), CType((Yzeichen - ZeichenDaten(k, 3)) * PdfFaktor, Double))
                             Exit For
                         Case 75 To 82   'Akzidentalien
                             If tonA < 0 Then
@@ -1452,6 +1452,7 @@ Partial Module ZitherPDF
             If ZitherStimme = 2 Then
                 If BildXpos2 > BildPosGelöscht Or BildYpos2 > BildPosGelöscht Then gfx.DrawImage(Bild, ((BildXpos2 + BildXPosPDF) * PdfFaktor), ((BildYpos2 + BildYPosPDF) * PdfFaktor))
             End If
+            Bild.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -1808,6 +1809,7 @@ Partial Module ZitherPDF
                 Catch ex As Exception
 
                 End Try
+                FileClose(filehandle)
             End If
             ' With rows 4.5 apart and 3 extra after every fifth, 50 rows without search info run
             ' from 30.75 to 278.25.
@@ -1821,6 +1823,7 @@ Partial Module ZitherPDF
                 ' "Walzer_2(alt)" gives "Walzer".
                 SchrägstrichPos = filePathname.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
                 PunktPos = filePathname.LastIndexOf(".")
+                If PunktPos < SchrägstrichPos Then PunktPos = filePathname.Length
                 Endung = filePathname.Substring(PunktPos, Len(filePathname) - PunktPos)
                 StückDateiName = filePathname.Substring(SchrägstrichPos + 1, PunktPos - SchrägstrichPos - 1)
                 KlammerPos = StückDateiName.IndexOf("(")
@@ -1858,10 +1861,11 @@ Partial Module ZitherPDF
                         Input(filehandle, StückInfoNummer)
                         ' FileClose without arguments closes every file opened with FileOpen.
                         FileClose()
+                        SuchText = frmZitherSuchen.StückInfoText(StückInfoNummer, "A", 0)
                     Catch ex As Exception
                         FileClose()
+                        SuchText = ""
                     End Try
-                    SuchText = frmZitherSuchen.StückInfoText(StückInfoNummer, "A", 0)
                     If StückListeArt = 0 Then
                         StückZähler = StückZähler + 1
                         ' Shifts numbers right so that 1, 2 and 3 digit numbers line up on the
