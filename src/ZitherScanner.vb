@@ -47,8 +47,9 @@ Partial Public Class ZitherScanner
             Ausgabe = ""
             For px = 0 To xMusterKorrMax
                 If px = 0 Then
-                    ' A row that starts black gets index 0 with value 0, and bZal is not raised.
+                    ' A row that starts black gets index 1 with value 0.
                     If MusterKorrektur(px, py) = GrauWertSchwarz Then
+                        bZal = bZal + 1
                         Ausgabe = Ausgabe & "bereich(" & _
                                   bx & ", " & bZal & ") = " & _
                                   ausgZal & " :  "
@@ -87,6 +88,21 @@ Partial Public Class ZitherScanner
                 End If
                 ausgZal = ausgZal + 1
             Next
+
+            If MusterKorrektur(xMusterKorrMax, py) = GrauWertSchwarz Then
+                'schwarze Farbe endet am Rand
+                If bZal < 12 Then
+                    bZal = bZal + 1
+                End If
+                Ausgabe = Ausgabe & "bereich(" & bx & "," & _
+                          bZal & ")=" & _
+                          xMusterKorrMax & ": "
+                If bZal = 6 Then
+                    'Eine Zeile ausgeben
+                    PrintLine(Datei, Ausgabe)
+                    Ausgabe = ""
+                End If
+            End If
 
             'Zeile endet ohne Randbegrenzungen
             If bZal <> 6 Then
