@@ -1044,7 +1044,7 @@ Module ZitherText
             If BildXpos2 > BildPosGelöscht Or BildYpos2 > BildPosGelöscht Then
                 frmZither.picBild.Location = New Point((BildXpos2 + zx) * Skalierung, (BildYpos2 + zy) * Skalierung)
             Else
-                frmZither.picBild.Location = New Point(BildPosAusserhalb, BildPosAusserhalb * Skalierung)
+                frmZither.picBild.Location = New Point(BildPosAusserhalb * Skalierung, BildPosAusserhalb * Skalierung)
             End If
         End If
         frmZither.picBild.Image = BildFeld
@@ -1297,10 +1297,19 @@ Module ZitherText
                 If SchriftFett(Stimme, Nummer) = 1 And SchriftSchräg(Stimme, Nummer) = 1 Then
                     e.Graphics.DrawString(TextFeldText(Stimme, Nummer), BoItFont, SchwarzerPinsel, zx, zy)
                 End If
+                NormalFont.Dispose()
+                BoldFont.Dispose()
+                ItaFont.Dispose()
+                BoItFont.Dispose()
 
             End If
 
         Next
+        StiftBreite.Dispose()
+        SchwarzerPinsel.Dispose()
+        WeissenPinsel.Dispose()
+        RosaPinsel.Dispose()
+        GrauerPinsel.Dispose()
 
     End Sub
     ''' <summary>
