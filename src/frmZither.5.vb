@@ -191,6 +191,7 @@ Partial Friend Class frmZither
     ''' UICancelOption.DoNothing then returns without an exception.
     ''' </summary>
     Private Sub mnuDateiLöschen_Click(sender As Object, e As EventArgs) Handles mnuDateiLöschen.Click
+        If PfadUndDateiName = "" OrElse Not My.Computer.FileSystem.FileExists(PfadUndDateiName) Then Exit Sub
         My.Computer.FileSystem.DeleteFile(
              PfadUndDateiName,
             UIOption.AllDialogs,
