@@ -116,8 +116,12 @@ Partial Friend Class frmZither
                     End If
                     Blatt = 2
                 End If
-                ' The second page is always portrait, whatever ZeichnenQuer says.
-                page.Orientation = PdfSharp.PageOrientation.Portrait
+                ' The second page takes the same orientation as the first.
+                If ZeichnenQuer = True Then
+                    page.Orientation = PdfSharp.PageOrientation.Landscape
+                Else
+                    page.Orientation = PdfSharp.PageOrientation.Portrait
+                End If
                 ZitherblattPDFAusgabe(xgr)
             End If
             ' Reset, so the next output starts again at sheet 1 with no offset.
