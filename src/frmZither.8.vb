@@ -80,6 +80,7 @@ Partial Friend Class frmZither
 		' und die Maus icon setzen
 		'****************************************************************************
 		If (MausStatus = "Ruhe") Or (MausStatus = "Gefunden") Then
+			panNotenblatt.Cursor = Cursors.Default
 			' Only the three upper visible rows hold placed pictures. A non-matching entry in the
 			' row resets the cursor, so only an exit on a hit keeps Hand.
 			If zNoteError >= ObersteZeile And zNoteError <= ObersteZeile + 2 Then
