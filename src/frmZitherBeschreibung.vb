@@ -2,9 +2,13 @@ Public Class frmZitherBeschreibung
 
     Private Sub cmdSchliessen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSchliessen.Click
         Me.Close()
-        ' The flag is set in Load and cleared only here, by this button.
+        ' The flag is set in Load and cleared here and whenever the form closes.
         HilfeBeschreibungOffen = False                              'Hilfe-Form ist nicht mehr offen
 
+    End Sub
+
+    Private Sub frmZitherBeschreibung_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        HilfeBeschreibungOffen = False                              'Hilfe-Form ist nicht mehr offen
     End Sub
 
     Private Sub frmZitherBeschreibung_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
