@@ -236,6 +236,12 @@ Public Class frmZitherMasse
         MeinRand.Color = Color.Black
         MeinGrafikObjekt.DrawPolygon(MeinRand, MeinPunkt)
         MeinGrafikObjekt.DrawPolygon(MeinRand, MeinBoden)
+
+        MeinRand.Dispose()
+        MeinText.Dispose()
+        MeinHintergrund.Dispose()
+        CodeRand.Dispose()
+        MeinGrafikObjekt.Dispose()
     End Sub
     Private Sub ZitherMasse_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
@@ -272,8 +278,8 @@ Public Class frmZitherMasse
                 Bereich2AnfangEndeAbstand(10) = Bereich1AnfangEndeAbstand(10)
                 ' "x" is the placeholder text from the designer. The defaults 3 and 20 lie inside
                 ' the allowed ranges, and the TextChanged handlers store them.
-                If txtBereichsSaite.Text = "x" Then txtBereichsSaite.Text = "3"
-                If txtAbstandB1.Text = "x" Then txtAbstandB1.Text = "20"
+                If txtBereichsSaite.Text = "x" Then txtBereichsSaite.Text = "3" Else txtBereichsSaite_TextChanged(txtBereichsSaite, EventArgs.Empty)
+                If txtAbstandB1.Text = "x" Then txtAbstandB1.Text = "20" Else txtAbstandB1_TextChanged(txtAbstandB1, EventArgs.Empty)
                 ZitherZeichnen()
             End If
         End If
@@ -338,6 +344,14 @@ Public Class frmZitherMasse
                 txtBereichsSaite.BackColor = TextFeldFarbeSchlecht
             Else
                 txtBereichsSaite.BackColor = TextFeldFarbeGut
+            End If
+            ' The last string must not lie below the split string.
+            If ZweiBereiche = True Then
+                If Bereich2EndeSaite(10) < Bereich2AnfangSaite(10) Or Bereich2EndeSaite(10) > 41 Then
+                    txtLetzteSaite.BackColor = TextFeldFarbeSchlecht
+                Else
+                    txtLetzteSaite.BackColor = TextFeldFarbeGut
+                End If
             End If
         End If
     End Sub
