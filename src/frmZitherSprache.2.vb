@@ -35,8 +35,8 @@ Partial Public Class frmZitherSprache
         Wörter(23, 1) = "Speichern-Fehler !" : Wörter(23, 2) = "Erreur d'enregistre" : Wörter(23, 3) = "Save error" '(Speichern-Fehler)
         Wörter(24, 1) = "notengerecht" : Wörter(24, 2) = "musique" : Wörter(24, 3) = "musical" '(notengerecht)
         ' Leading and trailing spaces, as in "Auf ", "und ", "Blatt " or " gespeichert", are part
-        ' of the stored text. The columns do not always share the same spacing; row 163, for
-        ' example, has no leading space in French. Each column's entry is therefore edited and
+        ' of the stored text. The columns do not always share the same spacing; row 97, for
+        ' example, has no leading ", " in French. Each column's entry is therefore edited and
         ' checked on its own.
         Wörter(25, 1) = "Auf " : Wörter(25, 2) = "sur " : Wörter(25, 3) = "on " '(Auf)
         Wörter(26, 1) = "Transponier-Fehler" : Wörter(26, 2) = "Erreur Transposer" : Wörter(26, 3) = "Transpose error" '(Transponier-Fehler)
@@ -115,7 +115,7 @@ Partial Public Class frmZitherSprache
         Wörter(84, 1) = "Violin-Schlüssel" : Wörter(84, 2) = "Clé pour violon" : Wörter(84, 3) = "Violin key" '(Violin-Schlüssel)
         ' The German and English entries start with ", " and the French one does not, so the three
         ' columns are not interchangeable in their punctuation.
-        Wörter(85, 1) = "Bass-Schlüssel" : Wörter(85, 2) = "Bass Clef" : Wörter(85, 3) = "Bass clef" '(Bass-Schlüssel)
+        Wörter(85, 1) = "Bass-Schlüssel" : Wörter(85, 2) = "Clé de fa" : Wörter(85, 3) = "Bass clef" '(Bass-Schlüssel)
         Wörter(86, 1) = "Sti." : Wörter(86, 2) = "V." : Wörter(86, 3) = "V." '(Sti.)
         Wörter(87, 1) = "XML-Teil " : Wörter(87, 2) = "pièce XML " : Wörter(87, 3) = "XML part " '(XML-Teil )
         Wörter(88, 1) = "verarbeitet" : Wörter(88, 2) = "traité" : Wörter(88, 3) = "processed" '(verarbeitet)
@@ -134,7 +134,7 @@ Partial Public Class frmZitherSprache
         Wörter(99, 1) = "Text Zeile: " : Wörter(99, 2) = "Texte de Ligne:" : Wörter(99, 3) = "Text line:" '(Text Zeile:)
         Wörter(100, 1) = "Suchen" : Wörter(100, 2) = "Recherche" : Wörter(100, 3) = "Search" '(Suchen)
         Wörter(101, 1) = "Titel" : Wörter(101, 2) = "Titre" : Wörter(101, 3) = "Title" '(Titel)
-        Wörter(102, 1) = "Komponist" : Wörter(102, 2) = "Compositeur" : Wörter(102, 3) = "Compser" '(Komponist)
+        Wörter(102, 1) = "Komponist" : Wörter(102, 2) = "Compositeur" : Wörter(102, 3) = "Composer" '(Komponist)
         Wörter(103, 1) = "Notenhöhe 1" : Wörter(103, 2) = "notes hauteur 1" : Wörter(103, 3) = "Notes high 1" '(Notenhöhe 1)
         Wörter(104, 1) = "Notenhöhe 2" : Wörter(104, 2) = "notes hauteur 2" : Wörter(104, 3) = "Notes high 2" '(Notenhöhe 2)
         Wörter(105, 1) = "Notenabstand 1" : Wörter(105, 2) = "Espacement des notes 1" : Wörter(105, 3) = "Notes spacing 1" '(Notenabstand 1)
@@ -143,7 +143,7 @@ Partial Public Class frmZitherSprache
         Wörter(108, 1) = "Schlagwahl" : Wörter(108, 2) = "choix de battu" : Wörter(108, 3) = "Clock choice" '(Schlagwahl)
         Wörter(109, 1) = "Trennlinie X" : Wörter(109, 2) = "Ligne de partage" : Wörter(109, 3) = "Parting line" '(Trennlinie X)
         Wörter(110, 1) = "Abwechs.Farbe" : Wörter(110, 2) = "Couleur alternée" : Wörter(110, 3) = "Alternating color" '(Abwechs.Farbe)
-        Wörter(111, 1) = "Akkord bei Pausen" : Wörter(111, 2) = "Accord sur pauses" : Wörter(111, 3) = "Accord sur les pauses" '(Akkord bei Pausen)
+        Wörter(111, 1) = "Akkord bei Pausen" : Wörter(111, 2) = "Accord sur pauses" : Wörter(111, 3) = "Chord at rests" '(Akkord bei Pausen)
         ' Rows 112, 191, 192 and 0 hold the same text in all three columns. Together with the
         ' other rows, every row from 0 to 192 is filled in every language column, and none is left
         ' as Nothing.
@@ -200,7 +200,7 @@ Partial Public Class frmZitherSprache
         Wörter(160, 1) = "Akkorde einfügen" : Wörter(160, 2) = "Insérer des accords" : Wörter(160, 3) = "Insert chords" '(Akkorde einfügen)
         Wörter(161, 1) = "2.Stimme einfügen" : Wörter(161, 2) = "Insérer 2ème voix" : Wörter(161, 3) = "Insert 2nd voice" '(2.Stimme einfügen)
         Wörter(162, 1) = " Noten=" : Wörter(162, 2) = " notes=" : Wörter(162, 3) = " notes=" '( Noten=)
-        Wörter(163, 1) = " Pausen=" : Wörter(163, 2) = "pauses=" : Wörter(163, 3) = " breaks=" '( Pausen=)
+        Wörter(163, 1) = " Pausen=" : Wörter(163, 2) = " pauses=" : Wörter(163, 3) = " breaks=" '( Pausen=)
         Wörter(164, 1) = "Datei-Fehler" : Wörter(164, 2) = "Erreur de fichier" : Wörter(164, 3) = "File error" '(Datei-Fehler)
         Wörter(165, 1) = "Zither-Scanner" : Wörter(165, 2) = "Scanner de cithare" : Wörter(165, 3) = "Zither scanner" '(Zither-Scanner)
         Wörter(166, 1) = ", Höhe=" : Wörter(166, 2) = ", hauteur=" : Wörter(166, 3) = ", height=" '(, Höhe=)
@@ -210,7 +210,7 @@ Partial Public Class frmZitherSprache
         Wörter(168, 1) = "Breite=" : Wörter(168, 2) = "Largeur=" : Wörter(168, 3) = "width=" '(Breite=)
         Wörter(169, 1) = ", Farbtiefe=" : Wörter(169, 2) = ", profondeur de couleur=" : Wörter(169, 3) = ", color depth=" '(, Farbtiefe=)
         Wörter(170, 1) = "Notenzeilen-Fehler " : Wörter(170, 2) = "Erreurs de ligne de notes " : Wörter(170, 3) = "Notes line errors " '(Notenzeilen-Fehler )
-        Wörter(171, 1) = " Zeilen !" : Wörter(171, 2) = " lignes!" : Wörter(171, 3) = " lignes!" '( Zeilen !)
+        Wörter(171, 1) = " Zeilen !" : Wörter(171, 2) = " lignes!" : Wörter(171, 3) = " lines!" '( Zeilen !)
         Wörter(172, 1) = "Notenblatt voll" : Wörter(172, 2) = "Partition complète" : Wörter(172, 3) = "Sheet music full" '(Notenblatt voll)
         Wörter(173, 1) = " undefiniert" : Wörter(173, 2) = " indéfini" : Wörter(173, 3) = " undefined" '( undefiniert)
         Wörter(174, 1) = "Notenlinien-Abstand = " : Wörter(174, 2) = "Espacement des lignes = " : Wörter(174, 3) = "Staff line spacing = " '(Notenlinien-Abstand = )
