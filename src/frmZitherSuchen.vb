@@ -102,7 +102,7 @@ Public Class frmZitherSuchen
             SuchDateien = System.IO.Directory.GetFiles(Pfad, "*.zit")
             SuchLänge = SuchDateien.Length - 1
             dateiNummer = 0
-            ProgressBar1.Maximum = SuchLänge
+            ProgressBar1.Maximum = Math.Max(SuchLänge, 0)
             ProgressBar1.Visible = True
 
             For zeile = 0 To SuchLänge
@@ -761,7 +761,7 @@ Public Class frmZitherSuchen
         Dim listBoxZeile As Integer
         SuchenBearbeiten = "Kategorie"
         tbxBearbeiten.Text = ""
-        For listBoxZeile = 0 To 7
+        For listBoxZeile = 0 To CheckedListBoxKategorie.Items.Count - 1
             ' Each line gets a trailing CRLF, so the fill routine reads every line back, including
             ' the last one.
             tbxBearbeiten.Text &= CheckedListBoxKategorie.Items(listBoxZeile) & vbCrLf
@@ -859,7 +859,7 @@ Public Class frmZitherSuchen
         SuchTextOrdnerAlt = StückInfoText(SuchBitSollwert, "A", 6)
         SuchBitSollwert = SuchBitSollwert And &HFFFFFF00
         CheckedListBoxOrdner.Items.Clear()
-        ProgressBar1.Maximum = SuchLänge
+        ProgressBar1.Maximum = Math.Max(SuchLänge, 0)
         ProgressBar1.Visible = True
         For NummerKompare = 0 To SuchLänge
             PfadUndDateiName = SuchDateien(NummerKompare)
