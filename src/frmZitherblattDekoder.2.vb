@@ -66,12 +66,12 @@ Partial Public Class frmZitherblattDekoder
                     ' Index setzen und zu einfügende Position neu ordnen
                     Index = 0
                     ' Copies column 2 into column 3 and inserts the click right after entry
-                    ' DekPosGefunden. Example for a click with x and y above 0: with DekArrayMax =
+                    ' DekPosGefunden. Example with no cleared entries: with DekArrayMax =
                     ' 5 and DekPosGefunden = 3, the new point becomes index 4, old entries 4 and 5
                     ' move to 5 and 6, and DekArraySaveMax = 6. If DekPosGefunden is outside
                     ' 1..DekArrayMax, nothing is inserted.
                     For n = 1 To DekArrayMax
-                        If x > 0 And y > 0 Then
+                        If Not Gelöscht(n) Then
                             Index = Index + 1
                             DekPositionX(Index, 3) = DekPositionX(n, 2)
                             DekPositionY(Index, 3) = DekPositionY(n, 2)
