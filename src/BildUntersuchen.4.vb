@@ -163,7 +163,7 @@ Partial Module BildUntersuchen
                     xLinks = CInt(yNote - (2 * NotenLinienAbstandBild))
                     If xLinks < 2 + BindebogenMindestAnzahl Then xLinks = 2 + BindebogenMindestAnzahl
                     xRechts2 = CInt(yNote + (2 * NotenLinienAbstandBild) - BindebogenMindestAnzahl)
-                    If xRechts2 > BildHöhe - 2 Then xRechts2 = BildHöhe - 2
+                    If xRechts2 > BildHöhe - 2 - BindebogenMindestAnzahl Then xRechts2 = BildHöhe - 2 - BindebogenMindestAnzahl
                     'Nach links/oben suchen
                     StartOberenten = XHoch
                     StartUnterNoten = StartOberenten + NotenzeilenSuchbreite

@@ -207,7 +207,7 @@ Partial Module BildUntersuchen
                 ' The locked area is the box widened by AkkordSperrRandx and AkkordSperrRandy.
                 ' These bounds must stay inside PixelGesperrt, or indexing throws.
                 For Akk2 = AkkordyMin - AkkordSperrRandy To AkkordyMax + AkkordSperrRandy
-                    For Akk1 = AkkordxMin - AkkordSperrRandx To AkkordxMax + AkkordSperrRandx
+                    For Akk1 = Math.Max(0, AkkordxMin - AkkordSperrRandx) To AkkordxMax + AkkordSperrRandx
                         ' Or &H8 sets one flag bit and keeps any bits already set on the pixel.
                         PixelGesperrt(Akk1, Akk2) = PixelGesperrt(Akk1, Akk2) Or &H8
                     Next
