@@ -446,7 +446,7 @@ Module ScanKorrekturen
                         ' field 7 within 30 px. Value 0 is not checked here.
                         Case -2, -1, 1
                             hat_NotenInNachbarschaft = False
-                            For j As Integer = i + 1 To i + 4
+                            For j As Integer = i + 1 To Math.Min(i + 4, BildNotenBildMax)
                                 If BildNotenBild(BildSort(j), 5) <> 0 Then
                                     Select Case BildNotenBild(BildSort(j), 4)
                                         Case 2 To 32
@@ -665,7 +665,7 @@ Module ScanKorrekturen
                         ' value 2 to 32 within 2 px is removed as a duplicate. The first such
                         ' entry farther away ends the search, and entries with field 5 <> 0 are
                         ' passed over.
-                        For k As Integer = i + 1 To i + 5
+                        For k As Integer = i + 1 To Math.Min(i + 5, BildNotenBildMax)
                             If BildNotenBild(BildSort(k), 5) = 0 Then
                                 If BildNotenBild(BildSort(k), 4) >= 2 And BildNotenBild(BildSort(k), 4) <= 32 Then
                                     If Math.Abs(BildNotenBild(BildSort(k), 2) - BildNotenBild(BildSort(i), 2)) <= 2 Then
@@ -891,7 +891,7 @@ Module ScanKorrekturen
                     n0Sum = n0(1) + n0(2) + n0(3)
                     If n0Sum > 0 Then nMitComplett = (nSum(1) + nSum(2) + nSum(3)) / n0Sum
                     For i = ptAnfangZeileSort To ptEndeZeileSort
-                        If BildNotenBild(BildSort(n), 1) > 0 Then
+                        If BildNotenBild(BildSort(i), 1) > 0 Then
                             If BildNotenBild(BildSort(i), 5) <> 0 Then
 
                             End If
