@@ -98,9 +98,9 @@ Partial Module SubRoutinen
         pktZ = kompletDateiname.LastIndexOf("\")
         str3 = kompletDateiname.LastIndexOf("_")
         pktU = kompletDateiname.LastIndexOf(".")
-        If pktZ >= 0 And pktU > 0 Then
-            ' For "C:\x\Lied_Anna.txt" this gives file "Lied_Anna" and person "Anna". The dot must
-            ' come after the last backslash, or the length is negative and Substring throws.
+        If pktZ >= 0 And pktU > pktZ Then
+            ' For "C:\x\Lied_Anna.txt" this gives file "Lied_Anna" and person "Anna". A dot only
+            ' before the last backslash is no extension.
             EinstellungVonDateiName = kompletDateiname.Substring(pktZ + 1, pktU - pktZ - 1)
             If str3 > pktZ Then
                 EinstellungVonPersonName = kompletDateiname.Substring(str3 + 1, pktU - str3 - 1)
