@@ -55,6 +55,7 @@ Partial Module BildUntersuchen
                         ' The scan starts 2 pixels past the stem end in column 7 and runs back
                         ' toward the stem start of the note chosen by HalsAnfangSuchen. Flags are
                         ' therefore met from the stem end inward.
+                        Schwarz = BildOhneLinien(y_Note, AbstandY_HalsHaupt) <= SchwelleSchwarzWeiss
                         For Y = AbstandY_HalsHaupt To BindestrichAufLinieYU Step -1
                             SchwarzZ = Schwarz
                             If BildOhneLinien(y_Note, Y) <= SchwelleSchwarzWeiss Then
@@ -126,6 +127,7 @@ Partial Module BildUntersuchen
                         AbstandY_HalsHaupt = HalsArray(NT, 7) + VorneHals
                         AbstandYAlt = AbstandY_HalsHaupt
                         BindestrichAufLinieYU = HalsArray(Anfang, 6)
+                        Schwarz = BildOhneLinien(y_Note, AbstandY_HalsHaupt) <= SchwelleSchwarzWeiss
                         For Y = AbstandY_HalsHaupt To BindestrichAufLinieYU Step -1
                             SchwarzZ = Schwarz
                             If BildOhneLinien(y_Note, Y) <= SchwelleSchwarzWeiss Then
