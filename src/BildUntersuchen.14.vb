@@ -84,6 +84,7 @@ Partial Module BildUntersuchen
         ' from it, then searches each symbol group in a fixed order and rebuilds the note sheet.
         Dim j, Von, Bis As Integer
         Dim Zeit As Single
+        Dim eingabeWert As Double
 
         ' Arrays löschen
         Array.Clear(HalsArray, 0, HalsArray.Length)
@@ -101,11 +102,11 @@ Partial Module BildUntersuchen
         ZeilenAusgabeBis = 0
 
         ' vorbereiten für Benutzer-Auswahl
-        If ZitherScanner.tbxZeilenWahlVon.Text > "0" Then
-            ZeilenAusgabeVon = ZitherScanner.tbxZeilenWahlVon.Text
+        If ZitherScanner.tbxZeilenWahlVon.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxZeilenWahlVon.Text, eingabeWert) Then
+            ZeilenAusgabeVon = CInt(eingabeWert)
         End If
-        If ZitherScanner.tbxZeilenWahlBis.Text > "0" Then
-            ZeilenAusgabeBis = ZitherScanner.tbxZeilenWahlBis.Text
+        If ZitherScanner.tbxZeilenWahlBis.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxZeilenWahlBis.Text, eingabeWert) Then
+            ZeilenAusgabeBis = CInt(eingabeWert)
             If ZeilenAusgabeVon = 0 Then ZeilenAusgabeVon = 1
         End If
         If ZeilenAusgabeBis < ZeilenAusgabeVon Then ZeilenAusgabeBis = ZeilenAusgabeVon
@@ -253,7 +254,7 @@ Partial Module BildUntersuchen
 
 
                     ' Test: Korrekturfaktor für das Suchen
-                    If ZitherScanner.tbxKorrFaktorSuchen.Text > "0" Then KorrFaktorSuchGenauigkeit = ZitherScanner.tbxKorrFaktorSuchen.Text
+                    If ZitherScanner.tbxKorrFaktorSuchen.Text > "0" AndAlso Double.TryParse(ZitherScanner.tbxKorrFaktorSuchen.Text, eingabeWert) Then KorrFaktorSuchGenauigkeit = CSng(eingabeWert)
 
                     ' Probelauf fertig
                     Probelauf = False
