@@ -642,6 +642,7 @@ Partial Module BildUntersuchen
 							' Pitch classes are counted on 1..12; a flat below 1 wraps, e.g. 1 - 1
 							' = 0 becomes 12.
 							If Spalte1 < 1 Then Spalte1 = Spalte1 + 12
+							If Spalte1 > 12 Then Spalte1 = Spalte1 - 12
 							XML_TaktBassNoten(Spalte1) += 1
 						End If
 
