@@ -284,6 +284,7 @@ Partial Module XMLRoutinen
                                 XML_NotenWertSave(index) = BindeBogenWert
                                 XML_DiverseWerteÜbernehmen(BindeBogenNummerBass, index)
                                 XML_BindebogenSave(index) = 0
+                                XML_BindebogenSave(BindeBogenNummerBass) = 0
                                 ZwischenWert = BindeBogenNummerBass
                             Case Else
                                 ZwischenWert = 0
