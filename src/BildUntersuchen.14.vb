@@ -222,7 +222,7 @@ Partial Module BildUntersuchen
                             ' line slope exceeds 0.02. Answering No ends the whole analysis.
                             If Math.Abs(NotenZeileSchrägeDurchschnitt) > 0.02 Then
                                 If MsgBox(frmZitherSprache.UebersetzenSatz("Die Akkorde können bei diesem schrägen Notenblatt nicht sicher erkannt werden !") & vbNewLine &
-                                        frmZitherSprache.UebersetzenSatz("Trotzdem weiter machen ?"), vbCritical + vbYesNo + vbQuestion, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = vbNo Then Exit Sub
+                                        frmZitherSprache.UebersetzenSatz("Trotzdem weiter machen ?"), vbYesNo + vbQuestion, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = vbNo Then Exit Sub
                             End If
                         End If
                     Else

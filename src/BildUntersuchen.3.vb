@@ -211,7 +211,7 @@ Partial Module BildUntersuchen
         If FalscheHalsProzent > FehlendeNoten Then ' Prozentsatz
             ' Time spent waiting for the answer is added to WarteZeiten.
             GestartZeit = CSng(DateAndTime.Timer)
-            If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Chornoten richtig?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then
+            If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Chornoten richtig?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then
                 ScannerNotenTyp = 2 ' 03-06 bewusst
             Else
                 ScannerNotenTyp = 1 ' 03-05 bewusst

@@ -327,11 +327,11 @@ Partial Module BildUntersuchen
                         Wartezeit = CSng(DateAndTime.Timer)
                         ' Yes stores the answer so later calls skip this question. No resets
                         ' AkkordBereich to 0, which leads to the manual choice below.
-                        If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Akkord Lage oben richtig?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then AkkordBereichNachfrage = 1 Else AkkordBereich = 0
+                        If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Akkord Lage oben richtig?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then AkkordBereichNachfrage = 1 Else AkkordBereich = 0
                         WarteZeiten = WarteZeiten + (DateAndTime.Timer - Wartezeit)
                     Case 2
                         Wartezeit = CSng(DateAndTime.Timer)
-                        If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Akkord Lage unten richtig?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then AkkordBereichNachfrage = 2 Else AkkordBereich = 0
+                        If MsgBox(frmZitherSprache.UebersetzenSatz("Ist Akkord Lage unten richtig?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = MsgBoxResult.Yes Then AkkordBereichNachfrage = 2 Else AkkordBereich = 0
                         WarteZeiten = WarteZeiten + (DateAndTime.Timer - Wartezeit)
                 End Select
 
@@ -339,16 +339,16 @@ Partial Module BildUntersuchen
                     Wartezeit = CSng(DateAndTime.Timer)
                     ' OkCancel (1) Or AbortRetryIgnore (2) gives the value 3, which is
                     ' YesNoCancel, so this dialog returns Yes, No or Cancel as tested below.
-                    WartezeitInt = CInt(MsgBox(frmZitherSprache.UebersetzenSatz("Akkord Lage nicht definiert!") + vbCrLf + frmZitherSprache.UebersetzenSatz("Ja=oben , Nein=unten , Abbrechen=keine Akkorde"), MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")))
+                    WartezeitInt = CInt(MsgBox(frmZitherSprache.UebersetzenSatz("Akkord Lage nicht definiert!") + vbCrLf + frmZitherSprache.UebersetzenSatz("Ja=oben , Nein=unten , Abbrechen=keine Akkorde"), MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")))
                     If WartezeitInt = MsgBoxResult.Yes Then
                         AkkordBereichNachfrage = 1
-                        WartezeitKursiv = CInt(MsgBox(frmZitherSprache.UebersetzenSatz("Sind die Akkorde kursiv ?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")))
+                        WartezeitKursiv = CInt(MsgBox(frmZitherSprache.UebersetzenSatz("Sind die Akkorde kursiv ?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")))
                         If WartezeitKursiv = MsgBoxResult.Yes Then AkkordSchräge = AkkordKursivSchräge Else AkkordSchräge = 0
                     End If
 
                     If WartezeitInt = MsgBoxResult.No Then 'IstAkkordunten
                         AkkordBereichNachfrage = 2
-                        WartezeitKursiv = CInt(MsgBox(frmZitherSprache.UebersetzenSatz("Sind die Akkorde kursiv ?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")))
+                        WartezeitKursiv = CInt(MsgBox(frmZitherSprache.UebersetzenSatz("Sind die Akkorde kursiv ?"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Scanner")))
                         If WartezeitKursiv = MsgBoxResult.Yes Then AkkordSchräge = AkkordKursivSchräge Else AkkordSchräge = 0
                     End If
 

@@ -170,7 +170,7 @@ Partial Module XMLRoutinen
             ' "" means not yet asked. The stored "ja" or "nein" keeps later calls from asking
             ' again.
             If XML_BindeBogenErsetzen = "" Then
-                If MsgBox(BindeBogenProMP & frmZitherSprache.UebersetzenSatz(" nicht nötige Bindebögen !") & vbNewLine & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Sollen die Bindebögen durch Verlängern der Noten entfernt werden?"), CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
+                If MsgBox(BindeBogenProMP & frmZitherSprache.UebersetzenSatz(" nicht nötige Bindebögen !") & vbNewLine & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Sollen die Bindebögen durch Verlängern der Noten entfernt werden?"), CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
                     XML_BindeBogenErsetzen = "ja"
                 Else
                     XML_BindeBogenErsetzen = "nein"
@@ -354,7 +354,7 @@ Partial Module XMLRoutinen
             If XML_ProzentPausen > PausenGrenze Then
 
                 If XML_PausenErsetzen = "" Then
-                    If MsgBox(XML_ProzentPausen & frmZitherSprache.UebersetzenSatz("%  vom Stück sind Pausen !") & vbNewLine & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Sollen die Pausen durch Verlängern der Noten entfernt werden?"), CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
+                    If MsgBox(XML_ProzentPausen & frmZitherSprache.UebersetzenSatz("%  vom Stück sind Pausen !") & vbNewLine & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Sollen die Pausen durch Verlängern der Noten entfernt werden?"), CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
                         XML_PausenErsetzen = "ja"
                         ' This warning does not change the answer, and XML_PausenErsetzen stays
                         ' "ja".

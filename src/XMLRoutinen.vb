@@ -188,7 +188,7 @@ Partial Module XMLRoutinen
         If XML_ParallelNoten1Prozent + XML_ParallelNoten2Prozent > 30 Then
             If MsgBox(frmZitherSprache.UebersetzenSatz("Es sind sehr viele Noten in der gleichen Stimme parallel !") & vbNewLine &
                       "St.1=" & XML_ParallelNoten1Prozent & "%, St.2=" & XML_ParallelNoten2Prozent & "%" & vbNewLine & vbNewLine &
-                      frmZitherSprache.UebersetzenSatz("--> Wollen sie die Stimmen aufteilen ?"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
+                      frmZitherSprache.UebersetzenSatz("--> Wollen sie die Stimmen aufteilen ?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
                 Call XML_StimmenAufteilen()
 
                 If XML_Abbruch = True Then
@@ -208,7 +208,7 @@ Partial Module XMLRoutinen
         If XML_AnzahlTaktartWechsel > 4 Then
             If MsgBox(CStr(XML_AnzahlTaktartWechsel) & frmZitherSprache.UebersetzenSatz(" Taktartwechsel vorhanden !") & vbNewLine &
               frmZitherSprache.UebersetzenSatz("--> Soll auf offenen Takt (1/1) geschaltet werden ?"),
-              MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.No Then
+              MsgBoxStyle.YesNo + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.No Then
                 XML_AnzahlTaktartWechsel = 0
             End If
         Else
@@ -233,7 +233,7 @@ Partial Module XMLRoutinen
             If MsgBox(frmZitherSprache.UebersetzenSatz("Es sind mehrere Noten in der gleichen Stimme parallel !") & vbNewLine &
                    "St.1=" & XML_ParallelNoten1Prozent & "%, St.2=" & XML_ParallelNoten2Prozent & "%" & vbNewLine & vbNewLine &
                    frmZitherSprache.UebersetzenSatz("--> Sollen die überzähligen parallelen Noten entfernt werden?"),
-                   MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
+                   MsgBoxStyle.YesNo + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Meldung")) = MsgBoxResult.Yes Then
                 Call XML_ParalleleNotenEntfernen()
 
                 ' Removing notes changes the note sheet, so rests, ties and the image are built
@@ -267,7 +267,7 @@ Partial Module XMLRoutinen
         If XML_FehlerMeldung = "zu hoch" Then
             If MsgBox(frmZitherSprache.UebersetzenSatz("XML-Noten sind oben ausser dem Bereich des Zither-Programms!") & vbNewLine &
                frmZitherSprache.UebersetzenSatz("--> Die Noten werden nach 'Abbrechen' rot angezeigt"),
-               MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Fehler")) = MsgBoxResult.Cancel Then
+               MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Fehler")) = MsgBoxResult.Cancel Then
                 Call FehlerzeileObenZeigen()
                 Exit Sub
             End If
@@ -276,7 +276,7 @@ Partial Module XMLRoutinen
         If XML_FehlerMeldung = "zu tief" Then
             If MsgBox(frmZitherSprache.UebersetzenSatz("XML-Noten sind unten ausser dem Bereich des Zither-Programms!") & vbNewLine &
                frmZitherSprache.UebersetzenSatz("--> Die Noten werden nach 'Abbrechen' rot angezeigt"),
-               MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Fehler")) = MsgBoxResult.Cancel Then
+               MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("XML-Fehler")) = MsgBoxResult.Cancel Then
                 Call FehlerzeileObenZeigen()
                 Exit Sub
             End If

@@ -137,7 +137,7 @@ Partial Module ZitherBlatt
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Taktwert ist falsch !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
-				MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
+				MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
 
 			If Anwort = vbCancel Then
 				Abbruch = True
@@ -151,7 +151,7 @@ Partial Module ZitherBlatt
 				(frmZitherSprache.UebersetzenSatz("Takt-Anfang und Ende nicht auf der gleichen Taktart !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Die neue Taktart bestimmt das Takt-Mass vom ganzen Takt") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
-				MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
+				MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
 
 			If Anwort = vbCancel Then
 				Abbruch = True
@@ -265,7 +265,7 @@ Partial Module ZitherBlatt
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Taktwert ist falsch !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
-				MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
+				MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
 
 			If Anwort = vbCancel Then
 				Abbruch = True
@@ -278,7 +278,7 @@ Partial Module ZitherBlatt
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Takt-Anfang und Ende nicht auf der gleichen Taktart !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
-				MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
+				MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
 
 			If Anwort = vbCancel Then
 				Abbruch = True
@@ -391,7 +391,7 @@ Partial Module ZitherBlatt
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Pausen werden in der 2. Stimme eingefügt !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
-				MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
+				MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle"))
 
 			If Anwort = vbCancel Then Abbruch = True
 		End If
@@ -486,7 +486,7 @@ Partial Module ZitherBlatt
 				If XML_AutomatBetrieb = False Then
 					If MsgBox(frmZitherSprache.UebersetzenSatz("Verdächtige Vorzeichen !") & vbNewLine _
 							& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Zeichen sind nach 'Abbrechen' rot markiert !"), _
-							MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle")) = MsgBoxResult.Cancel Then
+							MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle")) = MsgBoxResult.Cancel Then
 						Call FehlerzeileObenZeigen()
 						Abbruch = True
 					End If

@@ -103,7 +103,7 @@ Partial Module ZitherBlatt
             If XML_AutomatBetrieb = False Then
                 ' The marks are already set at this point. Only Cancel moves entries and sets
                 ' Abbruch; OK returns with the layout unchanged.
-                If MsgBox(frmZitherSprache.UebersetzenSatz("Noten oder Zeichen aufeinander !") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Zeichen sind nach 'Abbrechen' rot markiert !"), MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle")) = MsgBoxResult.Cancel Then
+                If MsgBox(frmZitherSprache.UebersetzenSatz("Noten oder Zeichen aufeinander !") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Zeichen sind nach 'Abbrechen' rot markiert !"), MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle")) = MsgBoxResult.Cancel Then
                     For i = 1 To pNotenBildMax
                         If NotenBildFehler(Sort(i)) = "Auf2" Then
 
@@ -275,7 +275,7 @@ Partial Module ZitherBlatt
         If i <= pNotenBildMax Or WiederholVorn <> 0 Then
             If FehlerString <> "" Then
                 If XML_AutomatBetrieb = False Then
-                    If MsgBox(FehlerString & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Zeichen sind nach 'Abbrechen' rot markiert !"), MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle")) = MsgBoxResult.Cancel Then
+                    If MsgBox(FehlerString & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Zeichen sind nach 'Abbrechen' rot markiert !"), MsgBoxStyle.OkCancel + MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Notenblatt-Kontrolle")) = MsgBoxResult.Cancel Then
                         ' Cancel only sets Abbruch. Unlike the overlap check, no entries are
                         ' moved.
                         Abbruch = True

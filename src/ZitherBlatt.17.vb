@@ -139,7 +139,7 @@ Partial Module ZitherBlatt
         If TaktFehler And EinAus = "ein" Then
             Anwort = MsgBox(frmZitherSprache.UebersetzenSatz("Taktwert ist falsch !") & vbNewLine _
                 & frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
-                MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Blatt Problem"))
+                MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, frmZitherSprache.UebersetzenWort("Zither-Blatt Problem"))
             If Anwort = MsgBoxResult.Cancel Then
                 Abbruch = True
             End If

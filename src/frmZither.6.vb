@@ -26,20 +26,20 @@ Partial Friend Class frmZither
         ' click.
         If ZitherBlattAktiv = True Then
             If TaktNummerAnzeige > 0 Then
-                b = MsgBox(frmZitherSprache.UebersetzenSatz("Taktnummerierung eingeschalten!"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Zitherblatt"))
+                b = MsgBox(frmZitherSprache.UebersetzenSatz("Taktnummerierung eingeschalten!"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Zitherblatt"))
                 If b = vbCancel Then Exit Sub
             End If
             ' Printer orientation and drawing orientation differ. After the dialog, the flag is
             ' read again from the document's page settings, and printing goes on without a second
             ' check.
             If DruckenQuerZitherblatt = True And ZeichnenQuer = False Then
-                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Druckereinstellung öffnen?"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Druckereinstellung öffnen?"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
                 If b = vbCancel Then Exit Sub
                 PrintZitherblattDialog.ShowDialog()
                 DruckenQuerZitherblatt = PrintZitherblatt.DefaultPageSettings.Landscape
             End If
             If DruckenQuerZitherblatt = False And ZeichnenQuer = True Then
-                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Hochformat gestellt!") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Druckereinstellung öffnen?"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Hochformat gestellt!") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Druckereinstellung öffnen?"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
                 If b = vbCancel Then Exit Sub
                 PrintZitherblattDialog.ShowDialog()
                 DruckenQuerZitherblatt = PrintZitherblatt.DefaultPageSettings.Landscape
@@ -50,7 +50,7 @@ Partial Friend Class frmZither
         End If
         If NotenBlattAktiv = True Then
             If DruckenQuer = True Then
-                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
                 If b = vbCancel Then Exit Sub
             End If
             ' The note-sheet printer is prepared before each preview or print.
@@ -59,7 +59,7 @@ Partial Friend Class frmZither
         End If
         If RasterBlattAktiv = True Then
             If DruckenQuer = True Then
-                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+                b = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
                 If b = vbCancel Then Exit Sub
             End If
             If DruckVorschauEin = 1 Then PrintPreviewRasterblatt.ShowDialog() Else PrintRasterblatt.Print()
@@ -166,7 +166,7 @@ Partial Friend Class frmZither
         StückZähler = 0
         Blatt = 1
         If DruckenQuer = True Then
-            Mitteilung = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+            Mitteilung = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
             If Mitteilung = vbCancel Then Exit Sub
         End If
         If DruckVorschauEin = 1 Then PrintPreviewStückListe.ShowDialog() Else PrintStückListe.Print()
@@ -181,7 +181,7 @@ Partial Friend Class frmZither
         StückZähler = 0
         Blatt = 1
         If DruckenQuer = True Then
-            Mitteilung = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbCritical + vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+            Mitteilung = MsgBox(frmZitherSprache.UebersetzenSatz("Der Drucker ist auf Querformat gestellt!"), vbQuestion + vbOKCancel, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
             If Mitteilung = vbCancel Then Exit Sub
         End If
         If DruckVorschauEin = 1 Then PrintPreviewStückListe.ShowDialog() Else PrintStückListe.Print()
@@ -278,7 +278,7 @@ Partial Friend Class frmZither
             ' NotenTexteLesen may leave its file open when it fails; FileClose closes all files
             ' opened with FileOpen.
             FileClose()
-            If MsgBox(NotenTextDateiName & frmZitherSprache.UebersetzenSatz("  nicht gefunden!") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Wollen sie die Texte neu eingeben?"), vbQuestion + vbYesNo + vbCritical, frmZitherSprache.UebersetzenWort("Noten-Text Fehler")) = vbYes Then
+            If MsgBox(NotenTextDateiName & frmZitherSprache.UebersetzenSatz("  nicht gefunden!") & vbNewLine & frmZitherSprache.UebersetzenSatz("--> Wollen sie die Texte neu eingeben?"), vbQuestion + vbYesNo, frmZitherSprache.UebersetzenWort("Noten-Text Fehler")) = vbYes Then
                 ' On Yes, the editor starts from the text already in memory.
                 TextBox_NotenText.Text = NotenText_Text
                 TextBox_NotenText.Visible = True

@@ -488,7 +488,7 @@ Partial Public Class frmZitherblattDekoder
 		BearbeitenComboxUnsichtbar()
 		' Instruments with a second string range only get a warning; OK continues anyway.
 		If Bereich2EndeSaite(DekInstrumentNummer) > 0 Then
-			If MsgBox("Dieses Instrument hat 2 Saitenbereiche und kann noch nicht vollständig bearbeitet werden!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, "Noten-Generator-Fehler") = MsgBoxResult.Cancel Then Exit Sub
+			If MsgBox("Dieses Instrument hat 2 Saitenbereiche und kann noch nicht vollständig bearbeitet werden!", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, "Noten-Generator-Fehler") = MsgBoxResult.Cancel Then Exit Sub
 		End If
 		' Marks a check started from the menu. Part number, time and key are computed, in this
 		' order, before the data check.
