@@ -566,6 +566,7 @@ Module SubroutinenDrucken
                                     yPosNotenL1 - i * NotenLinienAbstand)
             End If
         Next i
+        StiftNotenlinien.Dispose()
 
     End Sub
 
@@ -761,6 +762,7 @@ Module SubroutinenDrucken
             End Select
 
         Next i
+        StiftZahlen.Dispose() : BrushZahlen.Dispose() : FontZahlen.Dispose()
 
     End Sub
 
@@ -838,6 +840,7 @@ Module SubroutinenDrucken
                 End Select
             End If
         Next i
+        StiftZahlen.Dispose() : BrushZahlen.Dispose() : FontZahlen.Dispose()
 
     End Sub
 
@@ -861,6 +864,7 @@ Module SubroutinenDrucken
         For i = 1 To ZeilenZahl
             e.Graphics.DrawString(CStr(i), FontZahlen, BrushZahlen, NotenBlattLinkerRand + 9, ZeileYDrucker(i) + NotenPosY(19) - 13)
         Next
+        FontZahlen.Dispose() : BrushZahlen.Dispose()
 
     End Sub
 
@@ -940,6 +944,7 @@ Module SubroutinenDrucken
                 e.Graphics.DrawString(StimmeBezeichnung2 & " " & Stimmeart, FontStimme, Brushes.Black, NotenBlattLinkerRand + TitelX, ObererRand + 24)
             End If
         End If
+        FontTitel.Dispose() : FontKomponist.Dispose() : FontStimme.Dispose()
 
     End Sub
 
@@ -960,6 +965,7 @@ Module SubroutinenDrucken
             e.Graphics.DrawString(DateiName & "     (" & SoftwareName & ")", FontFusszeile, Brushes.Black,
                               NotenBlattLinkerRand, FussZeileY)
         End If
+        FontFusszeile.Dispose()
 
     End Sub
 
@@ -1129,6 +1135,7 @@ Module SubroutinenDrucken
             y2 = (RasterArrayY(RasterArrayA + 1) - DruckBereichsAnfangY) * mm
             e.Graphics.DrawLine(penK, x1, y1, x2, y2)
         Next RasterArrayA
+        penR.Dispose() : penT.Dispose() : penK.Dispose() : BrushB.Dispose() : Schrift12.Dispose() : Schrift12Bold.Dispose()
 
     End Sub
 
@@ -1252,6 +1259,7 @@ Module SubroutinenDrucken
             StückTitel = ""
             Blatt = 1
         End If
+        schrift.Dispose() : schrift2.Dispose()
 
     End Sub
 

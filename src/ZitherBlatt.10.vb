@@ -172,6 +172,7 @@ Partial Module ZitherBlatt
         Else
             e.Graphics.DrawString(DateiName + "     (" + SoftwareName + ")", MeinFont9, Brushes.Black, ZBLinkerRand - OffsetBlatt2 - DruckBereichsAnfangX + 5, I)
         End If
+        MeinFont9.Dispose()
 
     End Sub
 
