@@ -127,9 +127,8 @@ Partial Module BildUntersuchen
             If akkGriff = False Then AkkBogenPunkte(i - 1, 6) = 0
         Next i
         akkBogenLR = 0
-        ' k and ix collect the lowest and highest column 3 of the kept rows; the start value 2000
-        ' assumes coordinates below 2000.
-        k = 2000 : ix = 0
+        ' k and ix collect the lowest and highest column 3 of the kept rows.
+        k = Integer.MaxValue : ix = 0
         For i = 1 To AkkBogenPunkteMax
             If AkkBogenPunkte(i, 6) > 0 Then
                 akkBogenLR = akkBogenLR + 1

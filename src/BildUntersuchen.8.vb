@@ -29,7 +29,7 @@ Partial Module BildUntersuchen
 
         ' Akkord oberer und untere Grenzen bestimmen
 
-        AkkordyMin = 2000
+        AkkordyMin = BildHöhe
         AkkordyMax = 0
         For AkkordNummer = 1 To AkkordMasseMax
             If AkkordMasse(AkkordNummer, 2) < AkkordyMin Then AkkordyMin = AkkordMasse(AkkordNummer, 2)
@@ -38,7 +38,7 @@ Partial Module BildUntersuchen
 
         ' Akkord linke und rechte Grenzen bestimmen
 
-        AkkordxMin = 2000
+        AkkordxMin = BildBreite
         AkkordxMax = 0
         For AkkordNummer = 1 To AkkordMasseMax
             If AkkordMasse(AkkordNummer, 1) < AkkordxMin Then AkkordxMin = AkkordMasse(AkkordNummer, 1)
@@ -51,7 +51,7 @@ Partial Module BildUntersuchen
 
         ' Korrekte linke und rechte Grenzen bei kursiven Akkorden
 
-        AkkordxMinKorr = 2000
+        AkkordxMinKorr = BildBreite
         AkkordxMaxKorr = 0
         For AkkordNummer = 1 To AkkordMasseMax
             ' Shifts each x by AkkordSchräge times its distance below the top row, so slanted
@@ -439,7 +439,7 @@ Partial Module BildUntersuchen
                 ' it processed. The loop therefore ends after at most one pass per chord in the
                 ' row.
                 Do
-                    AkkordMin = 2000
+                    AkkordMin = Integer.MaxValue
                     Akkord1Min = 0
                     For Akkord = Akkordy1 To Akkordy2  ' noch nicht bearbeiteten Akkord mit kleinster x-Position suchen
                         If AkkordySort(Akkord) = 0 Then
