@@ -448,7 +448,7 @@ Public Class frmZitherSuchen
         ' and "2: Österreich" gives "Österreic" (9 characters).
         guellLänge = 10 + txtLängeKorr
         guellS = 8  '8=Kategorie-Start
-        For guellK = 0 To 7     'bit 8 bis bit 15
+        For guellK = 0 To CheckedListBoxKategorie.Items.Count - 1     'bit 8 bis bit 15
             guellA = guellS + guellK
             If (divFunkt And 2 ^ guellA) > 0 Then
                 infoText = CheckedListBoxKategorie.Items(guellK)
@@ -476,7 +476,7 @@ Public Class frmZitherSuchen
         StückInfoText = StückInfoText & "* "
         guellLänge = 3 + txtLängeKorr
         guellS = 16         '16=Land-Start
-        For guellK = 0 To 5     'bit 16 bis bit 21
+        For guellK = 0 To CheckedListBoxLand.Items.Count - 1     'bit 16 bis bit 21
             guellA = guellS + guellK
             If (divFunkt And 2 ^ guellA) > 0 Then
                 infoText = CheckedListBoxLand.Items(guellK)
@@ -501,7 +501,7 @@ Public Class frmZitherSuchen
         StückInfoText = StückInfoText & "* "
         guellLänge = 3 + txtLängeKorr
         guellS = 22         '22=Region-Start
-        For guellK = 0 To 5     'bit 22 bis bit 27
+        For guellK = 0 To CheckedListBoxRegion.Items.Count - 1     'bit 22 bis bit 27
             guellA = guellS + guellK
             If (divFunkt And 2 ^ guellA) > 0 Then
                 infoText = CheckedListBoxRegion.Items(guellK)
@@ -526,7 +526,7 @@ Public Class frmZitherSuchen
         StückInfoText = StückInfoText & "* "
         guellLänge = 3 + txtLängeKorr       'Add die Anlass-Länge 3
         guellS = 28         '28=Anlass-Start
-        For guellK = 0 To 5     'bit 28 bis bit 33
+        For guellK = 0 To CheckedListBoxAnlass.Items.Count - 1     'bit 28 bis bit 33
             guellA = guellS + guellK
             If (divFunkt And 2 ^ guellA) > 0 Then
                 infoText = CheckedListBoxAnlass.Items(guellK)
@@ -552,8 +552,8 @@ Public Class frmZitherSuchen
     End Function
 
     ''' <summary>
-    ''' Mirrors SuchBitIstwert into the four lists. Every item index 0 to 7, 0 to 5, 0 to 5 and 0 to
-    ''' 2 is set or cleared, so the lists must hold at least that many items.
+    ''' Mirrors SuchBitIstwert into the four lists. Each item up to 8, 6, 6 and 3 per list is set or
+    ''' cleared; a list read with fewer lines has fewer items.
     ''' </summary>
     Public Sub IstBitAnzeigen()
         Dim guellK As Integer
@@ -561,7 +561,7 @@ Public Class frmZitherSuchen
         Dim guellS As Integer  '  Start
 
         guellS = 8  '8=Kategorie-Start
-        For guellK = 0 To 7     'bit 8 bis bit 15
+        For guellK = 0 To CheckedListBoxKategorie.Items.Count - 1     'bit 8 bis bit 15
             guellA = guellS + guellK
             If (SuchBitIstwert And 2 ^ guellA) > 0 Then
                 CheckedListBoxKategorie.SetItemChecked(guellK, True)
@@ -570,7 +570,7 @@ Public Class frmZitherSuchen
             End If
         Next guellK
         guellS = 16         '16=Land-Start
-        For guellK = 0 To 5     'bit 16 bis bit 21
+        For guellK = 0 To CheckedListBoxLand.Items.Count - 1     'bit 16 bis bit 21
             guellA = guellS + guellK
             If (SuchBitIstwert And 2 ^ guellA) > 0 Then
                 CheckedListBoxLand.SetItemChecked(guellK, True)
@@ -579,7 +579,7 @@ Public Class frmZitherSuchen
             End If
         Next guellK
         guellS = 22         '22=Region-Start
-        For guellK = 0 To 5     'bit 22 bis bit 27
+        For guellK = 0 To CheckedListBoxRegion.Items.Count - 1     'bit 22 bis bit 27
             guellA = guellS + guellK
             If (SuchBitIstwert And 2 ^ guellA) > 0 Then
                 CheckedListBoxRegion.SetItemChecked(guellK, True)
@@ -588,7 +588,7 @@ Public Class frmZitherSuchen
             End If
         Next guellK
         guellS = 28         '28=Anlass-Start
-        For guellK = 0 To 2     'bit 28 bis bit 30
+        For guellK = 0 To CheckedListBoxAnlass.Items.Count - 1     'bit 28 bis bit 30
             guellA = guellS + guellK
             If (SuchBitIstwert And 2 ^ guellA) > 0 Then
                 CheckedListBoxAnlass.SetItemChecked(guellK, True)
@@ -775,7 +775,7 @@ Public Class frmZitherSuchen
         Dim listBoxZeile As Integer
         SuchenBearbeiten = "Land"
         tbxBearbeiten.Text = ""
-        For listBoxZeile = 0 To 5
+        For listBoxZeile = 0 To CheckedListBoxLand.Items.Count - 1
             tbxBearbeiten.Text &= CheckedListBoxLand.Items(listBoxZeile) & vbCrLf
         Next
         tbxBearbeiten.Enabled = True
@@ -787,7 +787,7 @@ Public Class frmZitherSuchen
         Dim listBoxZeile As Integer
         SuchenBearbeiten = "Region"
         tbxBearbeiten.Text = ""
-        For listBoxZeile = 0 To 5
+        For listBoxZeile = 0 To CheckedListBoxRegion.Items.Count - 1
             tbxBearbeiten.Text &= CheckedListBoxRegion.Items(listBoxZeile) & vbCrLf
         Next
         tbxBearbeiten.Enabled = True
@@ -799,7 +799,7 @@ Public Class frmZitherSuchen
         Dim listBoxZeile As Integer
         SuchenBearbeiten = "Anlass"
         tbxBearbeiten.Text = ""
-        For listBoxZeile = 0 To 2
+        For listBoxZeile = 0 To CheckedListBoxAnlass.Items.Count - 1
             tbxBearbeiten.Text &= CheckedListBoxAnlass.Items(listBoxZeile) & vbCrLf
         Next
         tbxBearbeiten.Enabled = True
