@@ -155,6 +155,9 @@ Partial Module SubRoutinen
             End If
             Exit Sub
         End If
+        Dim NotenBildVorher(,) As Short = NotenBild.Clone()
+        Dim SortVorher() As Short = Sort.Clone()
+        Dim pNotenBildMaxVorher As Short = pNotenBildMax
         z = pNotenBildMax + 1
         For y = 1 To pNotenBildMax
             Zeile = NotenBild(Sort(y), 1)
@@ -245,6 +248,9 @@ Partial Module SubRoutinen
                                     Else
                                         TransponierenKontrolleMisslungen = True
                                     End If
+                                    NotenBild = NotenBildVorher
+                                    Sort = SortVorher
+                                    pNotenBildMax = pNotenBildMaxVorher
                                     Exit Sub
                                 End If
                             End If
