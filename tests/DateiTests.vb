@@ -196,6 +196,13 @@ Public Class DateiTests
         Assert.Equal(23, noten.Count)
         Assert.Equal(1, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 5) = 0 And NotenBild(i, 4) = 4))
         Assert.Equal("XML-Datei", StatusSpeichernUnter)
+
+        ' Without voice elements the melody is the first voice too.
+        File.WriteAllLines(XML_PfadUndDateiname, z.Where(Function(l) l <> "<voice>1</voice>"))
+        XMLRoutinen.XML_Wandler()
+        noten = Enumerable.Range(1, pNotenBildMax).Where(Function(i) NotenBild(i, 5) <> 0 And NotenBild(i, 4) = 4).ToList()
+        Assert.Equal(23, noten.Count)
+        Assert.All(noten, Sub(i) Assert.Equal(1, CInt(NotenBild(i, 9))))
     End Sub
 
     <Fact>

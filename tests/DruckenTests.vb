@@ -106,13 +106,15 @@ Public Class DruckenTests
         Assert.Contains("Abendlied", PdfText(datei))
     End Sub
 
-    ' The song-list PDF of a folder with two pieces lists both file titles.
+    ' The song-list PDF of a folder with two pieces and a file without extension lists both
+    ' file titles.
     <Fact>
     Public Sub StücklistePdfHatBeideTitel()
         For Each name As String In {"Walzer", "Polka"}
             PfadUndDateiName = Path.Combine(Ordner, name & ".zit")
             SubRoutinen.DateiSpeichern()
         Next
+        File.WriteAllText(Path.Combine(Ordner, "LIESMICH"), "")
         Pfad = Ordner & Path.DirectorySeparatorChar
         StückListeArt = 0 : StückListeMonate = 1000
         Dim datei As String = Path.Combine(Ordner, "Stückliste.pdf")

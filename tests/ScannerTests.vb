@@ -75,7 +75,41 @@ Public Class ScannerTests
         ' MIDI numbers of the program's table NotenMidi: the middle line is 59.
         Assert.Equal({59, 57, 55, 53, 55, 57, 59, 60}, Tonhöhen(1))
         Assert.Equal("ScannerDatei", StatusSpeichernUnter)
+
+        ' The same page stored from the top row down (negative height) gives the same notes.
+        Dim bild() As Byte = File.ReadAllBytes(ScannerPfadUndDateiName)
+        Dim anfang As Integer = BitConverter.ToInt32(bild, 10), breite As Integer = BitConverter.ToInt32(bild, 18) * 3
+        Dim höhe As Integer = BitConverter.ToInt32(bild, 22)
+        Dim oben() As Byte = CType(bild.Clone(), Byte())
+        BitConverter.GetBytes(-höhe).CopyTo(oben, 22)
+        For y = 0 To höhe - 1
+            Array.Copy(bild, anfang + y * breite, oben, anfang + (höhe - 1 - y) * breite, breite)
+        Next
+        ScannerPfadUndDateiName = Path.Combine(Path.GetTempPath(), "ScannerNotenOben.bmp")
+        File.WriteAllBytes(ScannerPfadUndDateiName, oben)
+        s.NotenBlattÖffnen()
+        s.mnuAusgabNotenDatenZeilen246.PerformClick()
+        Assert.Equal({59, 57, 55, 53, 55, 57, 59, 60}, Tonhöhen(1))
+        File.Delete(ScannerPfadUndDateiName)
         Schliessen()
+    End Sub
+
+    ' Akkord Lage - Bassnoten: bar lines of the row below that lie left of the one above are
+    ' cleared, and the search ends at the last entry.
+    <Fact>
+    Public Sub TaktstricheImBassModusEnden()
+        Array.Clear(NotenBlattArray, 0, NotenBlattArray.Length)
+        For i = 1 To 2
+            ArraySort(i) = i
+            NotenBlattArray(i, 1) = i : NotenBlattArray(i, 4) = 103
+        Next
+        NotenBlattArray(1, 2) = 100 : NotenBlattArray(2, 2) = 50
+        NotenBlattArrayMax = 2
+        AkkordBereich = 4
+        Assert.True(Threading.Tasks.Task.Run(AddressOf TaktStricheUntersuchen).Wait(5000))
+        Assert.Equal(103.0F, NotenBlattArray(1, 4))
+        Assert.Equal(0.0F, NotenBlattArray(2, 4))
+        AkkordBereich = 0
     End Sub
 
     ' Ausgabe - Akkord Lage - Unten kursiv and Noten-Typ - Normal are what the next run reads.
