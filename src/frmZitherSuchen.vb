@@ -617,12 +617,15 @@ Public Class frmZitherSuchen
         End If
         If SuchTextKategorie > "" Then
             For guellZ = 1 To 8
-                ' Once no further CRLF is found, the remaining passes add nothing.
+                ' A last line without CRLF is taken too; after it the remaining passes add nothing.
                 guellE = SuchTextKategorie.IndexOf(vbCrLf, guellS)
                 If guellE > -1 Then
                     guellText = SuchTextKategorie.Substring(guellS, guellE - guellS)
                     CheckedListBoxKategorie.Items.Add(guellText)
                     guellS = guellE + 2
+                ElseIf guellS < SuchTextKategorie.Length Then
+                    CheckedListBoxKategorie.Items.Add(SuchTextKategorie.Substring(guellS))
+                    guellS = SuchTextKategorie.Length
                 End If
             Next guellZ
         End If
@@ -643,6 +646,9 @@ Public Class frmZitherSuchen
                     guellText = SuchTextLand.Substring(guellS, guellE - guellS)
                     CheckedListBoxLand.Items.Add(guellText)
                     guellS = guellE + 2
+                ElseIf guellS < SuchTextLand.Length Then
+                    CheckedListBoxLand.Items.Add(SuchTextLand.Substring(guellS))
+                    guellS = SuchTextLand.Length
                 End If
             Next guellZ
         End If
@@ -662,6 +668,9 @@ Public Class frmZitherSuchen
                     guellText = SuchTextRegion.Substring(guellS, guellE - guellS)
                     CheckedListBoxRegion.Items.Add(guellText)
                     guellS = guellE + 2
+                ElseIf guellS < SuchTextRegion.Length Then
+                    CheckedListBoxRegion.Items.Add(SuchTextRegion.Substring(guellS))
+                    guellS = SuchTextRegion.Length
                 End If
             Next guellZ
         End If
@@ -681,6 +690,9 @@ Public Class frmZitherSuchen
                     guellText = SuchTextAnlass.Substring(guellS, guellE - guellS)
                     CheckedListBoxAnlass.Items.Add(guellText)
                     guellS = guellE + 2
+                ElseIf guellS < SuchTextAnlass.Length Then
+                    CheckedListBoxAnlass.Items.Add(SuchTextAnlass.Substring(guellS))
+                    guellS = SuchTextAnlass.Length
                 End If
             Next guellZ
         End If
