@@ -752,8 +752,8 @@ Partial Module BildUntersuchen
                                 ' After one hit, further notes are ignored until a non-note entry
                                 ' valued 103 re-arms the search.
                                 If TestWiederholen = 0 Then
-                                    ' The accepted slots are TempPos - 7, TempPos, TempPos + 7 and
-                                    ' TempPos + 14, e.g. TempPos 14 accepts 7, 14, 21 and 28.
+                                    ' The accepted slots are TempPos - 14, TempPos - 7, TempPos and
+                                    ' TempPos + 7, e.g. TempPos 15 accepts 1, 8, 15 and 22.
                                     TempStart = TempPos - 14
                                     Weiter = 0
                                     For v = 1 To 4
