@@ -224,7 +224,6 @@ Partial Module XMLRoutinen
                         For varAkkordSeltenheit = j1 + 1 To XML_StückBildMax
                             ' Only the first entry of a bar carries its number yet, so the search stops at
                             ' the next numbered bar.
-                            If XML_TaktNummer(varAkkordSeltenheit) > 0 AndAlso XML_TaktNummer(varAkkordSeltenheit) <> XML_ResultatAkkordTaktnummer(varVenstriche) Then Exit For
                             If XML_TaktNummer(varAkkordSeltenheit) = 0 OrElse XML_TaktNummer(varAkkordSeltenheit) = XML_ResultatAkkordTaktnummer(varVenstriche) Then
                                 If XML_ZeitTakt1(varAkkordSeltenheit) - zeitEins >= XML_ResultatAkkordZeitTakt(varVenstriche) Then
                                     If XML_ResultatAkkordBuchstabe(varVenstriche) <> akkordBuchstabePrevious Or XML_ResultatAkkordZusatz(varVenstriche) <> akkordZusatzPrevious Then
@@ -237,6 +236,8 @@ Partial Module XMLRoutinen
                                     End If
                                     Exit For
                                 End If
+                            Else
+                                Exit For
                             End If
                         Next varAkkordSeltenheit
                         Exit For
