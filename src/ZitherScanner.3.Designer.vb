@@ -1,4 +1,0 @@
-Partial Class ZitherScanner
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmZither
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmZitherblattDekoder
-    Inherits System.Windows.Forms.Form
-
-End Class
