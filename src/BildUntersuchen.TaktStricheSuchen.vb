@@ -250,43 +250,43 @@ Partial Module BildUntersuchen
 
             GültigeZeile = False
 
-            NotenZeileSchräge = Global_Renamed.NotenZeileSchräge(NotenZeile)
+            NotenZeileSchräge = GlobaleDaten.NotenZeileSchräge(NotenZeile)
 
             ' 123 and 1234 take every row, 135 odd rows and 246 even rows. 147 and 258 take rows
             ' with Mod 3 = 1 and 2, and 1245 takes both. AkkordBereich = 4 adds all rows for 135,
             ' and rows with Mod 3 = 0 for 147, 258 and 1245.
-            If (Global_Renamed.ZeilenAusgabe = 123 Or Global_Renamed.ZeilenAusgabe = 1234) Then
+            If (GlobaleDaten.ZeilenAusgabe = 123 Or GlobaleDaten.ZeilenAusgabe = 1234) Then
                 GültigeZeile = True
             Else
-                If (Global_Renamed.ZeilenAusgabe = 135) Then
+                If (GlobaleDaten.ZeilenAusgabe = 135) Then
                     If (NotenZeile Mod 2 = 1) Then GültigeZeile = True
-                    If Global_Renamed.AkkordBereich = 4 Then GültigeZeile = True
+                    If GlobaleDaten.AkkordBereich = 4 Then GültigeZeile = True
                 End If
 
-                If (Global_Renamed.ZeilenAusgabe = 246 And NotenZeile Mod 2 = 0) Then
+                If (GlobaleDaten.ZeilenAusgabe = 246 And NotenZeile Mod 2 = 0) Then
                     GültigeZeile = True
                 End If
 
-                If (Global_Renamed.ZeilenAusgabe = 147) Then
+                If (GlobaleDaten.ZeilenAusgabe = 147) Then
                     If (NotenZeile Mod 3 = 1) Then GültigeZeile = True
-                    If Global_Renamed.AkkordBereich = 4 And (NotenZeile Mod 3 = 0) Then GültigeZeile = True
+                    If GlobaleDaten.AkkordBereich = 4 And (NotenZeile Mod 3 = 0) Then GültigeZeile = True
                 End If
 
-                If (Global_Renamed.ZeilenAusgabe = 258) Then
+                If (GlobaleDaten.ZeilenAusgabe = 258) Then
                     If (NotenZeile Mod 3 = 2) Then GültigeZeile = True
-                    If Global_Renamed.AkkordBereich = 4 And (NotenZeile Mod 3 = 0) Then GültigeZeile = True
+                    If GlobaleDaten.AkkordBereich = 4 And (NotenZeile Mod 3 = 0) Then GültigeZeile = True
                 End If
 
-                If (Global_Renamed.ZeilenAusgabe = 1245) Then
+                If (GlobaleDaten.ZeilenAusgabe = 1245) Then
                     If (NotenZeile Mod 3 = 1 Or NotenZeile Mod 3 = 2) Then GültigeZeile = True
-                    If Global_Renamed.AkkordBereich = 4 And (NotenZeile Mod 3 = 0) Then GültigeZeile = True
+                    If GlobaleDaten.AkkordBereich = 4 And (NotenZeile Mod 3 = 0) Then GültigeZeile = True
                 End If
             End If
 
             ' Nur bestimmte Zeilen ausgeben
-            If (Global_Renamed.ZeilenAusgabeVon > 0) Then
+            If (GlobaleDaten.ZeilenAusgabeVon > 0) Then
                 ' The inclusive range overrides the selection above; 0 turns it off.
-                If NotenZeile < Global_Renamed.ZeilenAusgabeVon Or NotenZeile > Global_Renamed.ZeilenAusgabeBis Then GültigeZeile = False
+                If NotenZeile < GlobaleDaten.ZeilenAusgabeVon Or NotenZeile > GlobaleDaten.ZeilenAusgabeBis Then GültigeZeile = False
             End If
 
             If GültigeZeile Then

@@ -343,9 +343,9 @@ Partial Module SubRoutinen
                             ' Column 12 = -1 picks the second spelling from NotenName, otherwise
                             ' the first.
                             If NotenBild(Sort(i), 12) = -1 Then
-                                Notenname = Global_Renamed.NotenName(NotenBild(Sort(i), 8), 2)
+                                Notenname = GlobaleDaten.NotenName(NotenBild(Sort(i), 8), 2)
                             Else
-                                Notenname = Global_Renamed.NotenName(NotenBild(Sort(i), 8), 1)
+                                Notenname = GlobaleDaten.NotenName(NotenBild(Sort(i), 8), 1)
                             End If
                             ' Names longer than one character, and the single letters b and h, go
                             ' through the translation; any other single letter is shown unchanged.
@@ -384,9 +384,9 @@ Partial Module SubRoutinen
                         If NotenNameAnzeigen Then
 
                             If NotenBild(Sort(i), 12) = -1 Then
-                                Notenname = Global_Renamed.NotenName(NotenBild(Sort(i), 8), 2)
+                                Notenname = GlobaleDaten.NotenName(NotenBild(Sort(i), 8), 2)
                             Else
-                                Notenname = Global_Renamed.NotenName(NotenBild(Sort(i), 8), 1)
+                                Notenname = GlobaleDaten.NotenName(NotenBild(Sort(i), 8), 1)
                             End If
                             If Len(Notenname) > 1 Then
                                 Notenname = frmZitherSprache.UebersetzenWort(Notenname)

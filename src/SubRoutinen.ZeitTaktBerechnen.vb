@@ -35,7 +35,7 @@ Partial Module SubRoutinen
             If TaktartOffen Then
                 Taktart = NotenBildTaktOffen(Sort(i))
             Else
-                Taktart = Global_Renamed.Taktart(NotenBild(Sort(i), 1))
+                Taktart = GlobaleDaten.Taktart(NotenBild(Sort(i), 1))
             End If
             ' Any other Taktart leaves TaktartBasis as it was, at first 0.
             Select Case Taktart
@@ -184,7 +184,7 @@ Partial Module SubRoutinen
                             If TaktartOffen Then
                                 Taktart = NotenBildTaktOffen(Sort(i))
                             Else
-                                Taktart = Global_Renamed.Taktart(NotenBild(Sort(i), 1))
+                                Taktart = GlobaleDaten.Taktart(NotenBild(Sort(i), 1))
                             End If
                             Select Case Taktart
                                 Case 24, 38, 68, 98
@@ -228,7 +228,7 @@ Partial Module SubRoutinen
                                     ZeitTaktEndeNote = ii
                                     If ZeitTaktEndeNote > ZeitTaktStartNote Then Exit For 'Das Ende des jeweiligen Taktes ist erreicht
 
-                                Case 2 To 32 'Pausen sind mit Global_Renamed.NotenBild.Length bis zu 33 belegt
+                                Case 2 To 32 'Pausen sind mit GlobaleDaten.NotenBild.Length bis zu 33 belegt
                                     If NotenBild(Sort(ii), 9) < 2 Then
                                         ' In a run of more than one such rest, the nearest note to
                                         ' the left is taken, or a note to the right closer than 20
@@ -294,7 +294,7 @@ Partial Module SubRoutinen
                             If TaktartOffen Then
                                 Taktart = NotenBildTaktOffen(Sort(ii))
                             Else
-                                Taktart = Global_Renamed.Taktart(NotenBild(Sort(ii), 1))
+                                Taktart = GlobaleDaten.Taktart(NotenBild(Sort(ii), 1))
                             End If
                             Select Case Taktart
                                 Case 24, 38, 68, 98

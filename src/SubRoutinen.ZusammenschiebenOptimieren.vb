@@ -240,7 +240,7 @@ Partial Module SubRoutinen
     ''' <summary>
     ''' Repeats accidentals after each line break (Art 103). Accidentals from the end of the old
     ''' line are carried onto same-pitch main notes at the start of the new line, then dropped again
-    ''' where they equal the Global_Renamed.Vorzeichen value for that pitch position or repeat an
+    ''' where they equal the GlobaleDaten.Vorzeichen value for that pitch position or repeat an
     ''' accidental already shown there. New entries are appended after pNotenBildMax, so this must
     ''' run after all x positions are final.
     ''' </summary>
@@ -341,17 +341,17 @@ Partial Module SubRoutinen
                                         If VZ(Vorzeichen, 5) Then 'Vorzeichen vorhanden
                                             VergleichPosition = Vorzeichen 'erste Position merken
                                             If VZ(Vorzeichen, 5) Then 'Vorzeichen vorhanden
-                                                ' An accidental equal to the Global_Renamed.Vorzeichen
+                                                ' An accidental equal to the GlobaleDaten.Vorzeichen
                                                 ' value for this pitch is not repeated. Later copies
                                                 ' of it at the same pitch are cleared too, up to the
                                                 ' first different accidental.
-                                                If VZ(Vorzeichen, 5) = Global_Renamed.Vorzeichen(p) Then 'Vorzeichen gleicher Ton löschen
+                                                If VZ(Vorzeichen, 5) = GlobaleDaten.Vorzeichen(p) Then 'Vorzeichen gleicher Ton löschen
                                                     VZ(Vorzeichen, 5) = 0
                                                     'Suchen, ob ein gleiches Vorzeichen nachher noch folgt
                                                     For ni = Vorzeichen + 1 To ZeileLetzteNote
                                                         If VZ(ni, 3) = p Then 'Vorzeichen Position
                                                             If VZ(ni, 5) Then 'Vorzeichen vorhanden
-                                                                If VZ(ni, 5) = Global_Renamed.Vorzeichen(p) Then
+                                                                If VZ(ni, 5) = GlobaleDaten.Vorzeichen(p) Then
                                                                     VZ(ni, 5) = 0    'auch Reservevorzeichen löschen
                                                                 Else
                                                                     Exit For 'anderes Vorzeichen in dieser Zeile gefunden, d.h. nichts löschen

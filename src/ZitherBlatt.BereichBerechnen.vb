@@ -361,7 +361,7 @@ Partial Module ZitherBlatt
         ' This offset counts from ZitherSaite(48, InstrumentNummer) with spacing 1 for every
         ' string.
         SaiteSaiteMinAnfang = ZitherSaite(48, InstrumentNummer)
-        Global_Renamed.ReferenzOffset = (ReferenzSaite - SaiteSaiteMinAnfang) * (SaitenAbstand1 + SaitenAbstandKorrektur1)
+        GlobaleDaten.ReferenzOffset = (ReferenzSaite - SaiteSaiteMinAnfang) * (SaitenAbstand1 + SaitenAbstandKorrektur1)
 
     End Sub
 	

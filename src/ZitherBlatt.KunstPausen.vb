@@ -1,4 +1,4 @@
-Imports Zither.Global_Renamed
+Imports Zither.GlobaleDaten
 Imports System.Math
 Imports System.Drawing.Printing
 Imports System.Drawing.Font
@@ -51,7 +51,7 @@ Partial Module ZitherBlatt
                             If TaktartOffen = True Then
                                 Taktart = NotenBildTaktOffen(Sort(i))
                             Else
-                                Taktart = Global_Renamed.Taktart(NotenBild(Sort(i), 1))
+                                Taktart = GlobaleDaten.Taktart(NotenBild(Sort(i), 1))
                             End If
                             Select Case Taktart
                                 Case 24, 38, 68, 98
@@ -94,7 +94,7 @@ Partial Module ZitherBlatt
                     If TaktartOffen = True Then
                         Taktart = NotenBildTaktOffen(Sort(i))
                     Else
-                        Taktart = Global_Renamed.Taktart(NotenBild(Sort(i), 1))
+                        Taktart = GlobaleDaten.Taktart(NotenBild(Sort(i), 1))
                     End If
                     Select Case Taktart
                         Case 24, 38, 68, 98
@@ -271,7 +271,7 @@ Partial Module ZitherBlatt
             If TaktartOffen = True Then
                 Taktart = NotenBildTaktOffen(Sort(i))
             Else
-                Taktart = Global_Renamed.Taktart(NotenBild(Sort(i), 1))
+                Taktart = GlobaleDaten.Taktart(NotenBild(Sort(i), 1))
             End If
             Select Case Taktart
                 ' In these patterns 1 writes the chord letter and 2 writes its lowercase form.

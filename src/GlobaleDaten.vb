@@ -5,7 +5,7 @@
 ''' between the two. Until the program assigns them, numeric fields are 0, Boolean fields are False,
 ''' and String, Font, Image and unsized array fields are Nothing.
 ''' </summary>
-Module Global_Renamed
+Module GlobaleDaten
 
     Public Pfad As String
     Public DateiName As String
