@@ -19,7 +19,7 @@ Partial Module BildUntersuchen
         Dim xBindebogenStart, StartOberenten, StartUnterNoten As Integer
         Dim SymbolBreite As Integer
 		
-        Dim MaxAnzahlWert, MinAnzahlWert, new_Renamed As Integer
+        Dim MaxAnzahlWert, MinAnzahlWert, pBindeBogen As Integer
 		
         Dim XNeu, XAlt As Integer
 
@@ -242,27 +242,27 @@ Partial Module BildUntersuchen
                         ' Only the last stored arc is compared, so a repeat within 5 px of XHoch
                         ' is dropped only when it comes directly after. Slot 0 is never filled,
                         ' and entries start at 1.
-                        If System.Math.Abs(BindeBogen(new_Renamed, 1) - XHoch) > 5 Then
+                        If System.Math.Abs(BindeBogen(pBindeBogen, 1) - XHoch) > 5 Then
                             ' At most 100 arcs are kept. Once slot 100 is reached, each further
                             ' arc overwrites it.
-                            If new_Renamed < 100 Then
-                                new_Renamed = new_Renamed + 1
+                            If pBindeBogen < 100 Then
+                                pBindeBogen = pBindeBogen + 1
                             End If
-                            BindeBogen(new_Renamed, 1) = XHoch
-                            BindeBogen(new_Renamed, 2) = xBindebogenStart
-                            BindeBogen(new_Renamed, 3) = MaxAnzahlWert
-                            BindeBogen(new_Renamed, 4) = Zeile
-                            BindeBogen(new_Renamed, 5) = xRechts
+                            BindeBogen(pBindeBogen, 1) = XHoch
+                            BindeBogen(pBindeBogen, 2) = xBindebogenStart
+                            BindeBogen(pBindeBogen, 3) = MaxAnzahlWert
+                            BindeBogen(pBindeBogen, 4) = Zeile
+                            BindeBogen(pBindeBogen, 5) = xRechts
                             ' Columns 6 and 7 hold the box size used above: 13 columns by 7 rows.
-                            BindeBogen(new_Renamed, 6) = NotenzeilenSuchbreite + 1
-                            BindeBogen(new_Renamed, 7) = BindebogenMindestAnzahl + 1
+                            BindeBogen(pBindeBogen, 6) = NotenzeilenSuchbreite + 1
+                            BindeBogen(pBindeBogen, 7) = BindebogenMindestAnzahl + 1
                         End If
                     End If
                 End If
             End If
 		Next y
 		
-		BindeBogenMax = new_Renamed
+		BindeBogenMax = pBindeBogen
 		
 	End Sub
 	

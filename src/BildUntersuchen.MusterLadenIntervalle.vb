@@ -20,8 +20,8 @@ Partial Module BildUntersuchen
         ySekundeVollMax = 17
         yOffsetFaktorSekundeVoll = 0.5
 
-        Dim x_Renamed As Integer
-        Dim y_Renamed, xTemp As Integer
+        Dim x As Integer
+        Dim y, xTemp As Integer
         ' Row table shared by all seven patterns. Pairs zeilen(y, 1..2), (3..4), (5..6) hold the
         ' start and end column of a black span in row y. Index 0 of the second dimension is never
         ' read.
@@ -94,22 +94,22 @@ Partial Module BildUntersuchen
 
         ' Everything starts as GrauWertWeiss, so only the listed spans and grey pixels differ from
         ' the background. This fill must come first because the later steps only overwrite.
-        For y_Renamed = 0 To ySekundeVollMax
-            For x_Renamed = 0 To xSekundeVollMax
-				MusterSekundeVoll(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To ySekundeVollMax
+            For x = 0 To xSekundeVollMax
+				MusterSekundeVoll(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To ySekundeVollMax
+        For y = 0 To ySekundeVollMax
             xTemp = 0
             Do 
                 ' Only the span end is tested, so an end of 0 or less draws nothing, whatever the
                 ' start is. A start greater than its end also draws nothing, and equal start and
                 ' end draw one pixel.
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
+                If zeilen(y, xTemp + 2) > 0 Then
                     ' Black is written as 0, below every grey value set afterwards.
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterSekundeVoll(x_Renamed, y_Renamed) = 0
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterSekundeVoll(x, y) = 0
                     Next
                 End If
                 ' The loop continues while the end of the pair just visited is nonzero. After the
@@ -118,8 +118,8 @@ Partial Module BildUntersuchen
                 ' read index 16 and throw. An end that computes to exactly 0 also stops the row
                 ' early and drops any later pairs.
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' Grey pixels use the fixed column 18 + offset rather than xmin + offset. With xmin 17
         ' each one lies on the white pixel just beside a span edge, the anti-aliased rim of the
@@ -215,23 +215,23 @@ Partial Module BildUntersuchen
 
         ReDim MusterSekundeVollHo(xSekundeVollHoMax, ySekundeVollHoMax)
 
-        For y_Renamed = 0 To ySekundeVollHoMax
-            For x_Renamed = 0 To xSekundeVollHoMax
-				MusterSekundeVollHo(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To ySekundeVollHoMax
+            For x = 0 To xSekundeVollHoMax
+				MusterSekundeVollHo(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To ySekundeVollHoMax
+        For y = 0 To ySekundeVollHoMax
             xTemp = 0
             Do 
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterSekundeVollHo(x_Renamed, y_Renamed) = 0
+                If zeilen(y, xTemp + 2) > 0 Then
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterSekundeVollHo(x, y) = 0
                     Next
                 End If
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' As above, these follow the fill. (7 + 18, 2) lies just right of the end of the span
         ' xmin+1..xmin+7.
@@ -357,23 +357,23 @@ Partial Module BildUntersuchen
 
         ReDim MusterSekundeLeer(xSekundeLeerMax, ySekundeLeerMax)
 
-        For y_Renamed = 0 To ySekundeLeerMax
-            For x_Renamed = 0 To xSekundeLeerMax
-				MusterSekundeLeer(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To ySekundeLeerMax
+            For x = 0 To xSekundeLeerMax
+				MusterSekundeLeer(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To ySekundeLeerMax
+        For y = 0 To ySekundeLeerMax
             xTemp = 0
             Do 
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterSekundeLeer(x_Renamed, y_Renamed) = 0
+                If zeilen(y, xTemp + 2) > 0 Then
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterSekundeLeer(x, y) = 0
                     Next
                 End If
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' (3 + 18, 3) lies just right of the end of the span xmin-1..xmin+3.
         MusterSekundeLeer(3 + 18, 3) = 79
@@ -506,23 +506,23 @@ Partial Module BildUntersuchen
 
         ReDim MusterSekundeLeerHo(xSekundeLeerHoMax, ySekundeLeerHoMax)
 
-        For y_Renamed = 0 To ySekundeLeerHoMax
-            For x_Renamed = 0 To xSekundeLeerHoMax
-				MusterSekundeLeerHo(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To ySekundeLeerHoMax
+            For x = 0 To xSekundeLeerHoMax
+				MusterSekundeLeerHo(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To ySekundeLeerHoMax
+        For y = 0 To ySekundeLeerHoMax
             xTemp = 0
             Do 
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterSekundeLeerHo(x_Renamed, y_Renamed) = 0
+                If zeilen(y, xTemp + 2) > 0 Then
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterSekundeLeerHo(x, y) = 0
                     Next
                 End If
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' Like the other grey tables, this one is written after the span fill and, with xmin 17,
         ' sits beside the span edges.
@@ -634,23 +634,23 @@ Partial Module BildUntersuchen
 
         ReDim MusterTerzVoll(xTerzVollMax, yTerzVollMax)
 
-        For y_Renamed = 0 To yTerzVollMax
-            For x_Renamed = 0 To xTerzVollMax
-				MusterTerzVoll(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To yTerzVollMax
+            For x = 0 To xTerzVollMax
+				MusterTerzVoll(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To yTerzVollMax
+        For y = 0 To yTerzVollMax
             xTemp = 0
             Do 
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterTerzVoll(x_Renamed, y_Renamed) = 0
+                If zeilen(y, xTemp + 2) > 0 Then
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterTerzVoll(x, y) = 0
                     Next
                 End If
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' The four grey pixels in row 1 lie above row 2, where the first span starts.
         MusterTerzVoll(-11 + 18, 1) = 190
@@ -779,23 +779,23 @@ Partial Module BildUntersuchen
         ' without adjusting the spans can push columns outside 0..15.
         ReDim MusterTerzLeer(xTerzLeerMax, yTerzLeerMax)
 		
-        For y_Renamed = 0 To yTerzLeerMax
-            For x_Renamed = 0 To xTerzLeerMax
-				MusterTerzLeer(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To yTerzLeerMax
+            For x = 0 To xTerzLeerMax
+				MusterTerzLeer(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To yTerzLeerMax
+        For y = 0 To yTerzLeerMax
             xTemp = 0
             Do 
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterTerzLeer(x_Renamed, y_Renamed) = 0
+                If zeilen(y, xTemp + 2) > 0 Then
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterTerzLeer(x, y) = 0
                     Next
                 End If
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' These pixels follow the span fill. (-4 + 18, 4) lies just right of the one-pixel span
         ' xmin-4..xmin-4 of row 4, and (-6 + 18, 8) just right of the end of the span
@@ -950,23 +950,23 @@ Partial Module BildUntersuchen
 
         ReDim MusterTerzGanz(xTerzGanzMax, yTerzGanzMax)
 
-        For y_Renamed = 0 To yTerzGanzMax
-            For x_Renamed = 0 To xTerzGanzMax
-				MusterTerzGanz(x_Renamed, y_Renamed) = GrauWertWeiss
+        For y = 0 To yTerzGanzMax
+            For x = 0 To xTerzGanzMax
+				MusterTerzGanz(x, y) = GrauWertWeiss
 			Next 
 		Next 
 		
-        For y_Renamed = 0 To yTerzGanzMax
+        For y = 0 To yTerzGanzMax
             xTemp = 0
             Do 
-                If zeilen(y_Renamed, xTemp + 2) > 0 Then
-                    For x_Renamed = zeilen(y_Renamed, xTemp + 1) To zeilen(y_Renamed, xTemp + 2)
-                        MusterTerzGanz(x_Renamed, y_Renamed) = 0
+                If zeilen(y, xTemp + 2) > 0 Then
+                    For x = zeilen(y, xTemp + 1) To zeilen(y, xTemp + 2)
+                        MusterTerzGanz(x, y) = 0
                     Next
                 End If
                 xTemp = xTemp + 2
-            Loop While zeilen(y_Renamed, xTemp) <> 0
-        Next y_Renamed
+            Loop While zeilen(y, xTemp) <> 0
+        Next y
 
         ' Row 1 has no span, so this run of six grey pixels, columns 6 to 11, is the only content
         ' of that row.
