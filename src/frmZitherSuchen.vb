@@ -600,8 +600,8 @@ Public Class frmZitherSuchen
     End Sub
 
     ''' <summary>
-    ''' Splits SuchTextKategorie at CRLF into at most 8 items. A last line without a trailing CRLF
-    ''' is not added.
+    ''' Splits SuchTextKategorie at CRLF into at most 8 items, a last line without a trailing CRLF
+    ''' included.
     ''' </summary>
     Public Sub SuchTextKategorieFüllen()
         Dim guellZ As Integer
