@@ -27,15 +27,15 @@ Public Class frmZitherSuchen
         Dim datName As String = ""
         Dim komp As String = ""
         Dim titel As String = ""
-        Dim guellf As Integer
-        Dim guellDatName As String = ""
-        Dim guellFehler As String = ""
+        Dim dateiKanal As Integer
+        Dim sicherDatName As String = ""
+        Dim leseFehler As String = ""
         Dim suchText As String = ""
         Dim tempsuchText As String = ""
-        Dim guellTakt As Single
-        Dim guellTaktZeile As Integer
-        Dim guellDateiTakt As Integer
-        Dim guellTaktInt As Integer
+        Dim dummyWert As Single
+        Dim feldNr As Integer
+        Dim dateiTaktart As Integer
+        Dim treffer As Integer
         Dim dateiNummer As Integer
         Dim suchInfoText As String = ""
 
@@ -85,8 +85,8 @@ Public Class frmZitherSuchen
             suchInfoText = LCase(suchText)
             ' Cuts the path at OrdnerSuchen, so a search started from inside the result folder
             ' runs again over the parent folder instead of over earlier results.
-            guellf = Pfad.IndexOf(OrdnerSuchen)
-            If guellf > -1 Then Pfad = Pfad.Remove(guellf, Len(Pfad) - guellf)  'letzte u. allfällige Subfolder löschen
+            dateiKanal = Pfad.IndexOf(OrdnerSuchen)
+            If dateiKanal > -1 Then Pfad = Pfad.Remove(dateiKanal, Len(Pfad) - dateiKanal)  'letzte u. allfällige Subfolder löschen
 
             PfadSuchen = Pfad & OrdnerSuchen
             If My.Computer.FileSystem.DirectoryExists(PfadSuchen) Then
@@ -98,7 +98,7 @@ Public Class frmZitherSuchen
 
             ' Keeps the open song's path, because the loop below overwrites PfadUndDateiName for
             ' every file.
-            guellDatName = PfadUndDateiName
+            sicherDatName = PfadUndDateiName
             SuchDateien = System.IO.Directory.GetFiles(Pfad, "*.zit")
             SuchLänge = SuchDateien.Length - 1
             dateiNummer = 0
@@ -111,30 +111,30 @@ Public Class frmZitherSuchen
                 ' target.
                 PfadDateiNameTrennen()
                 Try
-                    guellf = FreeFile()
-                    FileOpen(guellf, PfadUndDateiName, OpenMode.Input)
-                    Input(guellf, titel)
-                    Input(guellf, komp)
+                    dateiKanal = FreeFile()
+                    FileOpen(dateiKanal, PfadUndDateiName, OpenMode.Input)
+                    Input(dateiKanal, titel)
+                    Input(dateiKanal, komp)
                     If SuchArt = "Info" Then
-                        For guellTaktZeile = 1 To 14
-                            Input(guellf, guellTakt)
-                        Next guellTaktZeile
-                        Input(guellf, guellTaktInt)
+                        For feldNr = 1 To 14
+                            Input(dateiKanal, dummyWert)
+                        Next feldNr
+                        Input(dateiKanal, treffer)
                         ' File layout up to here: title, composer, 14 Single values, then one
                         ' Integer whose upper 24 bits are the song's tags. The low byte of that
                         ' Integer is dropped.
-                        SuchBitIstwert = guellTaktInt And &HFFFFFF00
-                        ' guellTaktInt is reused as the match flag for every search kind: any
+                        SuchBitIstwert = treffer And &HFFFFFF00
+                        ' treffer is reused as the match flag for every search kind: any
                         ' value above -1 means the file is copied.
-                        guellTaktInt = -1
+                        treffer = -1
                         If SuchBitSollwert > 0 Then
                             SuchBitIstwert = SuchBitSollwert And SuchBitIstwert
-                            Dim guellKategorie As Integer = 0
-                            Dim guellRegion As Integer = 0
-                            Dim guellLand As Integer = 0
-                            Dim guellAnlass As Integer = 0
+                            Dim trefferKategorie As Integer = 0
+                            Dim trefferRegion As Integer = 0
+                            Dim trefferLand As Integer = 0
+                            Dim trefferAnlass As Integer = 0
                             If (SuchBitSollwert And &HFF00) > 0 Then
-                                guellKategorie = -1
+                                trefferKategorie = -1
                                 Const bitStart As Integer = 8
                                 Dim bitnummer As Integer
                                 Dim bitChange As Integer
@@ -144,14 +144,14 @@ Public Class frmZitherSuchen
                                     ' are tested (mask 256 + 1024).
                                     If (SuchBitSollwert And 2 ^ bitChange) > 0 Then
                                         If (SuchBitIstwert And 2 ^ bitChange) > 0 Then
-                                            guellKategorie = 1
+                                            trefferKategorie = 1
                                             Exit For
                                         End If
                                     End If
                                 Next
                             End If
                             If (SuchBitSollwert And &H3F0000) > 0 Then
-                                guellLand = -1
+                                trefferLand = -1
                                 Const bitStart As Integer = 16
                                 Dim bitnummer As Integer
                                 Dim bitChange As Integer
@@ -159,14 +159,14 @@ Public Class frmZitherSuchen
                                     bitChange = bitStart + bitnummer
                                     If (SuchBitSollwert And 2 ^ bitChange) > 0 Then
                                         If (SuchBitIstwert And 2 ^ bitChange) > 0 Then
-                                            guellLand = 1
+                                            trefferLand = 1
                                             Exit For
                                         End If
                                     End If
                                 Next
                             End If
                             If (SuchBitSollwert And &HFC00000) > 0 Then
-                                guellRegion = -1
+                                trefferRegion = -1
                                 Const bitStart As Integer = 22
                                 Dim bitnummer As Integer
                                 Dim bitChange As Integer
@@ -174,14 +174,14 @@ Public Class frmZitherSuchen
                                     bitChange = bitStart + bitnummer
                                     If (SuchBitSollwert And 2 ^ bitChange) > 0 Then
                                         If (SuchBitIstwert And 2 ^ bitChange) > 0 Then
-                                            guellRegion = 1
+                                            trefferRegion = 1
                                             Exit For
                                         End If
                                     End If
                                 Next
                             End If
                             If (SuchBitSollwert And &HF0000000) > 0 Then
-                                guellAnlass = -1
+                                trefferAnlass = -1
                                 Const bitStart As Integer = 28
                                 Dim bitnummer As Integer
                                 Dim bitChange As Integer
@@ -189,7 +189,7 @@ Public Class frmZitherSuchen
                                     bitChange = bitStart + bitnummer
                                     If (SuchBitSollwert And 2 ^ bitChange) > 0 Then
                                         If (SuchBitIstwert And 2 ^ bitChange) > 0 Then
-                                            guellAnlass = 1
+                                            trefferAnlass = 1
                                             Exit For
                                         End If
                                     End If
@@ -200,36 +200,36 @@ Public Class frmZitherSuchen
                             ' across. A group with nothing wanted stays 0 and is ignored. Example:
                             ' wanted Kategorie 0 and 2 and Land 1; a song with Kategorie 2 and
                             ' Land 1 matches; a song with only Kategorie 0 fails on Land.
-                            If guellKategorie > -1 And guellRegion > -1 And
-                                    guellLand > -1 And guellAnlass > -1 Then
-                                guellTaktInt = 1
+                            If trefferKategorie > -1 And trefferRegion > -1 And
+                                    trefferLand > -1 And trefferAnlass > -1 Then
+                                treffer = 1
                             End If
                         Else
                             ' With no tag chosen, only songs that carry no tag bits at all match.
-                            If SuchBitIstwert = 0 Then guellTaktInt = 1
+                            If SuchBitIstwert = 0 Then treffer = 1
                         End If
                     End If
                     If SuchArt = "Takt" Then
                         ' Skips 16 Single values, 4 strings and ZeilenMax Single values to reach
                         ' the ZeilenMax time-signature codes. A song matches if any of its lines
                         ' uses the chosen signature.
-                        For guellTaktZeile = 1 To 16
-                            Input(guellf, guellTakt)
-                        Next guellTaktZeile
-                        For guellTaktZeile = 1 To 4
-                            Input(guellf, tempsuchText)
-                        Next guellTaktZeile
-                        For guellTaktZeile = 1 To ZeilenMax
-                            Input(guellf, guellTakt)
-                        Next guellTaktZeile
-                        guellTaktInt = -1
-                        For guellTaktZeile = 1 To ZeilenMax
-                            Input(guellf, guellDateiTakt)
-                            If guellDateiTakt = SuchTakt Then
-                                guellTaktInt = 1
+                        For feldNr = 1 To 16
+                            Input(dateiKanal, dummyWert)
+                        Next feldNr
+                        For feldNr = 1 To 4
+                            Input(dateiKanal, tempsuchText)
+                        Next feldNr
+                        For feldNr = 1 To ZeilenMax
+                            Input(dateiKanal, dummyWert)
+                        Next feldNr
+                        treffer = -1
+                        For feldNr = 1 To ZeilenMax
+                            Input(dateiKanal, dateiTaktart)
+                            If dateiTaktart = SuchTakt Then
+                                treffer = 1
                                 Exit For
                             End If
-                        Next guellTaktZeile
+                        Next feldNr
                     End If
                     ' FileClose without arguments closes every file opened with FileOpen.
                     FileClose()
@@ -238,20 +238,20 @@ Public Class frmZitherSuchen
                         datName = ""
                         ' Only the part of the name before ".zit" is searched. If ".zit" is not
                         ' found after the first character, datName stays empty.
-                        guellf = DateiName.IndexOf(".zit")
-                        If guellf > 0 Then datName = DateiName.Substring(0, guellf)
-                        guellTaktInt = LCase(datName).IndexOf(suchInfoText)
+                        dateiKanal = DateiName.IndexOf(".zit")
+                        If dateiKanal > 0 Then datName = DateiName.Substring(0, dateiKanal)
+                        treffer = LCase(datName).IndexOf(suchInfoText)
                     End If
                     If SuchArt = "Titel" Then
-                        guellTaktInt = LCase(titel).IndexOf(suchInfoText)
+                        treffer = LCase(titel).IndexOf(suchInfoText)
                     End If
                     If SuchArt = "Komp" Then
-                        guellTaktInt = LCase(komp).IndexOf(suchInfoText)
+                        treffer = LCase(komp).IndexOf(suchInfoText)
                     End If
 
                     ' For the text searches this is the IndexOf position, so 0 (a match at the
                     ' start) also counts. Both sides are lower-cased, so the match ignores case.
-                    If guellTaktInt > -1 Then
+                    If treffer > -1 Then
                         FileCopy(PfadUndDateiName, PfadSuchen & DateiName)
                         dateiNummer = dateiNummer + 1
                     End If
@@ -259,17 +259,17 @@ Public Class frmZitherSuchen
                 Catch ex As Exception
                     ' A file that cannot be read is skipped and not copied, and the loop goes on
                     ' with the next file.
-                    guellFehler = "Datei öffnen"
+                    leseFehler = "Datei öffnen"
                     FileClose()
                 End Try
 
                 ProgressBar1.Value = zeile
             Next zeile
-            If guellFehler <> "" Then
-                guellFehler = guellFehler
+            If leseFehler <> "" Then
+                leseFehler = leseFehler
             End If
             ProgressBar1.Visible = False
-            PfadUndDateiName = guellDatName
+            PfadUndDateiName = sicherDatName
             frmZither.lblDateiName.Text = PfadUndDateiName
             If dateiNummer > 0 Then
 
@@ -288,11 +288,11 @@ Public Class frmZitherSuchen
                     Case "Info"
                         SearchInfoText = "Search-Info " & frmZitherSprache.UebersetzenWort("Stück: ") & StückInfoText(SuchBitIstwert, "A", 6)
                 End Select
-                guellf = FreeFile()
+                dateiKanal = FreeFile()
                 ' SearchInfo.txt is written only when at least one file was copied, so it never
                 ' describes an empty result.
-                FileOpen(guellf, PfadSuchen & "\SearchInfo.txt", OpenMode.Output)
-                WriteLine(guellf, SearchInfoText)
+                FileOpen(dateiKanal, PfadSuchen & "\SearchInfo.txt", OpenMode.Output)
+                WriteLine(dateiKanal, SearchInfoText)
                 FileClose()
 
                 MsgBox(dateiNummer & frmZitherSprache.UebersetzenSatz(" Stücke gefunden und im Ordner TempSearch abgespeichert"),
@@ -363,46 +363,46 @@ Public Class frmZitherSuchen
                 textAnzeigen = True      'Suchen nur nach einer Info erlaubt !
             End If
         End If
-        Dim guellBitMaske As Integer = 0
-        Dim guellBitnummer As Integer
+        Dim bitMaske As Integer = 0
+        Dim listenBit As Integer
         Const bitStartKategorie As Integer = 8
         Dim bitChangeKategorie As Integer
         ' Each checked index adds its own power of two, so the sum equals a bitwise OR. Example:
         ' Kategorie 0 and 2 plus Land 1 gives 256 + 1024 + 131072 = 132352.
         For Each einGesetztesBit In CheckedListBoxKategorie.CheckedIndices
-            guellBitnummer = einGesetztesBit
-            bitChangeKategorie = bitStartKategorie + guellBitnummer
-            guellBitMaske = guellBitMaske + 2 ^ bitChangeKategorie
+            listenBit = einGesetztesBit
+            bitChangeKategorie = bitStartKategorie + listenBit
+            bitMaske = bitMaske + 2 ^ bitChangeKategorie
         Next
         Const bitStartLand As Integer = 16
         Dim bitChangeLand As Integer
         For Each einGesetztesBit In CheckedListBoxLand.CheckedIndices
-            guellBitnummer = einGesetztesBit
-            bitChangeLand = bitStartLand + guellBitnummer
-            guellBitMaske = guellBitMaske + 2 ^ bitChangeLand
+            listenBit = einGesetztesBit
+            bitChangeLand = bitStartLand + listenBit
+            bitMaske = bitMaske + 2 ^ bitChangeLand
         Next
         Const bitStartRegion As Integer = 22
         Dim bitChangeRegion As Integer
         For Each einGesetztesBit In CheckedListBoxRegion.CheckedIndices
-            guellBitnummer = einGesetztesBit
-            bitChangeRegion = bitStartRegion + guellBitnummer
-            guellBitMaske = guellBitMaske + 2 ^ bitChangeRegion
+            listenBit = einGesetztesBit
+            bitChangeRegion = bitStartRegion + listenBit
+            bitMaske = bitMaske + 2 ^ bitChangeRegion
         Next
         Const bitStartAnlass As Integer = 28
         Dim bitChangeAnlass As Integer
         For Each einGesetztesBit In CheckedListBoxAnlass.CheckedIndices
-            guellBitnummer = einGesetztesBit
-            bitChangeAnlass = bitStartAnlass + guellBitnummer
-            guellBitMaske = guellBitMaske + 2 ^ bitChangeAnlass
+            listenBit = einGesetztesBit
+            bitChangeAnlass = bitStartAnlass + listenBit
+            bitMaske = bitMaske + 2 ^ bitChangeAnlass
         Next
 
         ' A text or signature search wins over checked tags. The tags are dropped, and the message
         ' below names the search that will run.
-        If SuchBitSollwert > 0 And guellBitMaske > 0 Then
+        If SuchBitSollwert > 0 And bitMaske > 0 Then
             ' Abfrage bei Anklickung Kategorie Land Region Anlass
             textAnzeigen = True
         Else
-            If SuchBitSollwert = 0 Then SuchBitSollwert = guellBitMaske
+            If SuchBitSollwert = 0 Then SuchBitSollwert = bitMaske
         End If
 
         If textAnzeigen Then
@@ -435,119 +435,119 @@ Public Class frmZitherSuchen
     ''' </summary>
     Public Function StückInfoText(divFunkt As Integer, startZeichen As String, txtLängeKorr As Integer) As String
         Dim infoText As String = ""
-        Dim guellK As Integer
-        Dim guellR As Integer
-        Dim guellL As Integer
-        Dim guellA As Integer
-        Dim guellS As Integer  '  Start
-        Dim guellLänge As Integer  '  Länge
+        Dim listenIndex As Integer
+        Dim textStart As Integer
+        Dim zeichenIndex As Integer
+        Dim bitNummer As Integer
+        Dim bitStart As Integer  '  Start
+        Dim textLänge As Integer  '  Länge
 
         StückInfoText = "( "
         ' The Kategorie length is 10 plus the correction; the other groups use 3 plus the
         ' correction. With 6: "1: Volksmusik" gives "Volksmusik" (all 10 remaining characters),
         ' and "2: Österreich" gives "Österreic" (9 characters).
-        guellLänge = 10 + txtLängeKorr
-        guellS = 8  '8=Kategorie-Start
-        For guellK = 0 To CheckedListBoxKategorie.Items.Count - 1     'bit 8 bis bit 15
-            guellA = guellS + guellK
-            If (divFunkt And 2 ^ guellA) > 0 Then
-                infoText = CheckedListBoxKategorie.Items(guellK)
-                guellR = -1   'Startzeichen nicht gefunden
-                For guellL = 0 To infoText.Length - 1
-                    Dim guellString As String = infoText.Substring(guellL, 1)
+        textLänge = 10 + txtLängeKorr
+        bitStart = 8  '8=Kategorie-Start
+        For listenIndex = 0 To CheckedListBoxKategorie.Items.Count - 1     'bit 8 bis bit 15
+            bitNummer = bitStart + listenIndex
+            If (divFunkt And 2 ^ bitNummer) > 0 Then
+                infoText = CheckedListBoxKategorie.Items(listenIndex)
+                textStart = -1   'Startzeichen nicht gefunden
+                For zeichenIndex = 0 To infoText.Length - 1
+                    Dim zeichen As String = infoText.Substring(zeichenIndex, 1)
                     ' With startZeichen "A", the leading digits, colon and space of "2:
                     ' Österreich" are skipped. An item like "5:" has no such character and adds
                     ' nothing.
-                    If guellString >= startZeichen Then
-                        guellR = guellL   'Startzeichen gefunden
+                    If zeichen >= startZeichen Then
+                        textStart = zeichenIndex   'Startzeichen gefunden
                         Exit For
                     End If
-                Next guellL
-                If guellR > -1 Then
-                    If Len(infoText) >= guellLänge + guellR Then
-                        StückInfoText = StückInfoText & infoText.Substring(guellR, guellLänge) & " "
+                Next zeichenIndex
+                If textStart > -1 Then
+                    If Len(infoText) >= textLänge + textStart Then
+                        StückInfoText = StückInfoText & infoText.Substring(textStart, textLänge) & " "
                     Else
-                        StückInfoText = StückInfoText & infoText.Substring(guellR,
-                        Len(infoText) - guellR) & " "
+                        StückInfoText = StückInfoText & infoText.Substring(textStart,
+                        Len(infoText) - textStart) & " "
                     End If
                 End If
             End If
-        Next guellK
+        Next listenIndex
         StückInfoText = StückInfoText & "* "
-        guellLänge = 3 + txtLängeKorr
-        guellS = 16         '16=Land-Start
-        For guellK = 0 To CheckedListBoxLand.Items.Count - 1     'bit 16 bis bit 21
-            guellA = guellS + guellK
-            If (divFunkt And 2 ^ guellA) > 0 Then
-                infoText = CheckedListBoxLand.Items(guellK)
-                guellR = -1   'Startzeichen nicht gefunden
-                For guellL = 0 To infoText.Length - 1
-                    Dim guellString As String = infoText.Substring(guellL, 1)
-                    If guellString >= startZeichen Then
-                        guellR = guellL   'Startzeichen gefunden
+        textLänge = 3 + txtLängeKorr
+        bitStart = 16         '16=Land-Start
+        For listenIndex = 0 To CheckedListBoxLand.Items.Count - 1     'bit 16 bis bit 21
+            bitNummer = bitStart + listenIndex
+            If (divFunkt And 2 ^ bitNummer) > 0 Then
+                infoText = CheckedListBoxLand.Items(listenIndex)
+                textStart = -1   'Startzeichen nicht gefunden
+                For zeichenIndex = 0 To infoText.Length - 1
+                    Dim zeichen As String = infoText.Substring(zeichenIndex, 1)
+                    If zeichen >= startZeichen Then
+                        textStart = zeichenIndex   'Startzeichen gefunden
                         Exit For
                     End If
-                Next guellL
-                If guellR > -1 Then
-                    If Len(infoText) >= guellLänge + guellR Then
-                        StückInfoText = StückInfoText & infoText.Substring(guellR, guellLänge) & " "
+                Next zeichenIndex
+                If textStart > -1 Then
+                    If Len(infoText) >= textLänge + textStart Then
+                        StückInfoText = StückInfoText & infoText.Substring(textStart, textLänge) & " "
                     Else
-                        StückInfoText = StückInfoText & infoText.Substring(guellR,
-                        Len(infoText) - guellR) & " "
+                        StückInfoText = StückInfoText & infoText.Substring(textStart,
+                        Len(infoText) - textStart) & " "
                     End If
                 End If
             End If
-        Next guellK
+        Next listenIndex
         StückInfoText = StückInfoText & "* "
-        guellLänge = 3 + txtLängeKorr
-        guellS = 22         '22=Region-Start
-        For guellK = 0 To CheckedListBoxRegion.Items.Count - 1     'bit 22 bis bit 27
-            guellA = guellS + guellK
-            If (divFunkt And 2 ^ guellA) > 0 Then
-                infoText = CheckedListBoxRegion.Items(guellK)
-                guellR = -1   'Startzeichen nicht gefunden
-                For guellL = 0 To infoText.Length - 1
-                    Dim guellString As String = infoText.Substring(guellL, 1)
-                    If guellString >= startZeichen Then
-                        guellR = guellL   'Startzeichen gefunden
+        textLänge = 3 + txtLängeKorr
+        bitStart = 22         '22=Region-Start
+        For listenIndex = 0 To CheckedListBoxRegion.Items.Count - 1     'bit 22 bis bit 27
+            bitNummer = bitStart + listenIndex
+            If (divFunkt And 2 ^ bitNummer) > 0 Then
+                infoText = CheckedListBoxRegion.Items(listenIndex)
+                textStart = -1   'Startzeichen nicht gefunden
+                For zeichenIndex = 0 To infoText.Length - 1
+                    Dim zeichen As String = infoText.Substring(zeichenIndex, 1)
+                    If zeichen >= startZeichen Then
+                        textStart = zeichenIndex   'Startzeichen gefunden
                         Exit For
                     End If
-                Next guellL
-                If guellR > -1 Then
-                    If Len(infoText) >= guellLänge + guellR Then
-                        StückInfoText = StückInfoText & infoText.Substring(guellR, guellLänge) & " "
+                Next zeichenIndex
+                If textStart > -1 Then
+                    If Len(infoText) >= textLänge + textStart Then
+                        StückInfoText = StückInfoText & infoText.Substring(textStart, textLänge) & " "
                     Else
-                        StückInfoText = StückInfoText & infoText.Substring(guellR,
-                        Len(infoText) - guellR) & " "
+                        StückInfoText = StückInfoText & infoText.Substring(textStart,
+                        Len(infoText) - textStart) & " "
                     End If
                 End If
             End If
-        Next guellK
+        Next listenIndex
         StückInfoText = StückInfoText & "* "
-        guellLänge = 3 + txtLängeKorr       'Add die Anlass-Länge 3
-        guellS = 28         '28=Anlass-Start
-        For guellK = 0 To CheckedListBoxAnlass.Items.Count - 1     'bit 28 bis bit 33
-            guellA = guellS + guellK
-            If (divFunkt And 2 ^ guellA) > 0 Then
-                infoText = CheckedListBoxAnlass.Items(guellK)
-                guellR = -1   'Startzeichen nicht gefunden
-                For guellL = 0 To infoText.Length - 1
-                    Dim guellString As String = infoText.Substring(guellL, 1)
-                    If guellString >= startZeichen Then
-                        guellR = guellL   'Startzeichen gefunden
+        textLänge = 3 + txtLängeKorr       'Add die Anlass-Länge 3
+        bitStart = 28         '28=Anlass-Start
+        For listenIndex = 0 To CheckedListBoxAnlass.Items.Count - 1     'bit 28 bis bit 33
+            bitNummer = bitStart + listenIndex
+            If (divFunkt And 2 ^ bitNummer) > 0 Then
+                infoText = CheckedListBoxAnlass.Items(listenIndex)
+                textStart = -1   'Startzeichen nicht gefunden
+                For zeichenIndex = 0 To infoText.Length - 1
+                    Dim zeichen As String = infoText.Substring(zeichenIndex, 1)
+                    If zeichen >= startZeichen Then
+                        textStart = zeichenIndex   'Startzeichen gefunden
                         Exit For
                     End If
-                Next guellL
-                If guellR > -1 Then
-                    If Len(infoText) >= guellLänge + guellR Then
-                        StückInfoText = StückInfoText & infoText.Substring(guellR, guellLänge) & " "
+                Next zeichenIndex
+                If textStart > -1 Then
+                    If Len(infoText) >= textLänge + textStart Then
+                        StückInfoText = StückInfoText & infoText.Substring(textStart, textLänge) & " "
                     Else
-                        StückInfoText = StückInfoText & infoText.Substring(guellR,
-                        Len(infoText) - guellR) & " "
+                        StückInfoText = StückInfoText & infoText.Substring(textStart,
+                        Len(infoText) - textStart) & " "
                     End If
                 End If
             End If
-        Next guellK
+        Next listenIndex
         StückInfoText = StückInfoText & ")"
     End Function
 
@@ -556,46 +556,46 @@ Public Class frmZitherSuchen
     ''' cleared; a list read with fewer lines has fewer items.
     ''' </summary>
     Public Sub IstBitAnzeigen()
-        Dim guellK As Integer
-        Dim guellA As Integer
-        Dim guellS As Integer  '  Start
+        Dim listenIndex As Integer
+        Dim bitNummer As Integer
+        Dim bitStart As Integer  '  Start
 
-        guellS = 8  '8=Kategorie-Start
-        For guellK = 0 To CheckedListBoxKategorie.Items.Count - 1     'bit 8 bis bit 15
-            guellA = guellS + guellK
-            If (SuchBitIstwert And 2 ^ guellA) > 0 Then
-                CheckedListBoxKategorie.SetItemChecked(guellK, True)
+        bitStart = 8  '8=Kategorie-Start
+        For listenIndex = 0 To CheckedListBoxKategorie.Items.Count - 1     'bit 8 bis bit 15
+            bitNummer = bitStart + listenIndex
+            If (SuchBitIstwert And 2 ^ bitNummer) > 0 Then
+                CheckedListBoxKategorie.SetItemChecked(listenIndex, True)
             Else
-                CheckedListBoxKategorie.SetItemChecked(guellK, False)
+                CheckedListBoxKategorie.SetItemChecked(listenIndex, False)
             End If
-        Next guellK
-        guellS = 16         '16=Land-Start
-        For guellK = 0 To CheckedListBoxLand.Items.Count - 1     'bit 16 bis bit 21
-            guellA = guellS + guellK
-            If (SuchBitIstwert And 2 ^ guellA) > 0 Then
-                CheckedListBoxLand.SetItemChecked(guellK, True)
+        Next listenIndex
+        bitStart = 16         '16=Land-Start
+        For listenIndex = 0 To CheckedListBoxLand.Items.Count - 1     'bit 16 bis bit 21
+            bitNummer = bitStart + listenIndex
+            If (SuchBitIstwert And 2 ^ bitNummer) > 0 Then
+                CheckedListBoxLand.SetItemChecked(listenIndex, True)
             Else
-                CheckedListBoxLand.SetItemChecked(guellK, False)
+                CheckedListBoxLand.SetItemChecked(listenIndex, False)
             End If
-        Next guellK
-        guellS = 22         '22=Region-Start
-        For guellK = 0 To CheckedListBoxRegion.Items.Count - 1     'bit 22 bis bit 27
-            guellA = guellS + guellK
-            If (SuchBitIstwert And 2 ^ guellA) > 0 Then
-                CheckedListBoxRegion.SetItemChecked(guellK, True)
+        Next listenIndex
+        bitStart = 22         '22=Region-Start
+        For listenIndex = 0 To CheckedListBoxRegion.Items.Count - 1     'bit 22 bis bit 27
+            bitNummer = bitStart + listenIndex
+            If (SuchBitIstwert And 2 ^ bitNummer) > 0 Then
+                CheckedListBoxRegion.SetItemChecked(listenIndex, True)
             Else
-                CheckedListBoxRegion.SetItemChecked(guellK, False)
+                CheckedListBoxRegion.SetItemChecked(listenIndex, False)
             End If
-        Next guellK
-        guellS = 28         '28=Anlass-Start
-        For guellK = 0 To CheckedListBoxAnlass.Items.Count - 1     'bit 28 bis bit 30
-            guellA = guellS + guellK
-            If (SuchBitIstwert And 2 ^ guellA) > 0 Then
-                CheckedListBoxAnlass.SetItemChecked(guellK, True)
+        Next listenIndex
+        bitStart = 28         '28=Anlass-Start
+        For listenIndex = 0 To CheckedListBoxAnlass.Items.Count - 1     'bit 28 bis bit 30
+            bitNummer = bitStart + listenIndex
+            If (SuchBitIstwert And 2 ^ bitNummer) > 0 Then
+                CheckedListBoxAnlass.SetItemChecked(listenIndex, True)
             Else
-                CheckedListBoxAnlass.SetItemChecked(guellK, False)
+                CheckedListBoxAnlass.SetItemChecked(listenIndex, False)
             End If
-        Next guellK
+        Next listenIndex
 
     End Sub
 
@@ -604,10 +604,10 @@ Public Class frmZitherSuchen
     ''' included.
     ''' </summary>
     Public Sub SuchTextKategorieFüllen()
-        Dim guellZ As Integer
-        Dim guellS As Integer
-        Dim guellE As Integer
-        Dim guellText As String = ""
+        Dim zeile As Integer
+        Dim zeilenAnfang As Integer
+        Dim zeilenEnde As Integer
+        Dim zeilenText As String = ""
 
         CheckedListBoxKategorie.Items.Clear()
         ' Only the Kategorie text gets default texts when empty; the other lists stay empty when
@@ -616,85 +616,85 @@ Public Class frmZitherSuchen
             frmZitherSprache.SuchTexteSetzen()
         End If
         If SuchTextKategorie > "" Then
-            For guellZ = 1 To 8
+            For zeile = 1 To 8
                 ' A last line without CRLF is taken too; after it the remaining passes add nothing.
-                guellE = SuchTextKategorie.IndexOf(vbCrLf, guellS)
-                If guellE > -1 Then
-                    guellText = SuchTextKategorie.Substring(guellS, guellE - guellS)
-                    CheckedListBoxKategorie.Items.Add(guellText)
-                    guellS = guellE + 2
-                ElseIf guellS < SuchTextKategorie.Length Then
-                    CheckedListBoxKategorie.Items.Add(SuchTextKategorie.Substring(guellS))
-                    guellS = SuchTextKategorie.Length
+                zeilenEnde = SuchTextKategorie.IndexOf(vbCrLf, zeilenAnfang)
+                If zeilenEnde > -1 Then
+                    zeilenText = SuchTextKategorie.Substring(zeilenAnfang, zeilenEnde - zeilenAnfang)
+                    CheckedListBoxKategorie.Items.Add(zeilenText)
+                    zeilenAnfang = zeilenEnde + 2
+                ElseIf zeilenAnfang < SuchTextKategorie.Length Then
+                    CheckedListBoxKategorie.Items.Add(SuchTextKategorie.Substring(zeilenAnfang))
+                    zeilenAnfang = SuchTextKategorie.Length
                 End If
-            Next guellZ
+            Next zeile
         End If
     End Sub
 
 
     Public Sub SuchTextLandFüllen()
-        Dim guellZ As Integer
-        Dim guellS As Integer
-        Dim guellE As Integer
-        Dim guellText As String = ""
+        Dim zeile As Integer
+        Dim zeilenAnfang As Integer
+        Dim zeilenEnde As Integer
+        Dim zeilenText As String = ""
 
         CheckedListBoxLand.Items.Clear()
         If SuchTextLand > "" Then
-            For guellZ = 1 To 6
-                guellE = SuchTextLand.IndexOf(vbCrLf, guellS)
-                If guellE > -1 Then
-                    guellText = SuchTextLand.Substring(guellS, guellE - guellS)
-                    CheckedListBoxLand.Items.Add(guellText)
-                    guellS = guellE + 2
-                ElseIf guellS < SuchTextLand.Length Then
-                    CheckedListBoxLand.Items.Add(SuchTextLand.Substring(guellS))
-                    guellS = SuchTextLand.Length
+            For zeile = 1 To 6
+                zeilenEnde = SuchTextLand.IndexOf(vbCrLf, zeilenAnfang)
+                If zeilenEnde > -1 Then
+                    zeilenText = SuchTextLand.Substring(zeilenAnfang, zeilenEnde - zeilenAnfang)
+                    CheckedListBoxLand.Items.Add(zeilenText)
+                    zeilenAnfang = zeilenEnde + 2
+                ElseIf zeilenAnfang < SuchTextLand.Length Then
+                    CheckedListBoxLand.Items.Add(SuchTextLand.Substring(zeilenAnfang))
+                    zeilenAnfang = SuchTextLand.Length
                 End If
-            Next guellZ
+            Next zeile
         End If
     End Sub
 
     Public Sub SuchTextRegionFüllen()
-        Dim guellZ As Integer
-        Dim guellS As Integer
-        Dim guellE As Integer
-        Dim guellText As String = ""
+        Dim zeile As Integer
+        Dim zeilenAnfang As Integer
+        Dim zeilenEnde As Integer
+        Dim zeilenText As String = ""
 
         CheckedListBoxRegion.Items.Clear()
         If SuchTextRegion > "" Then
-            For guellZ = 1 To 6
-                guellE = SuchTextRegion.IndexOf(vbCrLf, guellS)
-                If guellE > -1 Then
-                    guellText = SuchTextRegion.Substring(guellS, guellE - guellS)
-                    CheckedListBoxRegion.Items.Add(guellText)
-                    guellS = guellE + 2
-                ElseIf guellS < SuchTextRegion.Length Then
-                    CheckedListBoxRegion.Items.Add(SuchTextRegion.Substring(guellS))
-                    guellS = SuchTextRegion.Length
+            For zeile = 1 To 6
+                zeilenEnde = SuchTextRegion.IndexOf(vbCrLf, zeilenAnfang)
+                If zeilenEnde > -1 Then
+                    zeilenText = SuchTextRegion.Substring(zeilenAnfang, zeilenEnde - zeilenAnfang)
+                    CheckedListBoxRegion.Items.Add(zeilenText)
+                    zeilenAnfang = zeilenEnde + 2
+                ElseIf zeilenAnfang < SuchTextRegion.Length Then
+                    CheckedListBoxRegion.Items.Add(SuchTextRegion.Substring(zeilenAnfang))
+                    zeilenAnfang = SuchTextRegion.Length
                 End If
-            Next guellZ
+            Next zeile
         End If
     End Sub
 
     Public Sub SuchTextAnlassFüllen()
-        Dim guellZ As Integer
-        Dim guellS As Integer
-        Dim guellE As Integer
-        Dim guellText As String = ""
+        Dim zeile As Integer
+        Dim zeilenAnfang As Integer
+        Dim zeilenEnde As Integer
+        Dim zeilenText As String = ""
 
         CheckedListBoxAnlass.Items.Clear()
         If SuchTextAnlass > "" Then
-            For guellZ = 1 To 3
-                guellE = SuchTextAnlass.IndexOf(vbCrLf, guellS)
-                If guellE > -1 Then
-                    guellText = SuchTextAnlass.Substring(guellS, guellE - guellS)
-                    CheckedListBoxAnlass.Items.Add(guellText)
-                    guellS = guellE + 2
-                ElseIf guellS < SuchTextAnlass.Length Then
-                    CheckedListBoxAnlass.Items.Add(SuchTextAnlass.Substring(guellS))
-                    guellS = SuchTextAnlass.Length
+            For zeile = 1 To 3
+                zeilenEnde = SuchTextAnlass.IndexOf(vbCrLf, zeilenAnfang)
+                If zeilenEnde > -1 Then
+                    zeilenText = SuchTextAnlass.Substring(zeilenAnfang, zeilenEnde - zeilenAnfang)
+                    CheckedListBoxAnlass.Items.Add(zeilenText)
+                    zeilenAnfang = zeilenEnde + 2
+                ElseIf zeilenAnfang < SuchTextAnlass.Length Then
+                    CheckedListBoxAnlass.Items.Add(SuchTextAnlass.Substring(zeilenAnfang))
+                    zeilenAnfang = SuchTextAnlass.Length
                 End If
-            Next guellZ
+            Next zeile
         End If
     End Sub
 
@@ -849,23 +849,23 @@ Public Class frmZitherSuchen
     ''' which needs only one wanted tag per group.
     ''' </summary>
     Private Sub butEinlesen_Click(sender As Object, e As EventArgs) Handles butOrdnerEinlesen.Click
-        Dim NummerKompare As Integer
-        Dim guellZ As Integer
-        Dim NummerGuell As Integer
+        Dim dateiIndex As Integer
+        Dim feldNr As Integer
+        Dim anzahlTreffer As Integer
         Dim dateiNummer As Integer
         Dim NummerSingle As Single
         Dim infoBit As Integer
         Dim LinkDatNameAlt As String = ""
         Dim titel As String = ""
         Dim Komp As String = ""
-        Dim guellFehler As String = ""
+        Dim leseFehler As String = ""
         'Array löschen (Pointer zu den Dateien mit der ausgewählten Stück-Info)
         Array.Clear(SuchDateienPointer, 0, SuchDateienPointer.Length)
         BearbeitenDisable()
         LinkDatNameAlt = PfadUndDateiName
         SuchDateien = System.IO.Directory.GetFiles(Pfad, "*.zit")
         SuchLänge = SuchDateien.Length - 1
-        NummerGuell = 0
+        anzahlTreffer = 0
         SuchBitSetzen()
         ' Taken before the tags are reset below, so it names the tags the files were found with.
         SuchTextOrdnerAlt = StückInfoText(SuchBitSollwert, "A", 6)
@@ -873,15 +873,15 @@ Public Class frmZitherSuchen
         CheckedListBoxOrdner.Items.Clear()
         ProgressBar1.Maximum = Math.Max(SuchLänge, 0)
         ProgressBar1.Visible = True
-        For NummerKompare = 0 To SuchLänge
-            PfadUndDateiName = SuchDateien(NummerKompare)
+        For dateiIndex = 0 To SuchLänge
+            PfadUndDateiName = SuchDateien(dateiIndex)
             PfadDateiNameTrennen()
             Try
                 dateiNummer = FreeFile()
                 FileOpen(dateiNummer, PfadUndDateiName, OpenMode.Input)
                 Input(dateiNummer, titel)
                 Input(dateiNummer, Komp)
-                For guellZ = 1 To 14
+                For feldNr = 1 To 14
                     Input(dateiNummer, NummerSingle)
                 Next
                 Input(dateiNummer, infoBit)
@@ -890,25 +890,25 @@ Public Class frmZitherSuchen
                     CheckedListBoxOrdner.Items.Add(DateiName)
                     ' Maps a row of CheckedListBoxOrdner to its index in SuchDateien, since only
                     ' matching files are listed.
-                    SuchDateienPointer(NummerGuell) = NummerKompare
-                    NummerGuell += 1
+                    SuchDateienPointer(anzahlTreffer) = dateiIndex
+                    anzahlTreffer += 1
                 End If
             Catch ex As Exception
                 ' Unlike Suchen, one unreadable file stops the whole scan, and its name is shown
                 ' below.
-                guellFehler = "Datei öffnen"
+                leseFehler = "Datei öffnen"
                 FileClose()
                 Exit For
             End Try
             FileClose()
-            ProgressBar1.Value = NummerKompare
+            ProgressBar1.Value = dateiIndex
         Next
-        If NummerGuell = 0 Or guellFehler <> "" Then
-            If NummerGuell = 0 Then
+        If anzahlTreffer = 0 Or leseFehler <> "" Then
+            If anzahlTreffer = 0 Then
                 MsgBox(frmZitherSprache.UebersetzenSatz("Keine Dateien mit dieser Stück-Info gefunden"),
                        MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Suchen"))
             End If
-            If guellFehler = "Datei öffnen" Then
+            If leseFehler = "Datei öffnen" Then
                 MsgBox(frmZitherSprache.UebersetzenWort("Lese-Fehler !") & vbCrLf &
                        frmZitherSprache.UebersetzenWort("Datei: ") & DateiName,
                        MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Suchen"))
