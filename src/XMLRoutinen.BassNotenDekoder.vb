@@ -69,7 +69,7 @@ Partial Module XMLRoutinen
         Dim k As Integer
         Dim j1 As Integer
         Dim i As Integer
-        Dim varVenstriche As Integer
+        Dim akkordNr As Integer
         Dim takt As Integer = Nothing
         Dim indexEins As Integer
         Dim indexZwei As Integer
@@ -80,7 +80,7 @@ Partial Module XMLRoutinen
         Dim zeitAkkord As Long
         Dim akkordBuchstabePrevious As String = ""
         Dim akkordZusatzPrevious As Integer
-        Dim varAkkordSeltenheit As Integer
+        Dim j2 As Integer
 
         ' Cleared so that slots not filled by XML_AkkordBestimmen keep an empty letter and are
         ' never written as chords.
@@ -98,7 +98,7 @@ Partial Module XMLRoutinen
 
         indexEins = 0
         indexZwei = 0
-        varVenstriche = 0
+        akkordNr = 0
         For j = 1 To XML_BassMax
             ' The window runs from the first entry of one bar to the first entry of the next, so
             ' the first bar only opens a window and every later bar change closes the previous
@@ -148,11 +148,11 @@ Partial Module XMLRoutinen
 
                         ' Result slots start at 1; the cap keeps this first-half slot below the
                         ' last array index.
-                        If varVenstriche < XML_ResultatAkkordTaktnummer.Length - 2 Then varVenstriche += 1
+                        If akkordNr < XML_ResultatAkkordTaktnummer.Length - 2 Then akkordNr += 1
                         zeitAkkord = 0
                         ' The window ends at the first entry of the new bar, so its chord belongs
                         ' to the bar of the window's first entry.
-                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, varVenstriche)
+                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, akkordNr)
 
                         'Errechnung 2. Hälfte Takt:
                         Array.Clear(XML_TaktBassNoten, 0, XML_TaktBassNoten.Length)
@@ -168,11 +168,11 @@ Partial Module XMLRoutinen
                             End If
                         Next k
 
-                        varVenstriche += 1
+                        akkordNr += 1
                         ' Offset of the second half within the bar, so it can be matched later
                         ' against note times relative to the bar's first note.
                         zeitAkkord = zeitMitte - zeitEins
-                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, varVenstriche)
+                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, akkordNr)
                     Else
                         Array.Clear(XML_TaktBassNoten, 0, XML_TaktBassNoten.Length)
                         For k = indexEins To indexZwei
@@ -187,64 +187,64 @@ Partial Module XMLRoutinen
                             End If
                         Next k
 
-                        If varVenstriche < XML_ResultatAkkordTaktnummer.Length - 2 Then varVenstriche += 1
+                        If akkordNr < XML_ResultatAkkordTaktnummer.Length - 2 Then akkordNr += 1
                         zeitAkkord = 0
-                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, varVenstriche)
+                        XML_AkkordBestimmen(XML_BassTaktNummer(indexEins), zeitAkkord, akkordNr)
                     End If
                 End If
             End If
         Next j
 
-        m = varVenstriche
+        m = akkordNr
         akkordBuchstabePrevious = ""
         akkordZusatzPrevious = -1
-        For varVenstriche = 1 To m
+        For akkordNr = 1 To m
             For j1 = 1 To XML_StückBildMax
-                If XML_ResultatAkkordTaktnummer(varVenstriche) = XML_TaktNummer(j1) Then
-                    zeitAkkord = XML_ResultatAkkordZeitTakt(varVenstriche)
+                If XML_ResultatAkkordTaktnummer(akkordNr) = XML_TaktNummer(j1) Then
+                    zeitAkkord = XML_ResultatAkkordZeitTakt(akkordNr)
                     ' Chord at bar start goes on the first melody entry of that bar. A chord is
                     ' written only when its letter or addition differs from the last one placed,
                     ' so repeated chords are shown once.
                     If zeitAkkord = 0 Then  'Falls keine Pause im Takt, füge Akkord-Symbol nur bei letzter Notenzeit ein
-                        If XML_ResultatAkkordBuchstabe(varVenstriche) <> akkordBuchstabePrevious Or XML_ResultatAkkordZusatz(varVenstriche) <> akkordZusatzPrevious Then
-                            If XML_ResultatAkkordBuchstabe(varVenstriche) <> "" Then
-                                XML_Akkord(j1) = XML_ResultatAkkordBuchstabe(varVenstriche)
-                                akkordBuchstabePrevious = XML_ResultatAkkordBuchstabe(varVenstriche)
+                        If XML_ResultatAkkordBuchstabe(akkordNr) <> akkordBuchstabePrevious Or XML_ResultatAkkordZusatz(akkordNr) <> akkordZusatzPrevious Then
+                            If XML_ResultatAkkordBuchstabe(akkordNr) <> "" Then
+                                XML_Akkord(j1) = XML_ResultatAkkordBuchstabe(akkordNr)
+                                akkordBuchstabePrevious = XML_ResultatAkkordBuchstabe(akkordNr)
                             End If
                             ' An addition value of 1 is marked with code 109 in XML_Spezial; the
                             ' addition is remembered even when the letter is empty.
-                            If XML_ResultatAkkordZusatz(varVenstriche) = 1 Then XML_Spezial(j1) = 109
-                            akkordZusatzPrevious = XML_ResultatAkkordZusatz(varVenstriche)
+                            If XML_ResultatAkkordZusatz(akkordNr) = 1 Then XML_Spezial(j1) = 109
+                            akkordZusatzPrevious = XML_ResultatAkkordZusatz(akkordNr)
                         End If
                         Exit For
                     Else ' Pausen im Takt gefunden Akkordwechsel bei Noten NACH Pause suchen
                         zeitEins = XML_ZeitTakt1(j1)
                         ' Search forward for the first entry whose time since the bar's first note
                         ' reaches the chord's offset.
-                        For varAkkordSeltenheit = j1 + 1 To XML_StückBildMax
+                        For j2 = j1 + 1 To XML_StückBildMax
                             ' Only the first entry of a bar carries its number yet, so the search stops at
                             ' the next numbered bar.
-                            If XML_TaktNummer(varAkkordSeltenheit) = 0 OrElse XML_TaktNummer(varAkkordSeltenheit) = XML_ResultatAkkordTaktnummer(varVenstriche) Then
-                                If XML_ZeitTakt1(varAkkordSeltenheit) - zeitEins >= XML_ResultatAkkordZeitTakt(varVenstriche) Then
-                                    If XML_ResultatAkkordBuchstabe(varVenstriche) <> akkordBuchstabePrevious Or XML_ResultatAkkordZusatz(varVenstriche) <> akkordZusatzPrevious Then
-                                        If XML_ResultatAkkordBuchstabe(varVenstriche) <> "" Then
-                                            XML_Akkord(varAkkordSeltenheit) = XML_ResultatAkkordBuchstabe(varVenstriche)
-                                            akkordBuchstabePrevious = XML_ResultatAkkordBuchstabe(varVenstriche)
+                            If XML_TaktNummer(j2) = 0 OrElse XML_TaktNummer(j2) = XML_ResultatAkkordTaktnummer(akkordNr) Then
+                                If XML_ZeitTakt1(j2) - zeitEins >= XML_ResultatAkkordZeitTakt(akkordNr) Then
+                                    If XML_ResultatAkkordBuchstabe(akkordNr) <> akkordBuchstabePrevious Or XML_ResultatAkkordZusatz(akkordNr) <> akkordZusatzPrevious Then
+                                        If XML_ResultatAkkordBuchstabe(akkordNr) <> "" Then
+                                            XML_Akkord(j2) = XML_ResultatAkkordBuchstabe(akkordNr)
+                                            akkordBuchstabePrevious = XML_ResultatAkkordBuchstabe(akkordNr)
                                         End If
-                                        If XML_ResultatAkkordZusatz(varVenstriche) = 1 Then XML_Spezial(varAkkordSeltenheit) = 109
-                                        akkordZusatzPrevious = XML_ResultatAkkordZusatz(varVenstriche)
+                                        If XML_ResultatAkkordZusatz(akkordNr) = 1 Then XML_Spezial(j2) = 109
+                                        akkordZusatzPrevious = XML_ResultatAkkordZusatz(akkordNr)
                                     End If
                                     Exit For
                                 End If
                             Else
                                 Exit For
                             End If
-                        Next varAkkordSeltenheit
+                        Next j2
                         Exit For
                     End If
                 End If
             Next j1
-        Next varVenstriche
+        Next akkordNr
 
     End Sub
 

@@ -8,7 +8,7 @@ Partial Module XMLRoutinen
         Dim AlteZeile(900) As Integer
         Dim NotenArtTextb As String = ""
         Dim NotenArtText As String = ""
-        Dim SchlagMin As Integer
+        Dim SchlagPos As Integer
 
         ' Reset here so the full-sheet warning reflects only this run.
         FehlerZusammenschieben = False
@@ -17,80 +17,80 @@ Partial Module XMLRoutinen
 
             'Fragment  -->  RasterAbstandNachRaster
 
-            Dim GNBab As Integer
-            Dim XraStart As Integer
-            Dim XraEnde As Integer
-            Dim XraWert As Integer
-            Dim XraBlock2 As Integer
-            Dim GNB0x2r, GNB1x2r As Integer
+            Dim AbstandStimmen As Integer
+            Dim pStimme1 As Integer
+            Dim pStimme2 As Integer
+            Dim AbstandRaster1 As Integer
+            Dim AbstandRaster2 As Integer
+            Dim Rest1, Rest2 As Integer
 
             For Zaehler = 1 To pNotenBildMax
                 If (NotenBild(Sort(Zaehler), 5) <> 0) Then
 
                     If (NotenBild(Sort(Zaehler), 9) = 1) Then
-                        If XraStart = 0 Then
-                            XraStart = Zaehler
+                        If pStimme1 = 0 Then
+                            pStimme1 = Zaehler
                         Else
                             ' Rounds to the nearest grid line, with halves going up. With
                             ' xRaster 10, 14 gives 10 and 15 gives 20.
-                            NotenBild(Sort(XraStart), 2) = Math.Floor((NotenBild(Sort(XraStart), 2) + (xRaster / 2)) / xRaster) * xRaster
-                            XraStart = Zaehler
+                            NotenBild(Sort(pStimme1), 2) = Math.Floor((NotenBild(Sort(pStimme1), 2) + (xRaster / 2)) / xRaster) * xRaster
+                            pStimme1 = Zaehler
                         End If
 
                     End If
                     If (NotenBild(Sort(Zaehler), 9) = 2) Then
-                        If XraEnde = 0 Then
-                            XraEnde = Zaehler
+                        If pStimme2 = 0 Then
+                            pStimme2 = Zaehler
                         Else
-                            NotenBild(Sort(XraEnde), 2) = Math.Floor((NotenBild(Sort(XraEnde), 2) + (xRaster / 2)) / xRaster) * xRaster
-                            XraEnde = Zaehler
+                            NotenBild(Sort(pStimme2), 2) = Math.Floor((NotenBild(Sort(pStimme2), 2) + (xRaster / 2)) / xRaster) * xRaster
+                            pStimme2 = Zaehler
                         End If
                     End If
 
-                    If XraStart > 0 And XraEnde > 0 Then
-                        GNBab = Math.Abs(NotenBild(Sort(XraStart), 2) - NotenBild(Sort(XraEnde), 2))
+                    If pStimme1 > 0 And pStimme2 > 0 Then
+                        AbstandStimmen = Math.Abs(NotenBild(Sort(pStimme1), 2) - NotenBild(Sort(pStimme2), 2))
 
                         'MaxAbstand
-                        If GNBab > 0 And GNBab < xRaster Then
+                        If AbstandStimmen > 0 And AbstandStimmen < xRaster Then
                             ' The pair lies less than one grid step apart, so both go onto one
                             ' grid line. The one nearer a line is snapped and the other copies
-                            ' it. Example with xRaster 10, start at 23 and end at 28: the
+                            ' it. Example with xRaster 10, voice 1 at 23 and voice 2 at 28: the
                             ' remainders are 3 and 8, their distances to a line are 3 and 2,
-                            ' so the end moves up to 30 and the start is set to 30 too.
-                            GNB0x2r = NotenBild(Sort(XraStart), 2) Mod xRaster
+                            ' so voice 2 moves up to 30 and voice 1 is set to 30 too.
+                            Rest1 = NotenBild(Sort(pStimme1), 2) Mod xRaster
                             ' Rest%
-                            GNB1x2r = NotenBild(Sort(XraEnde), 2) Mod xRaster
-                            XraWert = GNB0x2r ' Rest%
-                            If (GNB0x2r > xRaster / 2) Then
-                                XraWert = xRaster - GNB0x2r
+                            Rest2 = NotenBild(Sort(pStimme2), 2) Mod xRaster
+                            AbstandRaster1 = Rest1 ' Rest%
+                            If (Rest1 > xRaster / 2) Then
+                                AbstandRaster1 = xRaster - Rest1
                             End If
-                            XraBlock2 = GNB1x2r ' Rest%
-                            If (GNB1x2r > xRaster / 2) Then
-                                XraBlock2 = xRaster - GNB1x2r
+                            AbstandRaster2 = Rest2 ' Rest%
+                            If (Rest2 > xRaster / 2) Then
+                                AbstandRaster2 = xRaster - Rest2
                             End If
-                            If XraWert < XraBlock2 Then
-                                If GNB0x2r < xRaster / 2 Then
-                                    NotenBild(Sort(XraStart), 2) -= XraWert
+                            If AbstandRaster1 < AbstandRaster2 Then
+                                If Rest1 < xRaster / 2 Then
+                                    NotenBild(Sort(pStimme1), 2) -= AbstandRaster1
                                 Else
-                                    NotenBild(Sort(XraStart), 2) += XraWert
+                                    NotenBild(Sort(pStimme1), 2) += AbstandRaster1
                                 End If
-                                NotenBild(Sort(XraEnde), 2) = NotenBild(Sort(XraStart), 2)
+                                NotenBild(Sort(pStimme2), 2) = NotenBild(Sort(pStimme1), 2)
                             Else
-                                If GNB1x2r < xRaster / 2 Then
-                                    NotenBild(Sort(XraEnde), 2) -= XraBlock2
+                                If Rest2 < xRaster / 2 Then
+                                    NotenBild(Sort(pStimme2), 2) -= AbstandRaster2
                                 Else
-                                    NotenBild(Sort(XraEnde), 2) += XraBlock2
+                                    NotenBild(Sort(pStimme2), 2) += AbstandRaster2
                                 End If
-                                NotenBild(Sort(XraStart), 2) = NotenBild(Sort(XraEnde), 2)
+                                NotenBild(Sort(pStimme1), 2) = NotenBild(Sort(pStimme2), 2)
                             End If
 
                             ' GleicherXWert
-                            If (NotenBild(Sort(XraStart), 2) = NotenBild(Sort(XraEnde), 2)) Then
+                            If (NotenBild(Sort(pStimme1), 2) = NotenBild(Sort(pStimme2), 2)) Then
                                 ' If both now share one x and column 7 differs by less than 2,
                                 ' the end is pushed one grid step right so the two do not
                                 ' coincide.
-                                If Math.Abs(NotenBild(Sort(XraStart), 7) - NotenBild(Sort(XraEnde), 7)) < 2 Then
-                                    NotenBild(Sort(XraEnde), 2) += xRaster
+                                If Math.Abs(NotenBild(Sort(pStimme1), 7) - NotenBild(Sort(pStimme2), 7)) < 2 Then
+                                    NotenBild(Sort(pStimme2), 2) += xRaster
                                 End If
 
                             End If
@@ -98,8 +98,8 @@ Partial Module XMLRoutinen
                             ' x, or one step or more apart, stays open until a new start or
                             ' end replaces it, and the replaced one is then rounded on its
                             ' own.
-                            XraStart = 0
-                            XraEnde = 0
+                            pStimme1 = 0
+                            pStimme2 = 0
                         End If
                     End If
                 End If
@@ -109,63 +109,63 @@ Partial Module XMLRoutinen
 
 
             ' A start or end still without a partner after the loop is rounded the same way.
-            If (XraStart > 0) Then
-                NotenBild(Sort(XraStart), 2) = Math.Floor((NotenBild(Sort(XraStart), 2) + (xRaster / 2)) / xRaster) * xRaster
+            If (pStimme1 > 0) Then
+                NotenBild(Sort(pStimme1), 2) = Math.Floor((NotenBild(Sort(pStimme1), 2) + (xRaster / 2)) / xRaster) * xRaster
             End If
-            If (XraEnde > 0) Then
-                NotenBild(Sort(XraEnde), 2) = Math.Floor((NotenBild(Sort(XraEnde), 2) + (xRaster / 2)) / xRaster) * xRaster
+            If (pStimme2 > 0) Then
+                NotenBild(Sort(pStimme2), 2) = Math.Floor((NotenBild(Sort(pStimme2), 2) + (xRaster / 2)) / xRaster) * xRaster
             End If
 
         Else
 
-            Dim NotPos11Beginn As Integer
-            Dim NotNr, NotNr11, NotNrb As Integer
-            Dim Zhaler As Integer
-            Dim NotenExistiert As Boolean
+            Dim FeinRaster As Integer
+            Dim NotNr, NotNrNächste, NotNrb As Integer
+            Dim lfd As Integer
+            Dim IstZeichen As Boolean
             Dim tieferAlteZeileWert, höhereAlteZeileWert, AbstandAlteZeile As Integer
-            Dim AnzeigeZhaler As Integer
+            Dim SchlagVorher As Integer
             Dim NotenblattBreite As Integer
             Dim TaktAnfang As Integer
-            Dim Fehlerpunktton As Integer
+            Dim SchlagLetzteNote As Integer
             Dim ZeichenPos As Integer
 
-            NotPos11Beginn = 5
+            FeinRaster = 5
 
             MasstabFüllen()
 
             NotenblattBreite = NotenBildMasstab(Sort(pNotenBildMax), 1)
 
-            For Zhaler = 1 To pNotenBildMax
-                AlteZeile(Zhaler) = (NotenBildMasstab(Zhaler, 1))
-            Next Zhaler
+            For lfd = 1 To pNotenBildMax
+                AlteZeile(lfd) = (NotenBildMasstab(lfd, 1))
+            Next lfd
 
             ' The first sorted entry is never rewritten in this pass and anchors the sequence.
             tieferAlteZeileWert = AlteZeile(Sort(1))
-            SchlagMin = tieferAlteZeileWert
+            SchlagPos = tieferAlteZeileWert
             For NotNr = 1 To pNotenBildMax
                 ' Finds the next entry that is not a sign (56, 65 to 82, 106, 109). Signs are
                 ' skipped in this pass and placed in the second pass.
-                For NotNr11 = NotNr + 1 To pNotenBildMax
+                For NotNrNächste = NotNr + 1 To pNotenBildMax
 
-                    Select Case NotenBild(Sort(NotNr11), 4)
+                    Select Case NotenBild(Sort(NotNrNächste), 4)
                         Case 56, 65 To 82, 106, 109
-                            SchlagMin = SchlagMin
+                            SchlagPos = SchlagPos
                         Case Else
                             Exit For
                     End Select
 
-                Next NotNr11
+                Next NotNrNächste
                 ' No entry but signs follows: the rest is placed in the second pass.
-                If NotNr11 > pNotenBildMax Then Exit For
+                If NotNrNächste > pNotenBildMax Then Exit For
 
-                NotenExistiert = False
+                IstZeichen = False
 
                 Select Case NotenBild(Sort(NotNr), 4)
                     Case 56, 65 To 82, 106, 109
-                        NotenExistiert = True
+                        IstZeichen = True
                 End Select
 
-                If (NotenExistiert = False) Then
+                If (IstZeichen = False) Then
 
                     If NotenBild(Sort(NotNr), 4) > 1 And NotenBild(Sort(NotNr), 4) < 33 Then
                         NotenArtText = "NP"
@@ -185,28 +185,28 @@ Partial Module XMLRoutinen
 
                     End If
                     NotenArtTextb = ""
-                    If NotenBild(Sort(NotNr11), 4) > 1 And NotenBild(Sort(NotNr11), 4) < 33 Then
+                    If NotenBild(Sort(NotNrNächste), 4) > 1 And NotenBild(Sort(NotNrNächste), 4) < 33 Then
                         NotenArtTextb = NotenArtText & "NP"
                     End If
 
 
-                    If NotenBild(Sort(NotNr11), 4) <> 0 And NotenBild(Sort(NotNr11), 4) >= -2 And NotenBild(Sort(NotNr11), 4) < 2 Then
+                    If NotenBild(Sort(NotNrNächste), 4) <> 0 And NotenBild(Sort(NotNrNächste), 4) >= -2 And NotenBild(Sort(NotNrNächste), 4) < 2 Then
                         NotenArtTextb = NotenArtText & "V"
                     End If
 
-                    If NotenBild(Sort(NotNr11), 4) >= 103 And NotenBild(Sort(NotNr11), 4) <= 105 Then
+                    If NotenBild(Sort(NotNrNächste), 4) >= 103 And NotenBild(Sort(NotNrNächste), 4) <= 105 Then
                         NotenArtTextb = NotenArtText & "T"
                     End If
 
-                    If NotenBild(Sort(NotNr11), 4) = 101 Or NotenBild(Sort(NotNr11), 4) = 102 Then
+                    If NotenBild(Sort(NotNrNächste), 4) = 101 Or NotenBild(Sort(NotNrNächste), 4) = 102 Then
                         NotenArtTextb = NotenArtText & "B"
 
                     End If
 
                     tieferAlteZeileWert = AlteZeile(Sort(NotNr))
-                    höhereAlteZeileWert = AlteZeile(Sort(NotNr11))
+                    höhereAlteZeileWert = AlteZeile(Sort(NotNrNächste))
                     AbstandAlteZeile = höhereAlteZeileWert - tieferAlteZeileWert
-                    ' A gap of zero or less in the old positions leaves SchlagMin unchanged,
+                    ' A gap of zero or less in the old positions leaves SchlagPos unchanged,
                     ' so entries at the same old position stay together.
                     If (AbstandAlteZeile > 0) Then
                         ' The pair of kinds sets how far the next entry moves. Each step then
@@ -214,60 +214,60 @@ Partial Module XMLRoutinen
                         ' gives 40, and 30 stays 30.
                         Select Case (NotenArtTextb)
                             Case "NPNP"  'NP-NP
-                                AnzeigeZhaler = SchlagMin
+                                SchlagVorher = SchlagPos
                                 ' Notes only 5 apart in the old positions advance one grid
                                 ' step, and wider gaps advance two. With xRaster 10 and
-                                ' SchlagMin 40 this gives 50 or 60.
+                                ' SchlagPos 40 this gives 50 or 60.
                                 If AbstandAlteZeile = 5 Then
-                                    SchlagMin = SchlagMin + xRaster
-                                    SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                                    SchlagPos = SchlagPos + xRaster
+                                    SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                                 Else
-                                    SchlagMin = SchlagMin + (2 * xRaster)
-                                    SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                                    SchlagPos = SchlagPos + (2 * xRaster)
+                                    SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                                 End If
                             Case "TNP"   'T-NP
-                                AnzeigeZhaler = SchlagMin
-                                SchlagMin = SchlagMin + (3 * NotPos11Beginn)
-                                SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                                SchlagVorher = SchlagPos
+                                SchlagPos = SchlagPos + (3 * FeinRaster)
+                                SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                             Case "TV"   'T-V
-                                AnzeigeZhaler = SchlagMin
-                                SchlagMin = SchlagMin + NotPos11Beginn
-                                SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
-                            ' VNP and BNP leave AnzeigeZhaler unchanged, so signs in between
+                                SchlagVorher = SchlagPos
+                                SchlagPos = SchlagPos + FeinRaster
+                                SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
+                            ' VNP and BNP leave SchlagVorher unchanged, so signs in between
                             ' keep the earlier value.
                             Case "VNP"   'V-NP
-                                SchlagMin = SchlagMin + xRaster
-                                SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                                SchlagPos = SchlagPos + xRaster
+                                SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                             Case "BNP"   'B-NP
-                                SchlagMin = SchlagMin + xRaster
-                                SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                                SchlagPos = SchlagPos + xRaster
+                                SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                             Case "NPV"   'NP-V
-                                AnzeigeZhaler = SchlagMin
-                                SchlagMin = SchlagMin + xRaster
-                                SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                                SchlagVorher = SchlagPos
+                                SchlagPos = SchlagPos + xRaster
+                                SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                             Case "NPT"   'NP-T
-                                AnzeigeZhaler = SchlagMin
-                                SchlagMin = SchlagMin + (3 * NotPos11Beginn)
-                                ' This rounds up to a multiple of NotPos11Beginn, not of
+                                SchlagVorher = SchlagPos
+                                SchlagPos = SchlagPos + (3 * FeinRaster)
+                                ' This rounds up to a multiple of FeinRaster, not of
                                 ' xRaster.
-                                SchlagMin = Math.Floor(((SchlagMin + NotPos11Beginn) - 1) / NotPos11Beginn) * NotPos11Beginn
+                                SchlagPos = Math.Floor(((SchlagPos + FeinRaster) - 1) / FeinRaster) * FeinRaster
                             Case "NPB"   'NP-B
-                                AnzeigeZhaler = SchlagMin
+                                SchlagVorher = SchlagPos
                                 ' No rounding follows a B.
-                                SchlagMin = SchlagMin + xRaster
+                                SchlagPos = SchlagPos + xRaster
                             Case Else
 
                         End Select
                     End If
 
                     ' Signs between the two entries get the position from before the advance.
-                    ' NotNr11 must be written after this loop, or it would be left at
-                    ' AnzeigeZhaler.
-                    For NotNrb = NotNr + 1 To NotNr11
-                        NotenBildMasstab(Sort(NotNrb), 1) = AnzeigeZhaler
+                    ' NotNrNächste must be written after this loop, or it would be left at
+                    ' SchlagVorher.
+                    For NotNrb = NotNr + 1 To NotNrNächste
+                        NotenBildMasstab(Sort(NotNrb), 1) = SchlagVorher
                     Next
 
-                    NotenBildMasstab(Sort(NotNr11), 1) = SchlagMin
+                    NotenBildMasstab(Sort(NotNrNächste), 1) = SchlagPos
 
                 End If
             Next
@@ -276,54 +276,54 @@ Partial Module XMLRoutinen
             ' is 0.
             For NotNr = 1 To pNotenBildMax
 
-                SchlagMin = NotenBildMasstab(Sort(NotNr), 1)
+                SchlagPos = NotenBildMasstab(Sort(NotNr), 1)
 
-                If NotenBild(Sort(NotNr), 4) = 103 Then TaktAnfang = SchlagMin
+                If NotenBild(Sort(NotNr), 4) = 103 Then TaktAnfang = SchlagPos
 
                 If NotenBild(Sort(NotNr), 4) > 1 And NotenBild(Sort(NotNr), 4) < 33 Then
-                    Fehlerpunktton = SchlagMin
+                    SchlagLetzteNote = SchlagPos
                 End If
 
                 Select Case NotenBild(Sort(NotNr), 4)
 
                     Case 56
-                        SchlagMin = TaktAnfang + 5
+                        SchlagPos = TaktAnfang + 5
                     Case 104
-                        SchlagMin = TaktAnfang + 4
+                        SchlagPos = TaktAnfang + 4
                     Case 105
-                        ' Example with Fehlerpunktton 42: 42 + 15 = 57 rounds up to 60, and
+                        ' Example with SchlagLetzteNote 42: 42 + 15 = 57 rounds up to 60, and
                         ' minus 5 gives 55.
-                        SchlagMin = Fehlerpunktton + (3 * NotPos11Beginn)
-                        SchlagMin = Math.Floor(((SchlagMin + NotPos11Beginn) - 1) / NotPos11Beginn) * NotPos11Beginn
-                        SchlagMin = SchlagMin - 5
+                        SchlagPos = SchlagLetzteNote + (3 * FeinRaster)
+                        SchlagPos = Math.Floor(((SchlagPos + FeinRaster) - 1) / FeinRaster) * FeinRaster
+                        SchlagPos = SchlagPos - 5
                     Case 65 To 82
                         ' A sign still at the bar start is moved 15 past it and rounded up to
                         ' the grid. Otherwise it goes to the latest note.
-                        If (SchlagMin = TaktAnfang) Then
-                            SchlagMin = TaktAnfang + (3 * NotPos11Beginn)
-                            SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                        If (SchlagPos = TaktAnfang) Then
+                            SchlagPos = TaktAnfang + (3 * FeinRaster)
+                            SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                         Else
-                            SchlagMin = Fehlerpunktton
+                            SchlagPos = SchlagLetzteNote
                         End If
-                        ZeichenPos = SchlagMin
+                        ZeichenPos = SchlagPos
                     Case 106
-                        If (SchlagMin = TaktAnfang) Then
-                            SchlagMin = TaktAnfang + (3 * NotPos11Beginn)
-                            SchlagMin = Math.Floor(((SchlagMin + xRaster) - 1) / xRaster) * xRaster
+                        If (SchlagPos = TaktAnfang) Then
+                            SchlagPos = TaktAnfang + (3 * FeinRaster)
+                            SchlagPos = Math.Floor(((SchlagPos + xRaster) - 1) / xRaster) * xRaster
                         Else
                             ' Within 30 of the last 65 to 82 sign it joins that sign, else it
                             ' goes to the latest note.
-                            If Math.Abs(SchlagMin - ZeichenPos) > 30 Then
-                                SchlagMin = Fehlerpunktton
+                            If Math.Abs(SchlagPos - ZeichenPos) > 30 Then
+                                SchlagPos = SchlagLetzteNote
                             Else
-                                SchlagMin = ZeichenPos
+                                SchlagPos = ZeichenPos
                             End If
                         End If
                     Case 109
-                        SchlagMin = ZeichenPos + 13
+                        SchlagPos = ZeichenPos + 13
                 End Select
 
-                NotenBildMasstab(Sort(NotNr), 1) = SchlagMin
+                NotenBildMasstab(Sort(NotNr), 1) = SchlagPos
 
             Next
 
@@ -376,137 +376,137 @@ Partial Module XMLRoutinen
     Public Sub XML_DoppelPunktNotenAufteilen()
 
 
-        Dim Zeilenanzahl1, Zhaler As Integer
-        Dim ZhalerNeu As Integer
+        Dim pNeuMax, pSav As Integer
+        Dim pNeu As Integer
 
         XML_StückBildRetten()
 
-        ' The highest row written is Length - 2. Once ZhalerNeu reaches it, it stops growing
+        ' The highest row written is Length - 2. Once pNeu reaches it, it stops growing
         ' and later rows overwrite that row instead of running past the array.
-        Zeilenanzahl1 = XML_NotenWert.Length - 2
-        ZhalerNeu = 0
-        For Zhaler = 1 To XML_StückBildMax
-            Select Case XML_NotenWertSave(Zhaler)
+        pNeuMax = XML_NotenWert.Length - 2
+        pNeu = 0
+        For pSav = 1 To XML_StückBildMax
+            Select Case XML_NotenWertSave(pSav)
 
                 ' Splits into two tied rows: 28 becomes 24 plus 4, and the second row starts
                 ' 24 later in XML_ZeitTakt1. 14 likewise becomes 12 plus 2, starting 12 later.
                 Case 28
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
                     ' The repeat-end mark is cleared on the first part, so only the row
                     ' written after it can carry it.
-                    XML_WiederholzeichenSchluss(ZhalerNeu) = 0
-                    XML_NotenWert(ZhalerNeu) = 24
+                    XML_WiederholzeichenSchluss(pNeu) = 0
+                    XML_NotenWert(pNeu) = 24
 
                     ' 101 on the first part ties it to the following part.
-                    XML_Bindebogen(ZhalerNeu) = 101
+                    XML_Bindebogen(pNeu) = 101
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_NotenWert(ZhalerNeu) = 4
-                    XML_ZeitTakt1(ZhalerNeu) = XML_ZeitTakt1Save(Zhaler) + 24
+                    XML_NotenWert(pNeu) = 4
+                    XML_ZeitTakt1(pNeu) = XML_ZeitTakt1Save(pSav) + 24
 
                 Case 14
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_WiederholzeichenSchluss(ZhalerNeu) = 0
-                    XML_NotenWert(ZhalerNeu) = 12
+                    XML_WiederholzeichenSchluss(pNeu) = 0
+                    XML_NotenWert(pNeu) = 12
 
-                    XML_Bindebogen(ZhalerNeu) = 101
+                    XML_Bindebogen(pNeu) = 101
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_NotenWert(ZhalerNeu) = 2
-                    XML_ZeitTakt1(ZhalerNeu) = XML_ZeitTakt1Save(Zhaler) + 12
+                    XML_NotenWert(pNeu) = 2
+                    XML_ZeitTakt1(pNeu) = XML_ZeitTakt1Save(pSav) + 12
 
                 Case 7
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_WiederholzeichenSchluss(ZhalerNeu) = 0
-                    XML_NotenWert(ZhalerNeu) = 6
+                    XML_WiederholzeichenSchluss(pNeu) = 0
+                    XML_NotenWert(pNeu) = 6
 
-                    XML_Bindebogen(ZhalerNeu) = 101
+                    XML_Bindebogen(pNeu) = 101
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_NotenWert(ZhalerNeu) = 2
-                    XML_ZeitTakt1(ZhalerNeu) = XML_ZeitTakt1Save(Zhaler) + 6
+                    XML_NotenWert(pNeu) = 2
+                    XML_ZeitTakt1(pNeu) = XML_ZeitTakt1Save(pSav) + 6
 
 
                 Case Else
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
             End Select
             ' This works on the row last written, which for a split note is its second part.
             ' 24 becomes 16 plus 8, 12 becomes 8 plus 4, and 6 becomes 4 plus 2. Each later
             ' part is shifted by the length of the first.
-            Select Case XML_ZeichenWertSave(Zhaler)
+            Select Case XML_ZeichenWertSave(pSav)
                 Case 24
-                    XML_ZeichenWert(ZhalerNeu) = 16
+                    XML_ZeichenWert(pNeu) = 16
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_WiederholzeichenSchluss(ZhalerNeu) = 0
-                    XML_ZeichenWert(ZhalerNeu) = 8
-                    XML_ZeitTakt1(ZhalerNeu) = XML_ZeitTakt1Save(Zhaler) + 16
+                    XML_WiederholzeichenSchluss(pNeu) = 0
+                    XML_ZeichenWert(pNeu) = 8
+                    XML_ZeitTakt1(pNeu) = XML_ZeitTakt1Save(pSav) + 16
                 Case 12
-                    XML_ZeichenWert(ZhalerNeu) = 8
+                    XML_ZeichenWert(pNeu) = 8
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_WiederholzeichenSchluss(ZhalerNeu) = 0
-                    XML_ZeichenWert(ZhalerNeu) = 4
-                    XML_ZeitTakt1(ZhalerNeu) = XML_ZeitTakt1Save(Zhaler) + 8
+                    XML_WiederholzeichenSchluss(pNeu) = 0
+                    XML_ZeichenWert(pNeu) = 4
+                    XML_ZeitTakt1(pNeu) = XML_ZeitTakt1Save(pSav) + 8
                 Case 6
-                    XML_ZeichenWert(ZhalerNeu) = 4
+                    XML_ZeichenWert(pNeu) = 4
 
-                    If ZhalerNeu < Zeilenanzahl1 Then
-                        ZhalerNeu += 1
+                    If pNeu < pNeuMax Then
+                        pNeu += 1
                     End If
-                    XML_ZeileÜbernehmen(Zhaler, ZhalerNeu)
+                    XML_ZeileÜbernehmen(pSav, pNeu)
 
-                    XML_WiederholzeichenSchluss(ZhalerNeu) = 0
-                    XML_ZeichenWert(ZhalerNeu) = 2
-                    XML_ZeitTakt1(ZhalerNeu) = XML_ZeitTakt1Save(Zhaler) + 4
+                    XML_WiederholzeichenSchluss(pNeu) = 0
+                    XML_ZeichenWert(pNeu) = 2
+                    XML_ZeitTakt1(pNeu) = XML_ZeitTakt1Save(pSav) + 4
                 Case Else
 
             End Select
 
 
-        Next Zhaler
+        Next pSav
 
         ' Each split adds a row, up to the cap above.
-        XML_StückBildMax = ZhalerNeu
+        XML_StückBildMax = pNeu
     End Sub
 
     Public Sub XML_WiederholungenEntfernen()
