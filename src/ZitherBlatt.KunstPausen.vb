@@ -25,7 +25,7 @@ Partial Module ZitherBlatt
 
         Dim zZeitAnfangTakt As Integer
         Dim PausenAnfang As Short
-        Dim zPointerFormGleichzeitig, PausenVonGleichzeitig98, PauseAbgedeckt98 As Short
+        Dim zPointerFormGleichzeitig, PauseNachMarke, PauseVorMarke As Short
 
         For i = 1 To zPointerMinimum
             Dim FormArt As Short = NotenBild(Sort(i), 4)
@@ -142,37 +142,37 @@ Partial Module ZitherBlatt
                         ' 40, gives 40 - 16 - 8 = 16.
                         PauseVonForm = ZeitTaktArray(Sort(ZählerVonPause2)) - zZeitAnfangTakt - PausenAnfang
                         If PauseVonForm > 0 Then
-                            ' A marker between the two notes splits the gap: PauseAbgedeckt98 is
-                            ' the part before it, PausenVonGleichzeitig98 the part after. Example:
+                            ' A marker between the two notes splits the gap: PauseVorMarke is
+                            ' the part before it, PauseNachMarke the part after. Example:
                             ' note at 16 of length 8, marker at 32, next note at 40 gives 8 and 8.
                             ' The checks run 105, 104, then 111 to 114, so when several lie in the
                             ' gap the last match sets the split. Column 2 gets an odd code on the
                             ' note and the next even code on the marker.
                             If zPointerFormDecresc > 0 Then
-                                PauseAbgedeckt98 = ZeitTaktArray(Sort(zPointerFormDecresc)) - zZeitAnfangTakt - PausenAnfang
-                                PausenVonGleichzeitig98 = ZeitTaktArray(Sort(ZählerVonPause2)) - ZeitTaktArray(Sort(zPointerFormDecresc))
-                                If PauseAbgedeckt98 > 0 Or PausenVonGleichzeitig98 > 0 Then
+                                PauseVorMarke = ZeitTaktArray(Sort(zPointerFormDecresc)) - zZeitAnfangTakt - PausenAnfang
+                                PauseNachMarke = ZeitTaktArray(Sort(ZählerVonPause2)) - ZeitTaktArray(Sort(zPointerFormDecresc))
+                                If PauseVorMarke > 0 Or PauseNachMarke > 0 Then
                                     zPointerFormGleichzeitig = zPointerFormDecresc
-                                    If PauseAbgedeckt98 > 0 Then NotenBildKunstPausen(Sort(i), 2) = 3
-                                    If PausenVonGleichzeitig98 > 0 Then NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 2) = 4
+                                    If PauseVorMarke > 0 Then NotenBildKunstPausen(Sort(i), 2) = 3
+                                    If PauseNachMarke > 0 Then NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 2) = 4
                                 End If
                             End If
                             If zPointerFormCresc > 0 Then
-                                PauseAbgedeckt98 = ZeitTaktArray(Sort(zPointerFormCresc)) - zZeitAnfangTakt - PausenAnfang
-                                PausenVonGleichzeitig98 = ZeitTaktArray(Sort(ZählerVonPause2)) - ZeitTaktArray(Sort(zPointerFormCresc))
-                                If PauseAbgedeckt98 > 0 Or PausenVonGleichzeitig98 > 0 Then
+                                PauseVorMarke = ZeitTaktArray(Sort(zPointerFormCresc)) - zZeitAnfangTakt - PausenAnfang
+                                PauseNachMarke = ZeitTaktArray(Sort(ZählerVonPause2)) - ZeitTaktArray(Sort(zPointerFormCresc))
+                                If PauseVorMarke > 0 Or PauseNachMarke > 0 Then
                                     zPointerFormGleichzeitig = zPointerFormCresc
-                                    If PauseAbgedeckt98 > 0 Then NotenBildKunstPausen(Sort(i), 2) = 5
-                                    If PausenVonGleichzeitig98 > 0 Then NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 2) = 6
+                                    If PauseVorMarke > 0 Then NotenBildKunstPausen(Sort(i), 2) = 5
+                                    If PauseNachMarke > 0 Then NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 2) = 6
                                 End If
                             End If
                             If zPointerFormDur > 0 Then
-                                PauseAbgedeckt98 = ZeitTaktArray(Sort(zPointerFormDur)) - zZeitAnfangTakt - PausenAnfang
-                                PausenVonGleichzeitig98 = ZeitTaktArray(Sort(ZählerVonPause2)) - ZeitTaktArray(Sort(zPointerFormDur))
-                                If PauseAbgedeckt98 > 0 Or PausenVonGleichzeitig98 > 0 Then
+                                PauseVorMarke = ZeitTaktArray(Sort(zPointerFormDur)) - zZeitAnfangTakt - PausenAnfang
+                                PauseNachMarke = ZeitTaktArray(Sort(ZählerVonPause2)) - ZeitTaktArray(Sort(zPointerFormDur))
+                                If PauseVorMarke > 0 Or PauseNachMarke > 0 Then
                                     zPointerFormGleichzeitig = zPointerFormDur
-                                    If PauseAbgedeckt98 > 0 Then NotenBildKunstPausen(Sort(i), 2) = 1
-                                    If PausenVonGleichzeitig98 > 0 Then NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 2) = 2
+                                    If PauseVorMarke > 0 Then NotenBildKunstPausen(Sort(i), 2) = 1
+                                    If PauseNachMarke > 0 Then NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 2) = 2
                                 End If
                             End If
                             If zPointerTextKunstpausen > 0 Then _
@@ -205,15 +205,15 @@ Partial Module ZitherBlatt
                                 ' With a split, the note keeps the part before the marker and the
                                 ' marker keeps the part after it.
                                 If zPointerFormGleichzeitig > 0 Then
-                                    NotenBildKunstPausen(Sort(i), 1) = PauseAbgedeckt98 / 2
-                                    NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 1) = PausenVonGleichzeitig98 / 2
+                                    NotenBildKunstPausen(Sort(i), 1) = PauseVorMarke / 2
+                                    NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 1) = PauseNachMarke / 2
                                 Else
                                     NotenBildKunstPausen(Sort(i), 1) = PauseVonForm / 2
                                 End If
                             Case 34, 44
                                 If zPointerFormGleichzeitig > 0 Then
-                                    NotenBildKunstPausen(Sort(i), 1) = PauseAbgedeckt98
-                                    NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 1) = PausenVonGleichzeitig98
+                                    NotenBildKunstPausen(Sort(i), 1) = PauseVorMarke
+                                    NotenBildKunstPausen(Sort(zPointerFormGleichzeitig), 1) = PauseNachMarke
                                 Else
                                     NotenBildKunstPausen(Sort(i), 1) = PauseVonForm
                                 End If
@@ -256,7 +256,7 @@ Partial Module ZitherBlatt
         Dim i, k, l As Integer
         Dim Zählzeit As Integer
         Dim PausenZeit, PausenZeitAnzahl, PausenZeitVorher As Integer
-        Dim BegleitZustandAkkordBuchstabe As Integer
+        Dim BegleitBogenCode As Integer
         Dim BegleitSchlagMaximum As Integer
         Dim BegleitZeitFaktor As Integer
         Dim BegleitZeitMaximum As Integer
@@ -306,13 +306,13 @@ Partial Module ZitherBlatt
             End Select
 
             If NotenBildKunstPausen(Sort(i), 1) > 0 Then
-                Dim zPointerAkkordAkt, zPointerAkkordMinusEinZeit As Integer
-                Dim zPointerFormZeitVorher As Integer
-                Dim zPointerFormGleichzeitig As Integer = -1
-                Dim zPointerMollAkkordAkt, zPointerMollAkkordMinusEinZeit As Integer
-                Dim zPointerMollAkkordBogen, zPointerMollAkkordAktBogen As Integer
-                Dim BegleitSchlagWirksam As Integer
-                Dim BegleitNotenBildSchlag98 As Boolean
+                Dim zMollCodeAkt, zMollCodeVorher As Integer
+                Dim zZeitTaktstrichVorher As Integer
+                Dim zZeitTaktstrich As Integer = -1
+                Dim zAkkordCodeAkt, zAkkordCodeVorher As Integer
+                Dim zBogenCodeVorher, zBogenCodeAkt As Integer
+                Dim BegleitMollCode As Integer
+                Dim BegleitungGestoppt As Boolean
 
                 ' Walks from the start to rebuild the state at the rest. This covers the current
                 ' and previous chord (codes 65 to 81, letters A to Q) with the time each began. It
@@ -321,48 +321,48 @@ Partial Module ZitherBlatt
                 ' strokes.
                 For k = 1 To pNotenBildMax
                     If NotenBildBegleitungStop(Sort(k)) = 1 Then
-                        BegleitNotenBildSchlag98 = True
+                        BegleitungGestoppt = True
                     End If
                     If NotenBildBegleitungStop(Sort(k)) = 2 Then
-                        BegleitNotenBildSchlag98 = False
+                        BegleitungGestoppt = False
                     End If
-                    Dim zPointerNotenBildSchlag98 As Integer = NotenBild(Sort(k), 4)
-                    Select Case zPointerNotenBildSchlag98
+                    Dim zZeichenCode As Integer = NotenBild(Sort(k), 4)
+                    Select Case zZeichenCode
                         Case 103
-                            zPointerFormZeitVorher = zPointerFormGleichzeitig
-                            zPointerFormGleichzeitig = ZeitTaktArray(Sort(k))
+                            zZeitTaktstrichVorher = zZeitTaktstrich
+                            zZeitTaktstrich = ZeitTaktArray(Sort(k))
                         Case 65 To 81
-                            zPointerMollAkkordMinusEinZeit = zPointerMollAkkordAkt
-                            zPointerMollAkkordAkt = zPointerNotenBildSchlag98
+                            zAkkordCodeVorher = zAkkordCodeAkt
+                            zAkkordCodeAkt = zZeichenCode
                             PausenZeitVorher = PausenZeit
                             PausenZeit = ZeitTaktArray(Sort(k))
-                            zPointerMollAkkordBogen = zPointerMollAkkordAktBogen
-                            zPointerMollAkkordAktBogen = 0
-                            zPointerAkkordMinusEinZeit = zPointerAkkordAkt
-                            zPointerAkkordAkt = 0
+                            zBogenCodeVorher = zBogenCodeAkt
+                            zBogenCodeAkt = 0
+                            zMollCodeVorher = zMollCodeAkt
+                            zMollCodeAkt = 0
                         Case 106
-                            zPointerMollAkkordBogen = zPointerMollAkkordAktBogen
-                            zPointerMollAkkordAktBogen = zPointerNotenBildSchlag98
+                            zBogenCodeVorher = zBogenCodeAkt
+                            zBogenCodeAkt = zZeichenCode
                         Case 109
-                            zPointerAkkordMinusEinZeit = zPointerAkkordAkt
-                            zPointerAkkordAkt = zPointerNotenBildSchlag98
+                            zMollCodeVorher = zMollCodeAkt
+                            zMollCodeAkt = zZeichenCode
                     End Select
                     If k > i Then
                         If NotenBild(Sort(k), 9) = 2 Then
                             Zählzeit = 1
                             If NotenBild(Sort(k), 4) > 1 And NotenBild(Sort(k), 4) < 33 Then
-                                ' zPointerFormGleichzeitig starts at -1 for each rest, so the
+                                ' zZeitTaktstrich starts at -1 for each rest, so the
                                 ' start count is computed only after an entry of kind 103 has been
-                                ' passed and zPointerFormZeitVorher is not negative; otherwise
+                                ' passed and zZeitTaktstrichVorher is not negative; otherwise
                                 ' counting starts at 1.
-                                If zPointerFormZeitVorher >= 0 And zPointerFormGleichzeitig > 0 Then 'AnzahlNachschlaege ermitteln
+                                If zZeitTaktstrichVorher >= 0 And zZeitTaktstrich > 0 Then 'AnzahlNachschlaege ermitteln
                                     If NotenBild(Sort(i), 4) > 1 And NotenBild(Sort(i), 4) < 33 Then
                                         ' "/" divides in floating point and the Integer assignment
                                         ' rounds to the nearest whole number, ties to even.
                                         ' Example in 3/4: a 103 entry at 96 and a note at 96 of
                                         ' length 8 give (96 + 8 - 96) / 8 + 1 = 2, so the rest
                                         ' starts on the second count.
-                                        Zählzeit = (ZeitTaktArray(Sort(i)) + NotenBild(Sort(i), 4) * BegleitZeitFaktor - zPointerFormZeitVorher) / BegleitZeitMaximum + 1
+                                        Zählzeit = (ZeitTaktArray(Sort(i)) + NotenBild(Sort(i), 4) * BegleitZeitFaktor - zZeitTaktstrichVorher) / BegleitZeitMaximum + 1
                                     End If
                                 End If
                                 ' A count past the bar wraps into the next bar. The chord-change
@@ -375,18 +375,18 @@ Partial Module ZitherBlatt
                             'Anzahl aus Kunstpause ermitteln, wie oft begleitender Akkord
                             PausenZeitAnzahl = (NotenBildKunstPausen(Sort(i), 1) * BegleitZeitFaktor) / BegleitZeitMaximum
                             Do
-                                Dim BegleitZeit As Integer = 0
-                                BegleitSchlagWirksam = 0
+                                Dim BegleitAkkordCode As Integer = 0
+                                BegleitMollCode = 0
                                 ' If the note starts between the previous chord change and the
                                 ' latest one, the previous chord sounds in the rest.
-                                If ZeitTaktArray(Sort(i)) >= PausenZeitVorher And ZeitTaktArray(Sort(i)) < PausenZeit And zPointerMollAkkordMinusEinZeit > 0 Then
-                                    BegleitZeit = zPointerMollAkkordMinusEinZeit
-                                    BegleitSchlagWirksam = zPointerAkkordMinusEinZeit
-                                    BegleitZustandAkkordBuchstabe = zPointerMollAkkordBogen
+                                If ZeitTaktArray(Sort(i)) >= PausenZeitVorher And ZeitTaktArray(Sort(i)) < PausenZeit And zAkkordCodeVorher > 0 Then
+                                    BegleitAkkordCode = zAkkordCodeVorher
+                                    BegleitMollCode = zMollCodeVorher
+                                    BegleitBogenCode = zBogenCodeVorher
                                 Else
-                                    BegleitZeit = zPointerMollAkkordAkt
-                                    BegleitSchlagWirksam = zPointerAkkordAkt
-                                    BegleitZustandAkkordBuchstabe = zPointerMollAkkordAktBogen
+                                    BegleitAkkordCode = zAkkordCodeAkt
+                                    BegleitMollCode = zMollCodeAkt
+                                    BegleitBogenCode = zBogenCodeAkt
                                 End If
                                 Do
                                     l = Zählzeit
@@ -395,22 +395,22 @@ Partial Module ZitherBlatt
                                     If notenBildSchlag98 Then
                                         l = KunstPausenSchlag98(Zählzeit)
                                     End If
-                                    If BegleitNotenBildSchlag98 = False Then
+                                    If BegleitungGestoppt = False Then
                                         If l > 0 Then
                                             If BegleitSchläge(l) = 1 Then
-                                                If BegleitZeit > 0 Then
-                                                    NotenBildKunstPausenAkkorde(Sort(i), l) = Chr(BegleitZeit)
-                                                    NotenBildKunstPausenAkkordBogen(Sort(i), l) = BegleitZustandAkkordBuchstabe
+                                                If BegleitAkkordCode > 0 Then
+                                                    NotenBildKunstPausenAkkorde(Sort(i), l) = Chr(BegleitAkkordCode)
+                                                    NotenBildKunstPausenAkkordBogen(Sort(i), l) = BegleitBogenCode
                                                 End If
                                             End If
                                             ' The lowercase stroke is left out when a 106 entry
                                             ' belongs to the chord.
-                                            If BegleitSchläge(l) = 2 And BegleitZustandAkkordBuchstabe = 0 Then
-                                                If BegleitZeit > 0 Then
-                                                    NotenBildKunstPausenAkkorde(Sort(i), l) = Chr(BegleitZeit + 32)
+                                            If BegleitSchläge(l) = 2 And BegleitBogenCode = 0 Then
+                                                If BegleitAkkordCode > 0 Then
+                                                    NotenBildKunstPausenAkkorde(Sort(i), l) = Chr(BegleitAkkordCode + 32)
                                                 End If
                                             End If
-                                            If BegleitSchlagWirksam > 0 Then NotenBildKunstPausenMoll(Sort(i), l) = Chr(BegleitSchlagWirksam)
+                                            If BegleitMollCode > 0 Then NotenBildKunstPausenMoll(Sort(i), l) = Chr(BegleitMollCode)
                                         End If
                                     End If
                                     PausenZeitAnzahl = PausenZeitAnzahl - 1
