@@ -505,7 +505,7 @@ Partial Module ZitherBlatt
 	''' </summary>
 	Public Sub AufeinanderLöschen()
 
-		Dim Takt, Stimme, Takt2, Stimme2, Zeichen, Zeichen2, ZeichenArt, Striche As Integer
+		Dim Zeile, xPos, xPos2, yPos2, yPos, Wert2, ZeichenArt, Striche As Integer
 		Dim n, m, qMax As Integer
 
 		'Doppelte Zeichen (hintereinander) auf gleichen Takten löschen
@@ -513,28 +513,26 @@ Partial Module ZitherBlatt
 
 		For n = 1 To pNotenBildMax
 
-			Takt = NotenBild(Sort(n), 1)
-			Stimme = NotenBild(Sort(n), 2)
-			Zeichen = NotenBild(Sort(n), 3)
+			Zeile = NotenBild(Sort(n), 1)
+			xPos = NotenBild(Sort(n), 2)
+			yPos = NotenBild(Sort(n), 3)
 			ZeichenArt = NotenBild(Sort(n), 4)
 			Striche = NotenBild(Sort(n), 5)
 
 			For m = n + 1 To pNotenBildMax
 
-				' Despite the names, Takt2 and Stimme2 hold columns 2 and 3, and are compared with
-				' Stimme and Zeichen.
-				Takt2 = NotenBild(Sort(m), 2)
+				xPos2 = NotenBild(Sort(m), 2)
 
-				If Takt2 <> Stimme Then
+				If xPos2 <> xPos Then
 					Exit For
 				Else
-					Stimme2 = NotenBild(Sort(m), 3)
+					yPos2 = NotenBild(Sort(m), 3)
 
-					If Stimme2 = Zeichen Then
-						Zeichen2 = NotenBild(Sort(m), 4)
-						If Zeichen2 = ZeichenArt Then
-							Zeichen2 = NotenBild(Sort(m), 5)
-							If Zeichen2 = Striche Then
+					If yPos2 = yPos Then
+						Wert2 = NotenBild(Sort(m), 4)
+						If Wert2 = ZeichenArt Then
+							Wert2 = NotenBild(Sort(m), 5)
+							If Wert2 = Striche Then
 								'Doppeltes Zeichen löschen
 								NotenBild(Sort(n), 1) = 0
 							End If
