@@ -469,40 +469,40 @@ Partial Module SubRoutinen
 
         Dim lfd As Short
         Dim TaktVorher, TaktAbstand, Abstand As Short
-        Dim TaktaktAktuell As Short
-        Dim LetzteTonart As Short
-        Dim AktuelleTonart As Short
+        Dim ZeileVorher As Short
+        Dim ZeileAktuell As Short
+        Dim NotenProZeile As Short
 
         ' Columns 2 and 4 are only ever set, never reset, so clearing keeps marks from an earlier
         ' call out of this one.
         System.Array.Clear(NotenBildMasstab, 0, NotenBildMasstab.Length) 'Initialisieren NotenbildMasstab
 
-        TaktaktAktuell = NotenBild(Sort(1), 1)        'erster Ton
+        ZeileVorher = NotenBild(Sort(1), 1)        'erster Ton
         NotenBildMasstab(Sort(1), 1) = 0
         NotenBildMasstab(Sort(1), 3) = 1
-        AktuelleTonart = 1
+        NotenProZeile = 1
         For lfd = 2 To pNotenBildMax
-            LetzteTonart = NotenBild(Sort(lfd), 1)
+            ZeileAktuell = NotenBild(Sort(lfd), 1)
             TaktVorher = NotenBild(Sort(lfd - 1), 2) - NotenAnfangX          'Abstand Takt vorher
             TaktAbstand = NotenBild(Sort(lfd), 2) - NotenAnfangX             'Abstand Takt aktuell
             Abstand = TaktAbstand - TaktVorher       'Teilungsfaktor des Notenbildes
-            If NotenBild(Sort(lfd), 5) <> 0 And NotenBild(Sort(lfd), 9) = 1 Then AktuelleTonart = AktuelleTonart + 1     'Anzahl der Noten pro Tonart
-            NotenBildMasstab(Sort(lfd), 5) = Tonart(LetzteTonart)       'alle 4 Takte Tonart u. Taktart setzen
-            NotenBildMasstab(Sort(lfd), 6) = Taktart(LetzteTonart)
+            If NotenBild(Sort(lfd), 5) <> 0 And NotenBild(Sort(lfd), 9) = 1 Then NotenProZeile = NotenProZeile + 1     'Anzahl der Noten pro Tonart
+            NotenBildMasstab(Sort(lfd), 5) = Tonart(ZeileAktuell)       'alle 4 Takte Tonart u. Taktart setzen
+            NotenBildMasstab(Sort(lfd), 6) = Taktart(ZeileAktuell)
 
             ' When NotenBild column 1 changes, the spacing becomes the line width divided by the
-            ' count kept in AktuelleTonart (starting at 1), clamped to 20..60. A width of 600 over
+            ' count kept in NotenProZeile (starting at 1), clamped to 20..60. A width of 600 over
             ' 12 gives 50; over 5 it gives 60.
-            If LetzteTonart <> TaktaktAktuell Then       'Tonartänderung oder Takt an Zeilenanfang
+            If ZeileAktuell <> ZeileVorher Then       'Tonartänderung oder Takt an Zeilenanfang
                 ' A key or time change sets column 4, which makes PositionenKorrigieren start a
                 ' new line at this element.
-                If Tonart(LetzteTonart) <> Tonart(TaktaktAktuell) Then NotenBildMasstab(Sort(lfd), 4) = 1       'Zeitmaß ändern
-                If Taktart(LetzteTonart) <> Taktart(TaktaktAktuell) Then NotenBildMasstab(Sort(lfd), 4) = 1       'Zeitmaß ändern
-                TaktaktAktuell = LetzteTonart
-                Abstand = (NotenEndeX - NotenAnfangX) / AktuelleTonart
+                If Tonart(ZeileAktuell) <> Tonart(ZeileVorher) Then NotenBildMasstab(Sort(lfd), 4) = 1       'Zeitmaß ändern
+                If Taktart(ZeileAktuell) <> Taktart(ZeileVorher) Then NotenBildMasstab(Sort(lfd), 4) = 1       'Zeitmaß ändern
+                ZeileVorher = ZeileAktuell
+                Abstand = (NotenEndeX - NotenAnfangX) / NotenProZeile
                 If Abstand < 20 Then Abstand = 20
                 If Abstand > 60 Then Abstand = 60
-                AktuelleTonart = 1
+                NotenProZeile = 1
             End If
 
             NotenBildMasstab(Sort(lfd), 1) = NotenBildMasstab(Sort(lfd - 1), 1) + Abstand
