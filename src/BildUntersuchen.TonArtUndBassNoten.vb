@@ -462,18 +462,18 @@ Partial Module BildUntersuchen
 	Public Sub BassNotenUntersuchen()
 		Dim NotenSpalte(10, 2) As Integer		'Spalte1: Tonnummer; Spalte2: Vorzeichen
 
-		Dim ZeileAkt, SpalteAkt, NotenMax, TmpTon, ZeileBisher As Integer
-		Dim BassMax, TonartBisher, VorzeichenCount, TaktartBisher, NotenabstandMerker As Integer
-		Dim TaktBishTotal, TembaGangBisher, TembaArtBisher As Integer
+		Dim ZeileAkt, SpalteAkt, NotenZeile, TmpTon, ZeileBisher As Integer
+		Dim BassMax, TonartBisher, VorzeichenCount, xNoteBisher, xPosNote As Integer
+		Dim TaktNummerBisher, ZeitTaktBisher, BassTaktart As Integer
 
 
 		BassArrayNullen()
 		XML_BassMax = 0
-		TaktBishTotal = 0
+		TaktNummerBisher = 0
 		For ZeileAkt = 1 To NotenBlattArrayMax
-			' NotenMax holds the line number of the entry; ZeileAkt is the sorted entry index.
-			NotenMax = NotenBlattArray(ArraySort(ZeileAkt), 1)
-			If BildSchlüssel(NotenMax) = "B" Then
+			' ZeileAkt is the sorted entry index.
+			NotenZeile = NotenBlattArray(ArraySort(ZeileAkt), 1)
+			If BildSchlüssel(NotenZeile) = "B" Then
 				'Prüfen, ob es sich um eine Zahlennote handelt (Note nicht am Stammlinienrand, nur > LinienOberrand)
 				If NotenBlattArray(ArraySort(ZeileAkt), 5) <> 0 Then
 					If NotenBlattArray(ArraySort(ZeileAkt), 4) >= 2 And NotenBlattArray(ArraySort(ZeileAkt), 4) <= 32 Then
@@ -487,16 +487,16 @@ Partial Module BildUntersuchen
 						End If
 						XML_BassNote(BassMax) = AkkordBassBuchstaben(SpalteAkt)
 						XML_BassVorzeichen(BassMax) = AkkordVorzeichen(SpalteAkt)
-						NotenabstandMerker = NotenBlattArray(ArraySort(ZeileAkt), 2)
+						xPosNote = NotenBlattArray(ArraySort(ZeileAkt), 2)
 						' Time is added only when the note is more than 5 pixels from the previous
 						' one, so notes stacked in one column count once.
-						If System.Math.Abs(NotenabstandMerker - TaktartBisher) > 5 Then
-							TaktartBisher = NotenabstandMerker
-							TembaGangBisher = TembaGangBisher + NotenBlattArray(ArraySort(ZeileAkt), 4)
+						If System.Math.Abs(xPosNote - xNoteBisher) > 5 Then
+							xNoteBisher = xPosNote
+							ZeitTaktBisher = ZeitTaktBisher + NotenBlattArray(ArraySort(ZeileAkt), 4)
 						End If
-						XML_BassTaktNummer(BassMax) = TaktBishTotal
-						XML_BassZeitTakt(BassMax) = TembaGangBisher
-						AkkordBassWerte(BassMax, 3) = TembaGangBisher
+						XML_BassTaktNummer(BassMax) = TaktNummerBisher
+						XML_BassZeitTakt(BassMax) = ZeitTaktBisher
+						AkkordBassWerte(BassMax, 3) = ZeitTaktBisher
 
 						'Prüfen, ob die Note mit einem Vorzeichen versehen wurde
 						If VorzeichenCount > 0 Then
@@ -516,15 +516,15 @@ Partial Module BildUntersuchen
 					End If
 				Else
 					If NotenBlattArray(ArraySort(ZeileAkt), 4) = 103 Then			'Taktstrich
-						TaktBishTotal = TaktBishTotal + 1
+						TaktNummerBisher = TaktNummerBisher + 1
 						' A bar line ends the bar-local accidentals.
 						System.Array.Clear(NotenSpalte, 0, NotenSpalte.Length)
 						VorzeichenCount = 0
 					End If
 
 					If NotenBlattArray(ArraySort(ZeileAkt), 4) >= 2 And NotenBlattArray(ArraySort(ZeileAkt), 4) <= 32 Then
-						TembaGangBisher = TembaGangBisher + NotenBlattArray(ArraySort(ZeileAkt), 4)
-						TaktartBisher = NotenBlattArray(ArraySort(ZeileAkt), 2)
+						ZeitTaktBisher = ZeitTaktBisher + NotenBlattArray(ArraySort(ZeileAkt), 4)
+						xNoteBisher = NotenBlattArray(ArraySort(ZeileAkt), 2)
 
 					End If
 
@@ -544,21 +544,21 @@ Partial Module BildUntersuchen
 					End If
 				End If
 
-				XML_BassTaktArt(BassMax) = TembaArtBisher
+				XML_BassTaktArt(BassMax) = BassTaktart
 				XML_BassTonart(BassMax) = TonartBisher
 				XML_Tonart = TonartBisher
 
-				AkkordBassWerte(BassMax, 1) = NotenMax
-				AkkordBassWerte(BassMax, 2) = NotenabstandMerker
+				AkkordBassWerte(BassMax, 1) = NotenZeile
+				AkkordBassWerte(BassMax, 2) = xPosNote
 
 			Else	'Violin-Note
 				' Bass entries take the key and time signature of the last violin-clef line before
 				' them; the accidental table is refilled once per new line.
-				TonartBisher = BildTonart(NotenMax)
-				TembaArtBisher = BildTaktart(NotenMax)
-				If NotenMax > ZeileBisher Then
-					ZeileBisher = NotenMax
-					AkkordVorzeichenFüllen(NotenMax, TonartBisher)
+				TonartBisher = BildTonart(NotenZeile)
+				BassTaktart = BildTaktart(NotenZeile)
+				If NotenZeile > ZeileBisher Then
+					ZeileBisher = NotenZeile
+					AkkordVorzeichenFüllen(NotenZeile, TonartBisher)
 				End If
 			End If
 		Next ZeileAkt
@@ -594,10 +594,10 @@ Partial Module BildUntersuchen
 	Public Sub BassNotenDekodieren()
 		Dim SpalteOffset, Spalte, Zeile As Integer
 		Dim Notenwert, ZeitWert, ZeitGang, Zeitdifferenz As Long
-		Dim BildNote As String
+		Dim akkordBuchstabeVorher As String
 		Dim d, TaktBess, Spalte1, Akkordanzahl, AkkordMaxAkt, TaktMaxAkt As Integer
 
-		BildNote = ""
+		akkordBuchstabeVorher = ""
 
 		System.Array.Clear(XML_ResultatAkkordTaktnummer, 0, XML_ResultatAkkordTaktnummer.Length)
 		System.Array.Clear(XML_ResultatAkkordZeitTakt, 0, XML_ResultatAkkordZeitTakt.Length)
@@ -659,8 +659,8 @@ Partial Module BildUntersuchen
 
 		'Akkorde nur ändern, wenn sich Akkordbuchstabe ändert oder neuer Zusatz hinzukommt
 		TaktMaxAkt = AkkordMaxAkt
-		BildNote = ""
-		' TaktBess here holds the previous addition; -1 and an empty BildNote make the first
+		akkordBuchstabeVorher = ""
+		' TaktBess here holds the previous addition; -1 and an empty akkordBuchstabeVorher make the first
 		' result always written.
 		TaktBess = -1
 		For Akkordanzahl = 1 To TaktMaxAkt
@@ -670,12 +670,12 @@ Partial Module BildUntersuchen
 					If XML_ResultatAkkordZusatz(Akkordanzahl) = 7 Then		'M-Akkorde werden wie Akkord-Dur behandelt
 						XML_ResultatAkkordZusatz(Akkordanzahl) = 0
 					End If
-					If XML_ResultatAkkordBuchstabe(Akkordanzahl) <> BildNote Or XML_ResultatAkkordZusatz(Akkordanzahl) <> TaktBess Then
+					If XML_ResultatAkkordBuchstabe(Akkordanzahl) <> akkordBuchstabeVorher Or XML_ResultatAkkordZusatz(Akkordanzahl) <> TaktBess Then
 						' An empty letter still updates the addition but leaves XML_Akkord
 						' untouched.
 						If XML_ResultatAkkordBuchstabe(Akkordanzahl) <> "" Then
 							XML_Akkord(d) = XML_ResultatAkkordBuchstabe(Akkordanzahl)
-							BildNote = XML_ResultatAkkordBuchstabe(Akkordanzahl)
+							akkordBuchstabeVorher = XML_ResultatAkkordBuchstabe(Akkordanzahl)
 						End If
 						If XML_ResultatAkkordZusatz(Akkordanzahl) = 1 Then XML_Spezial(d) = 109
 						TaktBess = XML_ResultatAkkordZusatz(Akkordanzahl)
