@@ -367,7 +367,7 @@ Partial Module BildUntersuchen
         Dim BildNotenBild2(30, 12) As Integer
         Dim BildNotenBild2Max, zOffSet1, zOffSet2 As Integer
         Dim xRest1, xRest2 As Integer
-        Dim FinishMerk, Umbruch1, Umbruch2 As Boolean
+        Dim Stimme1Führt, Umbruch1, Umbruch2 As Boolean
 
         Array.Clear(BildNotenBild, 0, BildNotenBild.Length)
         Array.Clear(BildSort, 0, BildSort.Length)
@@ -592,12 +592,12 @@ Partial Module BildUntersuchen
             ' column 5 is added beside each leading note, together with its pedal entry. Other
             ' rows of that voice are not written.
             If BildNotenBild1Max >= BildNotenBild2Max Then
-                FinishMerk = True
+                Stimme1Führt = True
             Else
-                FinishMerk = False
+                Stimme1Führt = False
             End If
 
-            If FinishMerk Then
+            If Stimme1Führt Then
                 For zn1 = 1 To BildNotenBild1Max
                     If BildNotenBild1(zn1, 4) > 1 And BildNotenBild1(zn1, 4) < 33 Then
                         If BildNotenBild1(zn1, 10) >= 0 Then

@@ -218,263 +218,263 @@ Partial Module BildUntersuchen
     ''' </summary>
     Public Sub NotenBlattVergleich(ByVal musterGruppe As Integer)
         Dim i1 As Integer
-        Dim sana As String
+        Dim musterName As String
 
         i1 = musterGruppe
         Do
             i1 = i1 + 1
             ' Must be reset each pass, because a number without a case leaves it empty and that
             ' ends the loop.
-            sana = ""
+            musterName = ""
             Select Case i1
                 Case 11
-                    sana = "TerzVoll"
-                    MusterKopieren(sana, False, False)
+                    musterName = "TerzVoll"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 23, 0, 0, 6, 3, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 23, 0, 0, 6, 3, 2)
                 Case 12
-                    sana = "NoteVoll"
-                    MusterKopieren(sana, False, False)
+                    musterName = "NoteVoll"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 22, 0, 0, 6, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 22, 0, 0, 6, 2, 2)
 
                 Case 21
                     'Violin ganzer Taktschlüssel
-                    sana = "ViolinSchlüssel"
-                    MusterKopieren(sana, False, False)
+                    musterName = "ViolinSchlüssel"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 50, 25, 0, 0, 2, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 50, 25, 0, 0, 2, 2, 2)
                 Case 22
                     'Bass ganzer Taktschlüssel
-                    sana = "BassSchlüssel"
-                    MusterKopieren(sana, False, False)
+                    musterName = "BassSchlüssel"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 50, 20, 0, 0, 6, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 50, 20, 0, 0, 6, 2, 2)
 
                 Case 31
-                    sana = "Takt24"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt24"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
                 Case 32
-                    sana = "Takt34"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt34"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
                 Case 33
-                    sana = "Takt44"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt44"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
 
                 Case 34
-                    sana = "Takt64"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt64"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
 
                 Case 35
-                    sana = "Takt38"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt38"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
                 Case 36
-                    sana = "Takt68"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt68"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
 
                 Case 37
-                    sana = "Takt98"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt98"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
 
                 Case 38
                     'Alla breve
-                    sana = "Takt22"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt22"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
                 Case 39
-                    sana = "Takt32"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Takt32"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
 
                 Case 41
-                    sana = "TaktC"
-                    MusterKopieren(sana, False, False)
+                    musterName = "TaktC"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
                 Case 42
                     'Alla breve
-                    sana = "TaktCI"
-                    MusterKopieren(sana, False, False)
+                    musterName = "TaktCI"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 110, 25, 0, 0, 3, 3, 6)
+                    MusterSuchen(musterGruppe, musterName, 110, 25, 0, 0, 3, 3, 6)
 
                 Case 51
-                    sana = "VorzbTA"
-                    MusterKopieren(sana, False, False)
+                    musterName = "VorzbTA"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 100, 20, 20, 0, 3, 3, 5)
+                    MusterSuchen(musterGruppe, musterName, 100, 20, 20, 0, 3, 3, 5)
                 Case 52
-                    sana = "VorzKreuzTA"
-                    MusterKopieren(sana, False, False)
+                    musterName = "VorzKreuzTA"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 100, 24, 25, 0, 3, 3, 5)
+                    MusterSuchen(musterGruppe, musterName, 100, 24, 25, 0, 3, 3, 5)
                 Case 53
                     'Versetzungszeichen Auflösung
-                    sana = "VorzAuflTA"
-                    MusterKopieren(sana, False, False)
+                    musterName = "VorzAuflTA"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 100, 22, 0, 0, 3, 3, 5)
+                    MusterSuchen(musterGruppe, musterName, 100, 22, 0, 0, 3, 3, 5)
 
                 Case 61
                     'Versetzungszeichen Auflösung
-                    sana = "VorzAufl"
-                    MusterKopieren(sana, False, False)
+                    musterName = "VorzAufl"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 22, 0, 0, 3, 3, 5)
+                    MusterSuchen(musterGruppe, musterName, 2000, 22, 0, 0, 3, 3, 5)
                 Case 62
                     'Versetzungszeichen Kreuz
-                    sana = "VorzKreuz"
-                    MusterKopieren(sana, False, False)
+                    musterName = "VorzKreuz"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 22, 10, 0, 3, 3, 5)
+                    MusterSuchen(musterGruppe, musterName, 2000, 22, 10, 0, 3, 3, 5)
                 Case 63
                     'Versetzungszeichen b
-                    sana = "Vorzb"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Vorzb"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 17, 10, 0, 3, 3, 5)
+                    MusterSuchen(musterGruppe, musterName, 2000, 17, 10, 0, 3, 3, 5)
 
                 Case 71
                     'Terz Voll
-                    sana = "TerzVoll"
-                    MusterKopieren(sana, False, False)
+                    musterName = "TerzVoll"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 24, 0, 0, 6, 3, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 24, 0, 0, 6, 3, 2)
                 Case 72
                     'Terz Leer
-                    sana = "TerzLeer"
-                    MusterKopieren(sana, False, False)
+                    musterName = "TerzLeer"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 26, 0, 0, 6, 3, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 26, 0, 0, 6, 3, 2)
                 Case 73
                     'Terz Ganz
-                    sana = "TerzGanz"
-                    MusterKopieren(sana, False, False)
+                    musterName = "TerzGanz"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 22, 0, 0, 4, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 22, 0, 0, 4, 2, 2)
 
                 Case 81
                     'Note Voll
-                    sana = "NoteVoll"
-                    MusterKopieren(sana, False, False)
+                    musterName = "NoteVoll"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 22, 0, 0, 6, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 22, 0, 0, 6, 2, 2)
                 Case 82
                     'Note Leer
-                    sana = "NoteLeer"
-                    MusterKopieren(sana, False, False)
+                    musterName = "NoteLeer"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 30, 0, 0, 6, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 30, 0, 0, 6, 2, 2)
                 Case 83
                     'Note Ganz
-                    sana = "NoteGanz"
-                    MusterKopieren(sana, False, False)
+                    musterName = "NoteGanz"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 25, 0, 0, 4, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 25, 0, 0, 4, 2, 2)
 
                 Case 91
                     'Pause Ganz
-                    sana = "PauseGanz"
-                    MusterKopieren(sana, False, False)
+                    musterName = "PauseGanz"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 16, 0, 0, 6, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 16, 0, 0, 6, 2, 2)
                 Case 92
                     'Pause Achtel
-                    sana = "PauseAchtel"
-                    MusterKopieren(sana, False, False)
+                    musterName = "PauseAchtel"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 26, 20, 20, 3, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 26, 20, 20, 3, 2, 2)
                 Case 93
                     'Pause Viertel
-                    sana = "PauseViertel"
-                    MusterKopieren(sana, False, False)
+                    musterName = "PauseViertel"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 22, 0, 0, 2, 5, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 22, 0, 0, 2, 5, 2)
                 Case 94
                     'Triole
-                    sana = "Triole"
-                    MusterKopieren(sana, False, False)
+                    musterName = "Triole"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 18, 0, 0, 2, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 18, 0, 0, 2, 2, 2)
 
                 Case 101
                     'SekundeVoll
-                    sana = "SekundeVoll"
-                    MusterKopieren(sana, False, False)
+                    musterName = "SekundeVoll"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 14, 0, 0, 2, 1, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 14, 0, 0, 2, 1, 2)
                 Case 102
                     'Sekunde Voll auf dem Hals der getroffenen Note
                     'im Muster hoch
-                    sana = "SekundeVollHo"
-                    MusterKopieren(sana, False, False)
+                    musterName = "SekundeVollHo"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 14, 0, 0, 2, 1, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 14, 0, 0, 2, 1, 2)
                 Case 103
                     'Sekunde Voll auf dem Hals der getroffenen Note
                     'im Muster runter gespiegelt
-                    sana = "SekundeVollHo"
+                    musterName = "SekundeVollHo"
                     ' True mirrors the stored pattern, so the same SekundeVollHo template also
                     ' matches downward, with other search values than case 102.
-                    MusterKopieren(sana, True, False)
+                    MusterKopieren(musterName, True, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 24, 0, 0, 4, 1, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 24, 0, 0, 4, 1, 2)
                 Case 104
                     'SekundeLeer
-                    sana = "SekundeLeer"
-                    MusterKopieren(sana, False, False)
+                    musterName = "SekundeLeer"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 15, 0, 0, 2, 1, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 15, 0, 0, 2, 1, 2)
                 Case 105
                     'SekundeLeer
                     'Note Leer auf dem Hals der getroffenen Note
                     'im Muster hoch
-                    sana = "SekundeLeerHo"
-                    MusterKopieren(sana, False, False)
+                    musterName = "SekundeLeerHo"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 15, 0, 0, 2, 1, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 15, 0, 0, 2, 1, 2)
                 Case 106
                     'Note Leer auf dem Hals der getroffenen Note
                     'im Muster runterspiegeln!
-                    sana = "SekundeLeerHo"
+                    musterName = "SekundeLeerHo"
                     ' As in case 103, the SekundeLeerHo template is mirrored to match downward.
-                    MusterKopieren(sana, True, False)
+                    MusterKopieren(musterName, True, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 25, 0, 0, 6, 2, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 25, 0, 0, 6, 2, 2)
 
                 Case 111
                     'Note Leer Halb
-                    sana = "NoteLeerHalb"
-                    MusterKopieren(sana, False, False)
+                    musterName = "NoteLeerHalb"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 30, 0, 0, 6, 3, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 30, 0, 0, 6, 3, 2)
                 Case 112
                     'Note Ganz Halb
-                    sana = "NoteGanzHalb"
-                    MusterKopieren(sana, False, False)
+                    musterName = "NoteGanzHalb"
+                    MusterKopieren(musterName, False, False)
                     MusterKorrekturRechnen()
-                    MusterSuchen(musterGruppe, sana, 2000, 33, 0, 0, 6, 3, 2)
+                    MusterSuchen(musterGruppe, musterName, 2000, 33, 0, 0, 6, 3, 2)
             End Select
 
             ' Abbruch is only checked after a whole search has returned, so a stop takes effect
             ' between patterns, never during one.
             If Abbruch Then Exit Do
-        Loop Until sana = ""
+        Loop Until musterName = ""
     End Sub
 End Module

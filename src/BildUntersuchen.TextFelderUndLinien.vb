@@ -51,7 +51,7 @@ Partial Module BildUntersuchen
         Dim XPos As Integer
         Dim yPos As Integer
 
-        Dim pGapDenkmal As Integer = 42
+        Dim MinTextFeldBreite As Integer = 42
 
         ' Durchsuchen des Bildes nach Textfeldern
         yAnfangBereich = yAnfang
@@ -165,7 +165,7 @@ Partial Module BildUntersuchen
                                 If StreckenweiseText = True Then
                                     ' Fields must be wider than 42 pixels and at least
                                     ' MinTextFeldHöhe rows high.
-                                    If (MarkEnde - MarkAnfang) > pGapDenkmal Then
+                                    If (MarkEnde - MarkAnfang) > MinTextFeldBreite Then
                                         TextHöhe = yMarkEnde - yMarkAnfang
                                         If TextHöhe >= MinTextFeldHöhe Then
 
@@ -253,7 +253,7 @@ Partial Module BildUntersuchen
         Dim DeltaLinieKorrekturVorgabe As Integer
         Dim LinienAbbruchKriterium As Boolean
         Dim LinienResthelligkeitsschranke As Integer
-        Dim pLinienPixselMax, YPosAnfang, YPosEnde, ZaehlerzeichenJesamt, LetzteLinienDicke As Integer
+        Dim pLinienPixselMax, YPosAnfang, YPosEnde, LinienDickeNeu, LetzteLinienDicke As Integer
 
         Dim LinienSuchenZähler As Integer = 20
 
@@ -408,12 +408,12 @@ Partial Module BildUntersuchen
                                     ' within 2 of DeltaLinieKorrekturVorgabe. Otherwise the
                                     ' previous thickness is reused, which is 0 before any has been
                                     ' accepted.
-                                    ZaehlerzeichenJesamt = YPosAnfang - YPosEnde + 1
-                                    If Math.Abs(DeltaLinieKorrekturVorgabe - ZaehlerzeichenJesamt) < 3 Then
+                                    LinienDickeNeu = YPosAnfang - YPosEnde + 1
+                                    If Math.Abs(DeltaLinieKorrekturVorgabe - LinienDickeNeu) < 3 Then
                                         ' Column 3 holds the thickness as a negative number, and
                                         ' NotenLinienSammler averages only negative entries.
-                                        LinienPixelPos(pLinienPixselMax, 3) = 0 - ZaehlerzeichenJesamt    ' Merken der Dicke
-                                        LetzteLinienDicke = ZaehlerzeichenJesamt
+                                        LinienPixelPos(pLinienPixselMax, 3) = 0 - LinienDickeNeu    ' Merken der Dicke
+                                        LetzteLinienDicke = LinienDickeNeu
                                     Else
                                         LinienPixelPos(pLinienPixselMax, 3) = 0 - LetzteLinienDicke
                                     End If
@@ -734,7 +734,7 @@ Partial Module BildUntersuchen
     ' *** Notenlinien-Ansatzpixelkoordinaten ermitteln
     Sub NotenLinienSammler()
         Dim i, a, h, n, nLinienAnsatzMerker, YPosAnfang, XPosAlt, yDiff As Integer
-        Dim NotenLinienNr, LinienNr, steg, stegzähler As Integer
+        Dim NotenLinienNr, LinienNr, DickeSumme, DickeAnzahl As Integer
 
         Dim XMix As Integer            ' kleinste X-Koordinate einer Linie erkennen
 
@@ -815,8 +815,8 @@ Partial Module BildUntersuchen
                                 For i = n To nLinienAnsatzMerker
                                     If LinienPixelPos(i, 3) < 0 Then
                                         ' Dicke sichern
-                                        steg = steg + (-LinienPixelPos(i, 3))
-                                        stegzähler = stegzähler + 1
+                                        DickeSumme = DickeSumme + (-LinienPixelPos(i, 3))
+                                        DickeAnzahl = DickeAnzahl + 1
                                     End If
 
                                 Next
@@ -837,11 +837,11 @@ Partial Module BildUntersuchen
         Loop While Not n = 0
 
         pNotenLinienMax = NotenLinienNr
-        If stegzähler > 0 Then
+        If DickeAnzahl > 0 Then
             ' Assigning to Integer rounds half to even: thicknesses summing to 1500 over 600
             ' pixels give 2.5, stored as 2. If no line spans MinLinienRand columns, LinienDicke
             ' keeps its earlier value.
-            LinienDicke = steg / stegzähler
+            LinienDicke = DickeSumme / DickeAnzahl
         End If
 
     End Sub

@@ -934,13 +934,13 @@ Module ScanKorrekturen
     '#################################################################################################
     Public Sub TaktWertFehlerKorrigieren()
         Dim ptNotenAnzahl As Integer 'Notenanzahl
-        Dim ptEnde As Integer, Gesamtwert As Integer, Gruppe As Integer
+        Dim ptEnde As Integer, TaktAbweichung As Integer, Gruppe As Integer
         Dim ptAnfangTakt As Integer
         Dim ptGruppe(30, 2) As Integer
         Dim ptGruppeNotenwert(30) As Integer
         Dim Taktnotenanzahl As Integer, Taktart As Integer
-        Dim abweichService As Integer
-        Dim notGesamtwertFehlerbehebung As Integer
+        Dim TaktWertSumme As Integer
+        Dim TaktPosition As Integer
         ptAnfangTakt = 1
         For i As Integer = 1 To BildNotenBildMax
             If BildNotenBild(BildSort(i), 1) > 0 Then
@@ -949,7 +949,7 @@ Module ScanKorrekturen
                         ' Only voices 0 and 1 feed the bar sum, so a second voice does not double
                         ' it.
                         If BildNotenBild(BildSort(i), 9) = 0 Or BildNotenBild(BildSort(i), 9) = 1 Then
-                            abweichService += BildNotenBild(BildSort(i), 4)
+                            TaktWertSumme += BildNotenBild(BildSort(i), 4)
                         End If
                         ' Taktnotenanzahl comes from the line of the last note read. It keeps its
                         ' earlier value when the line's code is not listed, for example 3468.
@@ -972,13 +972,13 @@ Module ScanKorrekturen
                         End Select
                     Case 103
                         ptEnde = i
-                        Gesamtwert = abweichService - Taktnotenanzahl
+                        TaktAbweichung = TaktWertSumme - Taktnotenanzahl
                         ' The first bar is skipped because ptAnfangTakt is still 1 there, and so
                         ' are bars whose sum already fits.
-                        If ptAnfangTakt > 1 And Not Gesamtwert = 0 Then 'Wenn ptAnfangtakt größer 1 da sonst 1
+                        If ptAnfangTakt > 1 And Not TaktAbweichung = 0 Then 'Wenn ptAnfangtakt größer 1 da sonst 1
                             Array.Clear(ptGruppe, 0, ptGruppe.Length)
                             Array.Clear(ptGruppeNotenwert, 0, ptGruppeNotenwert.Length)
-                            Gruppe = 0 : notGesamtwertFehlerbehebung = 0
+                            Gruppe = 0 : TaktPosition = 0
                             For n As Integer = ptAnfangTakt To ptEnde
                                 If BildNotenBild(BildSort(n), 1) > 0 Then 'Wenn Zeile aktiv
                                     If BildNotenBild(BildSort(n), 4) >= 2 And BildNotenBild(BildSort(n), 4) <= 32 Then
@@ -988,8 +988,8 @@ Module ScanKorrekturen
                                             ' ptGruppeNotenwert keeps the sum of the values before
                                             ' each note, which is its offset in the bar. At most
                                             ' 30 notes are kept; any extra ones overwrite slot 30.
-                                            ptGruppeNotenwert(Gruppe) = notGesamtwertFehlerbehebung
-                                            notGesamtwertFehlerbehebung += BildNotenBild(BildSort(n), 4)
+                                            ptGruppeNotenwert(Gruppe) = TaktPosition
+                                            TaktPosition += BildNotenBild(BildSort(n), 4)
                                         End If
                                     End If
                                 End If
@@ -997,7 +997,7 @@ Module ScanKorrekturen
                             ptNotenAnzahl = Gruppe
                             For Gruppe = 1 To ptNotenAnzahl
                                 ' Field 2 of ptGruppe marks a note as already changed, so it is
-                                ' not changed twice. Gesamtwert is not recomputed, so every
+                                ' not changed twice. TaktAbweichung is not recomputed, so every
                                 ' matching pair in the bar is still changed.
                                 If ptGruppe(Gruppe, 2) = 0 Then 'Wenn die Note noch nicht bearbeitet wurde
                                     Select Case Taktart
@@ -1007,7 +1007,7 @@ Module ScanKorrekturen
                                             ' multiple of 16 the 8 becomes 4, otherwise the 12
                                             ' becomes 8. For example, 12, 8, 8, 8 sums to 36 and
                                             ' becomes 12, 4, 8, 8 = 32.
-                                            If Gesamtwert = 4 Then
+                                            If TaktAbweichung = 4 Then
                                                 'Negative 8-Notenanteile durch 16-Note
                                                 If BildNotenBild(BildSort(ptGruppe(Gruppe, 1)), 4) = 12 And
                                                    BildNotenBild(BildSort(ptGruppe(Gruppe + 1, 1)), 4) = 8 Then
@@ -1026,7 +1026,7 @@ Module ScanKorrekturen
                                             ' is fixed: on a multiple of 16 the 8 becomes 12,
                                             ' otherwise the 4 becomes 8. For example, 8, 4, 8, 8
                                             ' sums to 28 and becomes 12, 4, 8, 8 = 32.
-                                            If Gesamtwert = -4 Then
+                                            If TaktAbweichung = -4 Then
                                                 'Negative 8er durch ine 16er Note bereingien
                                                 If BildNotenBild(BildSort(ptGruppe(Gruppe, 1)), 4) = 8 And
                                                     BildNotenBild(BildSort(ptGruppe(Gruppe + 1, 1)), 4) = 4 Then
@@ -1046,7 +1046,7 @@ Module ScanKorrekturen
                                             ' Code 34 expects 24. In a bar that is 8 short, every
                                             ' unchanged 16 becomes 24; a bar holding a single 16
                                             ' ends up as 24.
-                                            If Gesamtwert = -8 Then
+                                            If TaktAbweichung = -8 Then
                                                 'Punktierte Halbe für 3/4 Takt
                                                 If BildNotenBild(BildSort(ptGruppe(Gruppe, 1)), 4) = 16 Then
                                                     BildNotenBild(BildSort(ptGruppe(Gruppe, 1)), 4) = 24
@@ -1060,7 +1060,7 @@ Module ScanKorrekturen
                         End If
                         ' The next bar starts after this bar line, and its sum and difference
                         ' restart from 0.
-                        abweichService = 0 : Gesamtwert = 0 : ptAnfangTakt = ptEnde + 1
+                        TaktWertSumme = 0 : TaktAbweichung = 0 : ptAnfangTakt = ptEnde + 1
                 End Select
             End If
         Next

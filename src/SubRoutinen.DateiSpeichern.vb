@@ -507,7 +507,7 @@ Partial Module SubRoutinen
         Dim Anfangsposition1 As Boolean = False
         Dim Anfangsposition2 As Boolean = False
         Dim AnfangsTakt1, AnfangsTakt2 As Boolean
-        Dim Anfang1X, Anfang1Y, Anfang2X, Anfang2Y, Anfang2X_soll, Anfang2X_ist As Short
+        Dim TaktstrichZeile, TaktstrichPosX, Anfang2X, Anfang2Y, Anfang2X_soll, Anfang2X_ist As Short
         Dim TaktNummer_XML_Fremd, TaktNummer_XML As Short
         Dim TaktNummerNächsteSeite, TaktAktuell As Short
         Dim k, Note_in_TaktNummer_Zeile As Short
@@ -552,8 +552,8 @@ Partial Module SubRoutinen
                 If NotenBild(Sort(xmlTakt), 4) = 103 Then
                     'Taktart
 
-                    Anfang1X = NotenBild(Sort(xmlTakt), 1)
-                    Anfang1Y = NotenBild(Sort(xmlTakt), 2)
+                    TaktstrichZeile = NotenBild(Sort(xmlTakt), 1)
+                    TaktstrichPosX = NotenBild(Sort(xmlTakt), 2)
 
                     If TaktNummernAlt Then
                         'von notfall2
@@ -634,11 +634,11 @@ Partial Module SubRoutinen
                                     'Zusatz 30.07.2016
                                     'wenn der nächste Notentext mehr als 20 von y1 entfernt ist, soll sich dieser zu einem weiteren Takt mit Takt-Nr. neu entwickeln
 
-                                    If NotenBild(Sort(n), 1) = Anfang1X Then
+                                    If NotenBild(Sort(n), 1) = TaktstrichZeile Then
                                         ' A second time signature at the same x but more than 20
                                         ' away in y counts as found, so the current bar keeps its
                                         ' number instead of being dropped.
-                                        If Math.Abs(NotenBild(Sort(n), 2) - Anfang1Y) > 20 Then
+                                        If Math.Abs(NotenBild(Sort(n), 2) - TaktstrichPosX) > 20 Then
 
                                             Anfangsposition1 = True
                                             'nur aufgrund der xml-Daten erkennbar

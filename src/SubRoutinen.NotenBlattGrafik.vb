@@ -76,7 +76,7 @@ Partial Module SubRoutinen
         Dim l, m, m1 As Short
         Dim iGF As Short
         Dim Notenname As String
-        Dim Me1 As String
+        Dim TaktNummerText As String
         Dim cOrtung As String
         Dim AkkB As Integer
         Dim iMaxSpalte1 As Short
@@ -305,13 +305,13 @@ Partial Module SubRoutinen
                             ' is drawn only when that row is one of the visible three; otherwise
                             ' it sits above the symbol.
                             If NotenBildTaktNummer(Sort(i), 4) = 1 Then
-                                Me1 = CStr(NotenBildTaktNummer(Sort(i), 3))
+                                TaktNummerText = CStr(NotenBildTaktNummer(Sort(i), 3))
                                 If iZ <= ObersteZeile + 1 Then
-                                    myGraphics.DrawString(Me1, FontDyn, myBrush1, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(iZ + 1) - 42) * VGFaktor)                               'zweite Zeile
+                                    myGraphics.DrawString(TaktNummerText, FontDyn, myBrush1, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(iZ + 1) - 42) * VGFaktor)                               'zweite Zeile
                                 End If
                             Else
-                                Me1 = CStr(NotenBildTaktNummer(Sort(i), 3))
-                                myGraphics.DrawString(Me1, FontDyn, myBrush1, (xZeichen - 5) * VGFaktor, (ZeileY(iZ) - 42) * VGFaktor)                               'zweite Zeile
+                                TaktNummerText = CStr(NotenBildTaktNummer(Sort(i), 3))
+                                myGraphics.DrawString(TaktNummerText, FontDyn, myBrush1, (xZeichen - 5) * VGFaktor, (ZeileY(iZ) - 42) * VGFaktor)                               'zweite Zeile
                             End If
                         End If
                     End If
@@ -456,8 +456,8 @@ Partial Module SubRoutinen
                         If NotenBildTaktNummer(Sort(i), 4) = 2 And iZ = ObersteZeile Then
                             If NotenBildTaktNummer(Sort(i), 5) > 0 Then
                                 myBrush1.Color = TaktNummerFarbe
-                                Me1 = CStr(NotenBildTaktNummer(Sort(i), 5))
-                                myGraphics.DrawString(Me1, FontDyn, myBrush1, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(iZ) - 42) * VGFaktor)                               'zweite Zeile
+                                TaktNummerText = CStr(NotenBildTaktNummer(Sort(i), 5))
+                                myGraphics.DrawString(TaktNummerText, FontDyn, myBrush1, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(iZ) - 42) * VGFaktor)                               'zweite Zeile
                             End If
                         End If
                     End If

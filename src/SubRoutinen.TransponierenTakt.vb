@@ -7,7 +7,7 @@ Partial Module SubRoutinen
     Public Sub TransponierenTakt()
         Dim x As Integer
         Dim y As Integer
-        Dim xTaktZeileNachher As Integer
+        Dim StimmeNummer As Integer
         Dim Zeile, Zeichen As Integer
         Dim z As Integer
         Dim UebertragVorher As Integer
@@ -54,7 +54,7 @@ Partial Module SubRoutinen
             For y = 1 To pNotenBildMax
                 Zeichen = NotenBild(Sort(y), 4)
                 Zeile = NotenBild(Sort(y), 1)
-                xTaktZeileNachher = NotenBild(Sort(y), 9)
+                StimmeNummer = NotenBild(Sort(y), 9)
                 If TaktZeile(Zeile) = 1 Then
                     ' 103 opens a bar (see Taktbeginn below), so sums never run across bars.
                     If Zeichen = 103 Then
@@ -80,14 +80,14 @@ Partial Module SubRoutinen
                             Case 68
                                 ' In 6/8 only entries with column 9 = 0 are limited to 8; longer
                                 ' ones elsewhere are split.
-                                If xTaktZeileNachher = 0 And Zeichen > 8 Then
+                                If StimmeNummer = 0 And Zeichen > 8 Then
                                     NotenBildFehler(Sort(y)) = "Taktumwandlung nok"
                                     NotenBildFehlerZeile(Sort(y)) = NotenBild(Sort(y), 1)
                                     StatusMeldung = frmZitherSprache.UebersetzenSatz("Zu Grosse Pausenwerte  --> durch Viertel-Pausen ersetzen")
                                 End If
                                 ' Column 9 below 2 feeds the first sum, 0 or 2 the second, so
                                 ' entries with 0 count in both.
-                                If xTaktZeileNachher < 2 Then
+                                If StimmeNummer < 2 Then
                                     UebertragVorher = UebertragVorher + NotenBild(Sort(y), 4)
                                     ' Running sum per bar against half of TaktVollbetrag (12). An
                                     ' entry that crosses 12 is split: sums 8 then 8 give 16, so
@@ -103,7 +103,7 @@ Partial Module SubRoutinen
                                         UebertragVorher = 0
                                     End If
                                 End If
-                                If xTaktZeileNachher = 2 Or xTaktZeileNachher = 0 Then
+                                If StimmeNummer = 2 Or StimmeNummer = 0 Then
                                     UebertragNachher = UebertragNachher + NotenBild(Sort(y), 4)
                                     If UebertragNachher > TaktVollbetrag / 2 Then
                                         TransponierenTaktAufteilung(Sort(y), 3) = NotenBild(Sort(y), 2)
@@ -267,7 +267,7 @@ Partial Module SubRoutinen
         For y = 1 To pNotenBildMax
             Zeichen = NotenBild(Sort(y), 4)
             Zeile = NotenBild(Sort(y), 1)
-            xTaktZeileNachher = NotenBild(Sort(y), 9)
+            StimmeNummer = NotenBild(Sort(y), 9)
             If Taktart(Zeile) = 68 Then
                 If TaktZeile(Zeile) = 1 Then
                     ' State machine per converted 6/8 row: 1 waits for a bar line and looks ahead,
@@ -295,7 +295,7 @@ Partial Module SubRoutinen
                             End If
                         Case 10
                             '                ' auf folgende vorige Pause suchen, erste und letzte Note
-                            If xTaktZeileNachher = 2 Then
+                            If StimmeNummer = 2 Then
                                 If TransponierenTaktAufteilung(Sort(y), 1) = Zeichen Then
                                     xMerkerTransponierenE1 = y
                                     x1 = 20
@@ -303,7 +303,7 @@ Partial Module SubRoutinen
                             End If
                         Case 20
                             '                 'auf folgende nachherige Note suchen
-                            If xTaktZeileNachher = 2 Then
+                            If StimmeNummer = 2 Then
                                 ' Compares against the remainder recorded for the E1 entry, the
                                 ' value given to its appended follow-up entry.
                                 If (NotenBild(Sort(y), 4) = TransponierenTaktAufteilung(Sort(xMerkerTransponierenE1), 2)) Then

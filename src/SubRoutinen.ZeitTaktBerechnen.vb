@@ -343,7 +343,7 @@ Partial Module SubRoutinen
         Dim ZeitMultichordMaxNeu As Integer
 
         Dim VerwendeteNoten As Integer
-        Dim AktuelleNote As Integer
+        Dim ZeitTaktstrich As Integer
         Dim ErsteNote As Integer
         Dim DoppelseitigeAkkorde As Integer
         Dim Aktuell As Integer
@@ -360,11 +360,11 @@ Partial Module SubRoutinen
                     ErsteNote = 0
                     DoppelseitigeAkkorde = 0
 
-                    ' AktuelleNote keeps its value from earlier iterations when this scan meets no
+                    ' ZeitTaktstrich keeps its value from earlier iterations when this scan meets no
                     ' 103.
                     For ii = i To pNotenBildMax
                         'Pause zwischen Multichorden markieren
-                        If NotenBild(Sort(ii), 4) = 103 Then AktuelleNote = ZeitTaktArray(Sort(ii)) 'Ende Zielnote
+                        If NotenBild(Sort(ii), 4) = 103 Then ZeitTaktstrich = ZeitTaktArray(Sort(ii)) 'Ende Zielnote
 
                         If NotenBild(Sort(ii), 9) = stimme Or NotenBild(Sort(ii), 9) = 0 Then
                             ' The scan for this time stops at the first later time, or at the last
@@ -389,7 +389,7 @@ Partial Module SubRoutinen
                                     ' later, measured from the bar's 103 entry. Example: time 40
                                     ' with the 103 entry at 32 gives offsets 8, 16 and 24 for
                                     ' three chord entries.
-                                    ZeitTaktArrayAkkorde(Sort(ii)) = ZeitMultichordMaxNeu - AktuelleNote
+                                    ZeitTaktArrayAkkorde(Sort(ii)) = ZeitMultichordMaxNeu - ZeitTaktstrich
                                     ZeitMultichordMaxNeu = ZeitMultichordMaxNeu + zeitVerschiebung
 
                                     Aktuell = ii 'Aktuell = gespeicherte Position auf der Zeittaktleiste, Ursprungswert
@@ -486,14 +486,14 @@ Partial Module SubRoutinen
     Public Sub VorzeichenLogik()
         'Die Logik fußt auf einem Speicher von bis zu 8 Tonweiten ausgehend vom Griff
 
-        Dim z, nPos, iZeile As Short
-        Dim nGrundTonart As Short
+        Dim z, nPos, iWert As Short
+        Dim nZeile As Short
 
         MidiNrKorrFüllen()
-        nGrundTonart = 0
+        nZeile = 0
 
         For z = 1 To pNotenBildMax
-            iZeile = NotenBild(Sort(z), 4)
+            iWert = NotenBild(Sort(z), 4)
             'Als erstes die pN2002 auf C-Tonart bringen
             nPos = NotenBild(Sort(z), 7)
             ' Rests carry a negative position; mapping them to 0 keeps the vorzeichentemp index in
@@ -503,24 +503,24 @@ Partial Module SubRoutinen
                 NotenBild(Sort(z), 7) = nPos
             End If
 
-            If iZeile = 103 Then
+            If iWert = 103 Then
                 'Zeileanfang, Vorzeichenfeld auf Null
                 Array.Clear(vorzeichentemp, 0, vorzeichentemp.Length)
-                VorzeichenFüllen(nGrundTonart)
+                VorzeichenFüllen(nZeile)
                 VorzeichenKopieren()
 
             End If
 
-            ' Only a higher column 1 value reloads the key, and a lower one leaves nGrundTonart
+            ' Only a higher column 1 value reloads the key, and a lower one leaves nZeile
             ' unchanged.
-            If NotenBild(Sort(z), 1) > nGrundTonart Then
-                nGrundTonart = NotenBild(Sort(z), 1) 'Die nGrundTonart verändert sich mit jeder geänderten Tonart
+            If NotenBild(Sort(z), 1) > nZeile Then
+                nZeile = NotenBild(Sort(z), 1) 'Die nZeile verändert sich mit jeder geänderten Tonart
                 Array.Clear(vorzeichentemp, 0, vorzeichentemp.Length)
-                VorzeichenFüllen(nGrundTonart)
+                VorzeichenFüllen(nZeile)
                 VorzeichenKopieren()
             End If
 
-            Select Case iZeile 'Actionwert 'Vorzeichenlogik aufbauen
+            Select Case iWert 'Actionwert 'Vorzeichenlogik aufbauen
                 Case -1
                     If vorzeichentemp(nPos) = 0 Then
                         vorzeichentemp(nPos) = -1
@@ -554,7 +554,7 @@ Partial Module SubRoutinen
                         ' With transposing active, a natural with no active accidental becomes a
                         ' sharp if TonartAlt of the key is negative, else a flat.
                         If TransponierenAktiv = True Then
-                            If TonartAlt(nGrundTonart) < 0 Then
+                            If TonartAlt(nZeile) < 0 Then
                                 vorzeichentemp(nPos) = 1
                                 NotenBild(Sort(z), 4) = 1
                             Else

@@ -173,9 +173,9 @@ Partial Module TestRoutinen
     End Sub
 
     Public Sub TestAnzeigeSchreiben()
-        Dim tempza As String = ""
+        Dim tempAkkordBereich As String = ""
         Dim tempkurs As String = ""
-        Dim tempPfaden As String = ""
+        Dim tempToleranz As String = ""
         Dim tempNotenTyp As String = ""
         Dim tempFalscheHälse As String = ""
         Dim tempVorgabe As String = ""
@@ -202,41 +202,41 @@ Partial Module TestRoutinen
             ZitherScanner.lblBildInfo.Text = ZitherScanner.lblBildInfo.Text & tempNotenTyp
         End If
         If AkkordProbelaufToleranz = 0 Then
-            tempPfaden = " (" & frmZitherSprache.UebersetzenWort("normal") & ")"
+            tempToleranz = " (" & frmZitherSprache.UebersetzenWort("normal") & ")"
         End If
         If AkkordProbelaufToleranz = 1 Then
-            tempPfaden = " (" & frmZitherSprache.UebersetzenWort("klein") & ")"
+            tempToleranz = " (" & frmZitherSprache.UebersetzenWort("klein") & ")"
         End If
         If AkkordProbelaufToleranz = 2 Then
-            tempPfaden = " (" & frmZitherSprache.UebersetzenWort("gross") & ")"
+            tempToleranz = " (" & frmZitherSprache.UebersetzenWort("gross") & ")"
         End If
         If AkkordSchräge > 0 Then
             tempkurs = frmZitherSprache.UebersetzenWort(" kursiv")
         End If
         If AkkordBereich = 0 Then
-            tempza = frmZitherSprache.UebersetzenWort("undefiniert") & tempkurs & tempPfaden
+            tempAkkordBereich = frmZitherSprache.UebersetzenWort("undefiniert") & tempkurs & tempToleranz
         End If
         If AkkordBereich = 1 Then
-            tempza = frmZitherSprache.UebersetzenWort("oben") & tempkurs & tempPfaden
+            tempAkkordBereich = frmZitherSprache.UebersetzenWort("oben") & tempkurs & tempToleranz
         End If
         If AkkordBereich = 2 Then
-            tempza = frmZitherSprache.UebersetzenWort("unten") & tempkurs & tempPfaden
+            tempAkkordBereich = frmZitherSprache.UebersetzenWort("unten") & tempkurs & tempToleranz
         End If
         ' Areas 3 and 4 show no italic or tolerance suffix.
         If AkkordBereich = 3 Then
-            tempza = frmZitherSprache.UebersetzenWort("keine Akkorde")
+            tempAkkordBereich = frmZitherSprache.UebersetzenWort("keine Akkorde")
         End If
         If AkkordBereich = 4 Then
-            tempza = frmZitherSprache.UebersetzenWort("Bass-Noten")
+            tempAkkordBereich = frmZitherSprache.UebersetzenWort("Bass-Noten")
         End If
         ' Despite its name, this holds the total search time, the sum of the four phase times.
         tempNotenzeilen = LinienSuchZeit + ProbeLaufZeit + AkkordSuchZeit + MusterSuchZeit
         If ScannerNormalBetrieb = True Then
-            ZitherScanner.lblDekoderInfo.Text = frmZitherSprache.UebersetzenWort("Notenlinien-Abstand = ") & Format(NotenLinienAbstandBild, "0.0") & " pixel" & vbCrLf & frmZitherSprache.UebersetzenWort("Akkord-Lage = ") & tempza & vbCrLf & frmZitherSprache.UebersetzenWort("Suchzeit = ") & Format(tempNotenzeilen, "0.0") & " Sekunden"
+            ZitherScanner.lblDekoderInfo.Text = frmZitherSprache.UebersetzenWort("Notenlinien-Abstand = ") & Format(NotenLinienAbstandBild, "0.0") & " pixel" & vbCrLf & frmZitherSprache.UebersetzenWort("Akkord-Lage = ") & tempAkkordBereich & vbCrLf & frmZitherSprache.UebersetzenWort("Suchzeit = ") & Format(tempNotenzeilen, "0.0") & " Sekunden"
         Else
             ' An unknown TestAnzeige value leaves lblTest unchanged.
             If TestAnzeige = "akk" Then
-                ZitherScanner.lblTest.Text = "AkkordBereich=" & tempza & vbCrLf & "AkkordBreiteProbelauf 1=" & Format(AkkordBreiteProbelauf1, "0.0") & " pix" & vbCrLf & "AkkordBreiteProbelauf 2=" & Format(AkkordBreiteProbelauf2, "0.0") & " pix" & vbCrLf & "AkkordHöheProbelauf 1=" & Format(AkkordHöheProbelauf1, "0.0") & " pix" & vbCrLf & "AkkordHöheProbelauf 2=" & Format(AkkordHöheProbelauf2, "0.0") & " pix" & vbCrLf & "Akkordsuchzeit=" & Format(AkkordSuchZeit, "0.0") & " Sek." & vbCrLf & "Y-Abweichung= " & AkkordYAbweichung & " pix"
+                ZitherScanner.lblTest.Text = "AkkordBereich=" & tempAkkordBereich & vbCrLf & "AkkordBreiteProbelauf 1=" & Format(AkkordBreiteProbelauf1, "0.0") & " pix" & vbCrLf & "AkkordBreiteProbelauf 2=" & Format(AkkordBreiteProbelauf2, "0.0") & " pix" & vbCrLf & "AkkordHöheProbelauf 1=" & Format(AkkordHöheProbelauf1, "0.0") & " pix" & vbCrLf & "AkkordHöheProbelauf 2=" & Format(AkkordHöheProbelauf2, "0.0") & " pix" & vbCrLf & "Akkordsuchzeit=" & Format(AkkordSuchZeit, "0.0") & " Sek." & vbCrLf & "Y-Abweichung= " & AkkordYAbweichung & " pix"
             End If
             If TestAnzeige = "nl" Then
                 ZitherScanner.lblTest.Text = "Notenlinien-Abst.=" & Format(NotenLinienAbstandBild, "0.0") & " px" & vbCrLf & "Schräge-Faktor= " & Format(NotenZeileSchrägeDurchschnitt, "0.0000") & vbCrLf & "Hintegrund=" & Format(GrauWertHintergrund, "000") & "   Vordergrund=" & Format(GrauWertVordergrund, "000") & vbCrLf & "KontrastWeiss=" & Format(SchwelleKontrastWeiss, "000") & "  KontrastSchwarz=" & Format(SchwelleKontrastSchwarz, "000") & vbCrLf & "Liniendicke=" & Format(LinienDicke, "0.00") & " px" & vbCrLf & "LiniendickeMax=" & LinienDickeMax & " px"
@@ -244,7 +244,7 @@ Partial Module TestRoutinen
             If TestAnzeige = "mv" Then
                 ZitherScanner.lblTest.Text = "Notenlinien-Abstand=" & Format(NotenLinienAbstandBild, "0.0") & " px" & vbCrLf & "Liniensuchzeit=" & Format(LinienSuchZeit, "0.0") & " Sek." & vbCrLf & "Probelaufzeit=" & Format(ProbeLaufZeit, "0.0") & vbCrLf & "Akkordsuchzeit=" & Format(AkkordSuchZeit, "0.0") & " Sek." & vbCrLf & "Suchzeit komplet=" & Format(tempNotenzeilen, "0.0") & " Sek." & vbCrLf & "Mittelwert NoteVoll=" & MittelNotenUndTerzen(1) & vbCrLf & tempNotenTyp & tempFalscheHälse
             End If
-            If TestAnzeige = "pl" Then ZitherScanner.lblTest.Text = "MW NoteVoll=" & MittelNotenUndTerzen(1) & " ; R-Grenze=" & ResultatGrenzen(1) & vbCrLf & "MW TerzVoll=" & MittelNotenUndTerzen(4) & " ; R-Grenze=" & ResultatGrenzen(4) & vbCrLf & "Npos-Abw. NoteVoll=" & Format(AbweichungNotenVoll, "0.0") & vbCrLf & "Hintegrund=" & Format(GrauWertHintergrund, "000") & " ; Vordergrund=" & Format(GrauWertVordergrund, "000") & vbCrLf & "KontrastWeiss=" & Format(SchwelleKontrastWeiss, "000") & "  KontrastSchwarz=" & Format(SchwelleKontrastSchwarz, "000") & vbCrLf & "KorrFaktor Suchgenauigkeit=" & Format(KorrFaktorSuchGenauigkeit, "0.000") & vbCrLf & "AkkordBereich=" & tempza
+            If TestAnzeige = "pl" Then ZitherScanner.lblTest.Text = "MW NoteVoll=" & MittelNotenUndTerzen(1) & " ; R-Grenze=" & ResultatGrenzen(1) & vbCrLf & "MW TerzVoll=" & MittelNotenUndTerzen(4) & " ; R-Grenze=" & ResultatGrenzen(4) & vbCrLf & "Npos-Abw. NoteVoll=" & Format(AbweichungNotenVoll, "0.0") & vbCrLf & "Hintegrund=" & Format(GrauWertHintergrund, "000") & " ; Vordergrund=" & Format(GrauWertVordergrund, "000") & vbCrLf & "KontrastWeiss=" & Format(SchwelleKontrastWeiss, "000") & "  KontrastSchwarz=" & Format(SchwelleKontrastSchwarz, "000") & vbCrLf & "KorrFaktor Suchgenauigkeit=" & Format(KorrFaktorSuchGenauigkeit, "0.000") & vbCrLf & "AkkordBereich=" & tempAkkordBereich
             If TestAnzeige = "nd" Then ZitherScanner.lblTest.Text = "MW NoteVoll=" & MittelNotenUndTerzen(1) & " ; R-Grenze=" & ResultatGrenzen(1) & vbCrLf & "MW NoteLeer=" & MittelNotenUndTerzen(2) & " ; R-Grenze=" & ResultatGrenzen(2) & vbCrLf & "MW NoteGanz=" & MittelNotenUndTerzen(3) & " ; R-Grenze=" & ResultatGrenzen(3) & vbCrLf & "MW TerzVoll=" & MittelNotenUndTerzen(4) & " ; R-Grenze=" & ResultatGrenzen(4) & vbCrLf & "MW TerzLeerAuf/Ab=" & MittelNotenUndTerzen(5) & " ; R-Grenze=" & ResultatGrenzen(5) & vbCrLf & "MW TerzGanz=" & MittelNotenUndTerzen(6) & " ; R-Grenze=" & ResultatGrenzen(6) & vbCrLf & "KorrFaktor Suchgenauigkeit=" & Format(KorrFaktorSuchGenauigkeit, "0.000")
         End If
     End Sub

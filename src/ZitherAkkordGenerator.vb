@@ -437,7 +437,7 @@ Module ZitherAkkordGenerator
     Sub StückDatenSammeln()
         Dim pTakt As Integer
         Array.Clear(AkkGeniStückArray, 0, AkkGeniStückArray.Length)
-        Dim tAkordSeq As Integer
+        Dim tTonart As Integer
         Dim tEinstieg As Integer
         Dim tTaktart As Integer
         Dim tTaktart1, tTaktart4 As Integer
@@ -446,7 +446,7 @@ Module ZitherAkkordGenerator
 
         ' Starting with the key of the first element means the first element does not count as a
         ' key change.
-        tAkordSeq = Tonart(NotenBild(Sort(1), 1))
+        tTonart = Tonart(NotenBild(Sort(1), 1))
 
         NB1ZeitTakt = -1
         pAkkGeniStücke = 0
@@ -505,9 +505,9 @@ Module ZitherAkkordGenerator
                 AkkGeniStückArray(pAkkGeniStücke, 2) = pTakt ' 'Sichere letzte Noten der Musikstückes
             End If
             ' A key change forces a new segment, so no chord spans two keys.
-            If Tonart(NotenBild(Sort(pTakt), 1)) <> tAkordSeq Then
+            If Tonart(NotenBild(Sort(pTakt), 1)) <> tTonart Then
                 Takt2 = True
-                tAkordSeq = Tonart(NotenBild(Sort(pTakt), 1)) ' 'Vermeide Tonart-Placing bei 2.Stimm als Akkord
+                tTonart = Tonart(NotenBild(Sort(pTakt), 1)) ' 'Vermeide Tonart-Placing bei 2.Stimm als Akkord
             End If
 
             If tTaktart1 < 100 Then ' 'Überprüfe Zählzeit1; sie muss eine Zahl annehmen
@@ -660,27 +660,27 @@ Module ZitherAkkordGenerator
     Sub AkkGeniNotenbildFüllen()
         Array.Clear(AkkGeniNotenBildArray, 0, AkkGeniNotenBildArray.Length)
         Dim pTakt, pTakt2, pFirst, pLast, tonartOffset As Integer
-        Dim mTon, mPause, mPitch, tonartsequenz As Integer
+        Dim mNotenwert, mMidi, mStimme, tonartsequenz As Integer
 
         Dim OldTimePos As Integer = -1
         For pTakt = 1 To pNotenBildMax
             ' 'Suche erste Stimme1-Note, gleicher ZeitTakt
             If ZeitTaktArray(Sort(pTakt)) > OldTimePos Then OldTimePos = ZeitTaktArray(Sort(pTakt))
-            mTon = NotenBild(Sort(pTakt), 4) ' 'Ton
-            mPause = NotenBild(Sort(pTakt), 8)
-            mPitch = NotenBild(Sort(pTakt), 9) ' 'Stimme
+            mNotenwert = NotenBild(Sort(pTakt), 4) ' 'Ton
+            mMidi = NotenBild(Sort(pTakt), 8)
+            mStimme = NotenBild(Sort(pTakt), 9) ' 'Stimme
             tonartsequenz = Tonart(NotenBild(Sort(pTakt), 1))
 
             ' Key offset looked up by Tonart + 6.
             tonartOffset = TonartOffsetArray(tonartsequenz + 6) ' 'Tonart-Offset für normierten Midiwert
             AkkGeniNotenBildArray(Sort(pTakt), 3) = tonartOffset ' 'Hier wird die Tonart gespeichert
-            If mPitch > 0 Then ' 'Erste Stimme1-Note suchen
-                If mTon > 1 And mTon < 33 Then ' 'Quote und Pause auslassen
+            If mStimme > 0 Then ' 'Erste Stimme1-Note suchen
+                If mNotenwert > 1 And mNotenwert < 33 Then ' 'Quote und Pause auslassen
                     ' 'Teste ob die richtige Zeit/Takt ist
                     If ZeitTaktArray(Sort(pTakt)) = OldTimePos Then
                         ' Only elements at the newest time position so far get a tone. It goes to
                         ' column 1 or 2 according to the voice.
-                        AkkGeniNotenBildArray(Sort(pTakt), mPitch) = MidiNormiert(mPause, tonartOffset)
+                        AkkGeniNotenBildArray(Sort(pTakt), mStimme) = MidiNormiert(mMidi, tonartOffset)
                     End If
                 End If
             End If
@@ -699,9 +699,9 @@ Module ZitherAkkordGenerator
                     pFirst = 0
                     pLast = 0
                     For pTakt2 = pTakt To pNotenBildMax
-                        mPitch = NotenBild(Sort(pTakt2), 9)
-                        If mPitch = 1 Then pFirst = pTakt2
-                        If mPitch = 2 Then pLast = pTakt2
+                        mStimme = NotenBild(Sort(pTakt2), 9)
+                        If mStimme = 1 Then pFirst = pTakt2
+                        If mStimme = 2 Then pLast = pTakt2
 
 
                         If ZeitTaktArray(Sort(pTakt2)) > OldTimePos Then Exit For
@@ -1393,7 +1393,7 @@ Module ZitherAkkordGenerator
     Sub ZweiteStimmeAusgeben()
 
         Dim pTakt, pNB1, pNB1Diff, tStimme2Pitch As Integer
-        Dim akkRes, akkGenRESDiff As Integer
+        Dim xPosNote, akkGenRESDiff As Integer
         For pTakt = 1 To pNotenBildMax
             If AkkGeniNotenBildResultate(Sort(pTakt), 3) > 0 Then
                 tStimme2Pitch = AkkGeniNotenBildArray(Sort(pTakt), 5)
@@ -1408,7 +1408,7 @@ Module ZitherAkkordGenerator
                 ' do not overlap.
                 If System.Math.Abs(tStimme2Pitch - pNB1) < 2 Then pNB1Diff = xRaster ' 'Versetzen bei kleinem Intervall
 
-                akkRes = NotenBild(Sort(pTakt), 2)
+                xPosNote = NotenBild(Sort(pTakt), 2)
                 akkGenRESDiff = 0
                 ' Only accidental codes −2, −1 and 1 produce an element; 0 means none.
                 If AkkGeniNotenBildArray(Sort(pTakt), 4) >= -2 And AkkGeniNotenBildArray(Sort(pTakt), 4) < 2 Then ' 'Bei Vorzeichen neue Note einfügen
@@ -1420,7 +1420,7 @@ Module ZitherAkkordGenerator
 
                     NotenBild(pNotenBild, 1) = NotenBild(Sort(pTakt), 1)
                     ' The accidental sits 9 units left of the note.
-                    NotenBild(pNotenBild, 2) = akkRes + pNB1Diff - 9 ' 'Versetzung, da Note.Left
+                    NotenBild(pNotenBild, 2) = xPosNote + pNB1Diff - 9 ' 'Versetzung, da Note.Left
                     NotenBild(pNotenBild, 3) = NotenPosY(tStimme2Pitch)
                     NotenBild(pNotenBild, 4) = akkGenRESDiff
                     NotenBild(pNotenBild, 5) = 0
@@ -1434,7 +1434,7 @@ Module ZitherAkkordGenerator
                 End If
                 ' 'Note
                 NotenBild(pNotenBild, 1) = NotenBild(Sort(pTakt), 1)
-                NotenBild(pNotenBild, 2) = akkRes + pNB1Diff
+                NotenBild(pNotenBild, 2) = xPosNote + pNB1Diff
                 NotenBild(pNotenBild, 3) = NotenPosY(tStimme2Pitch) + 1
                 NotenBild(pNotenBild, 4) = NotenBild(Sort(pTakt), 4)
                 ' Column 5 is −2 for length code 32 and 2 otherwise.
@@ -1931,17 +1931,17 @@ Module ZitherAkkordGenerator
     ''' and Abstand 5 add 7.
     ''' </summary>
     Sub PausenAbstandsKontrolle()
-        Dim pTakt, Stimme2XPos, Abstand, pStim1Punkte As Integer
+        Dim pTakt, Stimme2XPos, Abstand, ZeileStimme2 As Integer
 
         For pTakt = 1 To pNotenBildMax
             If NotenBild(Sort(pTakt), 9) = 2 Then
                 Stimme2XPos = NotenBild(Sort(pTakt), 2) ' 'Stimme2-Start-X
-                pStim1Punkte = NotenBild(Sort(pTakt), 1) ' 'Zeile der Stimme2-Note
+                ZeileStimme2 = NotenBild(Sort(pTakt), 1) ' 'Zeile der Stimme2-Note
             End If
             If NotenBild(Sort(pTakt), 9) = 0 Then
                 If NotenBild(Sort(pTakt), 4) > 1 And NotenBild(Sort(pTakt), 4) < 32 Then
-                    ' pStim1Punkte stays 0 until a voice-2 note has been seen.
-                    If NotenBild(Sort(pTakt), 1) = pStim1Punkte Then
+                    ' ZeileStimme2 stays 0 until a voice-2 note has been seen.
+                    If NotenBild(Sort(pTakt), 1) = ZeileStimme2 Then
                         Abstand = NotenBild(Sort(pTakt), 2) - Stimme2XPos
                         If Abstand < xRaster Then NotenBild(Sort(pTakt), 2) = NotenBild(Sort(pTakt), 2) + xRaster - Abstand ' 'Abstand-Minimalkorrektur
                     End If

@@ -51,7 +51,7 @@ Partial Module ZitherBlatt
 
         Dim SchluderStern, SchluderSternIndex, Unterstern, Oberstern, KunstpausenStern As Integer
         Dim OberSternOffen, ObersternGeschlossen, UntersternGeschlossen As Integer
-        Dim DynamikFüllen As Integer
+        Dim SuchAnfang As Integer
         Dim d As Integer
         Dim PausenNummer As Integer
         Dim Saite, ZielSaite As Integer
@@ -65,21 +65,21 @@ Partial Module ZitherBlatt
         Dim akk As Integer
         Dim PausenZeichen As Short
         Dim OffenerStern As Boolean
-        Dim Schuljahr As Integer
+        Dim TaktartAktuell As Integer
         Dim Warnung As MsgBoxResult
 
         ' All NotenBild lookups go through Sort, so entries come out in sorted order rather than
         ' storage order. Field 1 selects the Taktart and is also reported as the error line.
         For a = 1 To pNotenBildMax
             If TaktartOffen = True Then
-                Schuljahr = NotenBildTaktOffen(Sort(a))
+                TaktartAktuell = NotenBildTaktOffen(Sort(a))
             Else
-                Schuljahr = Taktart(NotenBild(Sort(a), 1))
+                TaktartAktuell = Taktart(NotenBild(Sort(a), 1))
             End If
-            ' PausenZeichen is the largest rest piece. Schuljahr values 24, 38, 68 and 98 give 4;
+            ' PausenZeichen is the largest rest piece. TaktartAktuell values 24, 38, 68 and 98 give 4;
             ' every other value, listed or not, keeps 8.
             PausenZeichen = 8
-            Select Case Schuljahr
+            Select Case TaktartAktuell
                 Case 14, 34, 44
                     PausenZeichen = 8
                 Case 24, 38, 68, 98
@@ -105,12 +105,12 @@ Partial Module ZitherBlatt
             If ZitherStimme = 2 Then
                 If NotenBildKunstpausenTextPointer(Sort(a)) > 0 Then
                     If a = 1 Then
-                        DynamikFüllen = 1
+                        SuchAnfang = 1
                     Else
-                        DynamikFüllen = a + 1
+                        SuchAnfang = a + 1
                     End If
                     ' ist der nachfolgende Stern geschlossen
-                    For d = DynamikFüllen To pNotenBildMax
+                    For d = SuchAnfang To pNotenBildMax
                         Select Case NotenBild(Sort(d), 4)
                             Case 120
                                 If frmZither.ListBox2.Items(NotenBild(Sort(d), 6) - 1) <> "" Then

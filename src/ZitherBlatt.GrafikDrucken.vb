@@ -108,7 +108,7 @@ Partial Module ZitherBlatt
 		Dim BindeBogenFont1 As New System.Drawing.Font("Arial", CSng(SchriftGrösseBindebogen))
 		Dim BindeBogenFont2 As New System.Drawing.Font("Arial", CSng(SchriftGrösseBindebogen), System.Drawing.FontStyle.Bold)
 
-		Dim WarmAbendFont As New System.Drawing.Font("Arial", CSng(SchriftGrösseWiederholZeichen), System.Drawing.FontStyle.Bold)
+		Dim WiederholZeichenFont As New System.Drawing.Font("Arial", CSng(SchriftGrösseWiederholZeichen), System.Drawing.FontStyle.Bold)
 		Dim StimmeFont As New System.Drawing.Font("Arial", 12)
 		'NEU
 		Dim TriolenFont As New System.Drawing.Font("Arial Narrow", CSng(SchriftGrösseTriole), System.Drawing.FontStyle.Bold)
@@ -866,7 +866,7 @@ Schnittstelle12:
                     SolidBrush1.Color = System.Drawing.Color.Black
                 End If
                 For z = 1 To 3
-                    e.Graphics.DrawString(AkkordWiederholZeichenText(b, z), WarmAbendFont, SolidBrush1, xNote + AkkordWiederholZeichenX(b, z), yNote + AkkordWiederholZeichenY(b, z))
+                    e.Graphics.DrawString(AkkordWiederholZeichenText(b, z), WiederholZeichenFont, SolidBrush1, xNote + AkkordWiederholZeichenX(b, z), yNote + AkkordWiederholZeichenY(b, z))
                 Next z
             End If
             'FARBE Akkordbezeichnungen
@@ -1105,7 +1105,7 @@ Schnittstelle12:
         SolidBrush2.Dispose()
         BindeBogenFont1.Dispose()
         BindeBogenFont2.Dispose()
-        WarmAbendFont.Dispose()
+        WiederholZeichenFont.Dispose()
         StimmeFont.Dispose()
         TriolenFont.Dispose()
     End Sub

@@ -249,7 +249,7 @@ Partial Module ZitherBlatt
 
         Dim RuhigeLinieVerlaufNotwendig(10) As Boolean
         Dim anfangOk, endeOk As Boolean
-        Dim detaila, detaile As Single
+        Dim pfeilX, pfeilY As Single
         Dim pointer, j, i, pfc As Integer
         Dim c1x, c1y, c2x, c2y As Single
         Dim testnotenx, testnoteny As Single
@@ -257,13 +257,13 @@ Partial Module ZitherBlatt
 
         'Bildmasse
         Dim pfeileingang As Single = 2.5
-        Dim oberServiceGrenze As Single = 2.5
-        Dim obererKreis As Single = 1
+        Dim pfeilSpitzenBreite As Single = 2.5
+        Dim pfeilSchaftLänge As Single = 1
         Dim pfeilausgang As Single = 6
         Dim pfeilende As Single = 6
         Dim pfeilMindestLaenge As Single = 4
         Dim schritt As Single = 1
-        Dim Pfeil_BH_ZeitervonGrenze As Single = 3
+        Dim WiederholZeichenBreite As Single = 3
 
         'Iniz Daten für Pfeilpunkte
         Array.Clear(PfeilPunkteX, 0, PfeilPunkteX.Length)
@@ -375,31 +375,31 @@ Partial Module ZitherBlatt
             'für jede Pfeilposition die Punkte berechnen
             While PfeilPositionen_s(j) > 0
 
-                detaila = (PfeilPositionen_s(j) * dx)
-                detaile = (PfeilPositionen_s(j) * dy)
+                pfeilX = (PfeilPositionen_s(j) * dx)
+                pfeilY = (PfeilPositionen_s(j) * dy)
 
                 'Pfeilspitze
                 'x
-                PfeilPunkteX(1 + pointer) = xa + detaila + (pfeileingang * dx)
+                PfeilPunkteX(1 + pointer) = xa + pfeilX + (pfeileingang * dx)
 
                 'y
-                PfeilPunkteY(1 + pointer) = ya + detaile + (pfeileingang * dy)
+                PfeilPunkteY(1 + pointer) = ya + pfeilY + (pfeileingang * dy)
 
                 'seitliche Äste 1 und 2
                 'x
-                PfeilPunkteX(2 + pointer) = xa + detaila + (oberServiceGrenze / 2) * (-dy)
-                PfeilPunkteX(3 + pointer) = xa + detaila + (oberServiceGrenze / 2) * (dy)
+                PfeilPunkteX(2 + pointer) = xa + pfeilX + (pfeilSpitzenBreite / 2) * (-dy)
+                PfeilPunkteX(3 + pointer) = xa + pfeilX + (pfeilSpitzenBreite / 2) * (dy)
 
                 'y
-                PfeilPunkteY(2 + pointer) = ya + detaile + (oberServiceGrenze / 2) * (dx)
-                PfeilPunkteY(3 + pointer) = ya + detaile + (oberServiceGrenze / 2) * (-dx)
+                PfeilPunkteY(2 + pointer) = ya + pfeilY + (pfeilSpitzenBreite / 2) * (dx)
+                PfeilPunkteY(3 + pointer) = ya + pfeilY + (pfeilSpitzenBreite / 2) * (-dx)
 
                 'Pfeilschaft
                 'x
-                PfeilPunkteX(4 + pointer) = xa + detaila - (obererKreis * dx)
+                PfeilPunkteX(4 + pointer) = xa + pfeilX - (pfeilSchaftLänge * dx)
 
                 'y
-                PfeilPunkteY(4 + pointer) = ya + detaile - (obererKreis * dy)
+                PfeilPunkteY(4 + pointer) = ya + pfeilY - (pfeilSchaftLänge * dy)
 
 
                 'prüfen, ob ein Pfeilpunkt in einem Akkord-, Noten- oder Wiederholzeichenfeld liegt
@@ -458,8 +458,8 @@ Partial Module ZitherBlatt
                         testnotenx = BlattDaten(i, 5)
                         c1x = testnotenx + AkkordWiederholZeichenX(i, 1) + q
                         c1y = testnoteny + AkkordWiederholZeichenY(i, 1) + r
-                        c2x = testnotenx + AkkordWiederholZeichenX(i, 1) + Pfeil_BH_ZeitervonGrenze + q
-                        ' The repeat sign is treated as a box Pfeil_BH_ZeitervonGrenze (3) wide
+                        c2x = testnotenx + AkkordWiederholZeichenX(i, 1) + WiederholZeichenBreite + q
+                        ' The repeat sign is treated as a box WiederholZeichenBreite (3) wide
                         ' and one repeat-sign font height tall.
                         c2y = testnoteny + AkkordWiederholZeichenY(i, 1) + SchriftGrösseWiederholZeichen * AkkordSchriftEinheit + r
 

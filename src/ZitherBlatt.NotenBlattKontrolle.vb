@@ -15,10 +15,10 @@ Partial Module ZitherBlatt
 		Call WiederholSchlussKontrolle()
 		If Abbruch = True Then Exit Sub
 
-		Dim m, n, o, p, q, qMax, Z, Et, Etlmn, r As Integer
+		Dim m, n, o, p, q, qMax, Z, SummeStimme2, SummePausen, r As Integer
 		Dim Taktwert As Integer
 		Dim TaktartAktuell As Integer
-		Dim TaktListKopie As String
+		Dim FehlerArt As String
 		Dim Anwort As String
 		Dim Anfang As Boolean = True
 		Dim Folge As Boolean = False
@@ -26,12 +26,12 @@ Partial Module ZitherBlatt
 		'Prüfen ob die Takt-Summen korrekr sind !
 		'=========================================
 
-		Et = 0
-		TaktListKopie = ""
+		SummeStimme2 = 0
+		FehlerArt = ""
 
 		If ZitherStimme = 1 Then
 
-			Et = 0
+			SummeStimme2 = 0
 
 			For m = 1 To pNotenBildMax
 
@@ -67,7 +67,7 @@ Partial Module ZitherBlatt
 					Case 2 To 32
 						If Anfang = False Then
 							If NotenBild(Sort(m), 9) = 1 Or NotenBild(Sort(m), 5) = 0 Then
-								Et = Et + ZeitTaktWert(Sort(m))
+								SummeStimme2 = SummeStimme2 + ZeitTaktWert(Sort(m))
 								Folge = True
 							End If
 						End If
@@ -89,7 +89,7 @@ Partial Module ZitherBlatt
 								Next qMax
 
 								If Allepausen = False Then
-									If Et <> Taktwert Then
+									If SummeStimme2 <> Taktwert Then
 										n = m
 										NotenBildFehler(Sort(n)) = "Kunstpausen"
 										NotenBildFehlerZeile(Sort(n)) = NotenBild(Sort(n), 1)
@@ -109,10 +109,10 @@ Partial Module ZitherBlatt
 										NotenBildFehlerZeile(Sort(n)) = NotenBild(Sort(n), 1)
 										' Only the last faulty bar decides which message appears;
 										' a later plain Taktfehler overwrites TaktfehlerTaktart.
-										TaktListKopie = "Taktfehler"
+										FehlerArt = "Taktfehler"
 
 										If Taktart(NotenBild(Sort(n), 1)) <> Taktart(NotenBild(Sort(m), 1)) Then
-											TaktListKopie = "TaktfehlerTaktart"
+											FehlerArt = "TaktfehlerTaktart"
 										End If
 
 									End If
@@ -121,7 +121,7 @@ Partial Module ZitherBlatt
 							End If
 
 							Folge = False
-							Et = 0
+							SummeStimme2 = 0
 						Else
 							Anfang = False
 						End If
@@ -133,7 +133,7 @@ Partial Module ZitherBlatt
 		' Reset so that only a Cancel in the dialogs below ends the run.
 		Abbruch = False
 
-		If TaktListKopie = "Taktfehler" Then
+		If FehlerArt = "Taktfehler" Then
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Taktwert ist falsch !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
@@ -146,7 +146,7 @@ Partial Module ZitherBlatt
 
 		End If
 
-		If TaktListKopie = "TaktfehlerTaktart" Then
+		If FehlerArt = "TaktfehlerTaktart" Then
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Takt-Anfang und Ende nicht auf der gleichen Taktart !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Die neue Taktart bestimmt das Takt-Mass vom ganzen Takt") & vbNewLine _
@@ -167,8 +167,8 @@ Partial Module ZitherBlatt
 		Anfang = True
 		Folge = False
 
-		Et = 0
-		TaktListKopie = ""
+		SummeStimme2 = 0
+		FehlerArt = ""
 
 		If ZitherStimme = 2 Then
 
@@ -202,7 +202,7 @@ Partial Module ZitherBlatt
 						If Anfang = False Then
 
 							If NotenBild(Sort(m), 9) = 2 Then
-								Et = Et + ZeitTaktWert(Sort(m))
+								SummeStimme2 = SummeStimme2 + ZeitTaktWert(Sort(m))
 								Folge = True
 							End If
 
@@ -225,7 +225,7 @@ Partial Module ZitherBlatt
 								If Allepausen = False Then
 									' Here only an overfull second voice is an error; a short one
 									' is left to the next pass.
-									If Et > Taktwert Then
+									If SummeStimme2 > Taktwert Then
 										n = m
 										NotenBildFehler(Sort(n)) = "Kunstpausen"
 										NotenBildFehlerZeile(Sort(n)) = NotenBild(Sort(n), 1)
@@ -240,10 +240,10 @@ Partial Module ZitherBlatt
 										Loop Until NotenBild(Sort(n), 4) = 103
 										NotenBildFehler(Sort(n)) = "Kunstpausen"
 										NotenBildFehlerZeile(Sort(n)) = NotenBild(Sort(n), 1)
-										TaktListKopie = "Taktfehler"
+										FehlerArt = "Taktfehler"
 
 										If Taktart(NotenBild(Sort(n), 1)) <> Taktart(NotenBild(Sort(m), 1)) Then
-											TaktListKopie = "TaktfehlerTaktart"
+											FehlerArt = "TaktfehlerTaktart"
 										End If
 									End If
 								End If
@@ -251,7 +251,7 @@ Partial Module ZitherBlatt
 							End If
 
 							Folge = False
-							Et = 0
+							SummeStimme2 = 0
 						Else
 							Anfang = False
 						End If
@@ -261,7 +261,7 @@ Partial Module ZitherBlatt
 
 		Abbruch = False
 
-		If TaktListKopie = "Taktfehler" Then
+		If FehlerArt = "Taktfehler" Then
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Taktwert ist falsch !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
@@ -274,7 +274,7 @@ Partial Module ZitherBlatt
 
 		End If
 
-		If TaktListKopie = "TaktfehlerTaktart" Then
+		If FehlerArt = "TaktfehlerTaktart" Then
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Takt-Anfang und Ende nicht auf der gleichen Taktart !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _
@@ -294,9 +294,9 @@ Partial Module ZitherBlatt
 		Anfang = True
 		Folge = False
 
-		Et = 0
-		Etlmn = 0
-		TaktListKopie = ""
+		SummeStimme2 = 0
+		SummePausen = 0
+		FehlerArt = ""
 
 		If ZitherStimme = 2 Then
 
@@ -331,14 +331,14 @@ Partial Module ZitherBlatt
 
 							'Notenwerte der zweiten Stimme zusammenzählen
 							If NotenBild(Sort(m), 9) = 2 Then
-								Et = Et + ZeitTaktWert(Sort(m))
+								SummeStimme2 = SummeStimme2 + ZeitTaktWert(Sort(m))
 							End If
 
 							' The bar counts as filled when voice-2 values plus values whose
 							' column 5 is 0 reach Taktwert. Voice 1 only makes the bar eligible
 							' through Folge.
 							If NotenBild(Sort(m), 9) = 1 Or NotenBild(Sort(m), 9) = 2 Then Folge = True
-							If NotenBild(Sort(m), 5) = 0 Then Etlmn = Etlmn + ZeitTaktWert(Sort(m))
+							If NotenBild(Sort(m), 5) = 0 Then SummePausen = SummePausen + ZeitTaktWert(Sort(m))
 						End If
 
 					Case 103
@@ -356,7 +356,7 @@ Partial Module ZitherBlatt
 								Next qMax
 
 								If Allepausen = False Then
-									If Et + Etlmn < Taktwert Then
+									If SummeStimme2 + SummePausen < Taktwert Then
 										n = m
 										NotenBildFehler(Sort(n)) = "Kunstpausen"
 										NotenBildFehlerZeile(Sort(n)) = NotenBild(Sort(n), 1)
@@ -371,15 +371,15 @@ Partial Module ZitherBlatt
 										Loop Until NotenBild(Sort(n), 4) = 103
 										NotenBildFehler(Sort(n)) = "Kunstpausen"
 										NotenBildFehlerZeile(Sort(n)) = NotenBild(Sort(n), 1)
-										TaktListKopie = "Kunstpausen"
+										FehlerArt = "Kunstpausen"
 									End If
 								End If
 
 							End If
 
 							Folge = False
-							Et = 0
-							Etlmn = 0
+							SummeStimme2 = 0
+							SummePausen = 0
 						Else
 							Anfang = False
 						End If
@@ -387,7 +387,7 @@ Partial Module ZitherBlatt
 			Next
 		End If
 
-		If TaktListKopie = "Kunstpausen" Then
+		If FehlerArt = "Kunstpausen" Then
 			Anwort = MsgBox _
 				(frmZitherSprache.UebersetzenSatz("Pausen werden in der 2. Stimme eingefügt !") & vbNewLine _
 				& frmZitherSprache.UebersetzenSatz("--> Fehlerhafte Takte sind nach 'Abbrechen' rot markiert !"), _

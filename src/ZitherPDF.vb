@@ -1045,7 +1045,7 @@ Partial Module ZitherPDF
         Dim Punktgrösse, extraZahl As Single
         Dim TeileNummerRadius, TeileNummerHöhe, AkkordTeileNummerY, TeileNummerX2, TeileNummerY2, TeileNummerBreite As Single
         Dim NotenBreite, KreuzAbstandX, BeAbstandX, AkkordEndX, AkkordEndY, BarréBreite As Single
-        Dim PedalHöhe, TachtartNummerX2, TachtartNummerY, BarréHöhe, NotenTextSchriftsize As Single
+        Dim PedalHöhe, DynamikX, DynamikY, BarréHöhe, NotenTextSchriftsize As Single
         Dim NotenText As String = ""
 
         Dim stroke As New XPen(XColors.Black)
@@ -1076,8 +1076,8 @@ Partial Module ZitherPDF
         AkkordEndY = 0.5
         BarréBreite = 0.6
         PedalHöhe = 11 * AkkordSchriftEinheit
-        TachtartNummerX2 = 0.5
-        TachtartNummerY = 1
+        DynamikX = 0.5
+        DynamikY = 1
         BarréHöhe = SchriftGrösseAkkord * AkkordSchriftEinheit
         NotenTextSchriftsize = -1.5
 
@@ -1174,13 +1174,13 @@ Partial Module ZitherPDF
                             End If
                             Exit For
                         Case 116
-                            gfx.DrawString("p", schriftFermate, ZeichenFarbePDFpinsel, ((Xzeichen + ZeichenDaten(k, 2) + TachtartNummerX2) * PdfFaktor), CType(((Yzeichen + ZeichenDaten(k, 3) + PedalHöhe - TachtartNummerY) * PdfFaktor), Double))
+                            gfx.DrawString("p", schriftFermate, ZeichenFarbePDFpinsel, ((Xzeichen + ZeichenDaten(k, 2) + DynamikX) * PdfFaktor), CType(((Yzeichen + ZeichenDaten(k, 3) + PedalHöhe - DynamikY) * PdfFaktor), Double))
                             Exit For
                         Case 117
-                            gfx.DrawString("mf", schriftFermate, ZeichenFarbePDFpinsel, ((Xzeichen + ZeichenDaten(k, 2) + TachtartNummerX2) * PdfFaktor), CType(((Yzeichen + ZeichenDaten(k, 3) + PedalHöhe - TachtartNummerY) * PdfFaktor), Double))
+                            gfx.DrawString("mf", schriftFermate, ZeichenFarbePDFpinsel, ((Xzeichen + ZeichenDaten(k, 2) + DynamikX) * PdfFaktor), CType(((Yzeichen + ZeichenDaten(k, 3) + PedalHöhe - DynamikY) * PdfFaktor), Double))
                             Exit For
                         Case 118
-                            gfx.DrawString("f", schriftFermate, ZeichenFarbePDFpinsel, ((Xzeichen + ZeichenDaten(k, 2) + TachtartNummerX2) * PdfFaktor), CType(((Yzeichen + ZeichenDaten(k, 3) + PedalHöhe - TachtartNummerY) * PdfFaktor), Double))
+                            gfx.DrawString("f", schriftFermate, ZeichenFarbePDFpinsel, ((Xzeichen + ZeichenDaten(k, 2) + DynamikX) * PdfFaktor), CType(((Yzeichen + ZeichenDaten(k, 3) + PedalHöhe - DynamikY) * PdfFaktor), Double))
                             Exit For
                         Case 119 'Fermate: Bogen und Punkt
                             Do
@@ -1638,7 +1638,7 @@ Partial Module ZitherPDF
         ZitherNotenFarbePDFpinsel(2) = XBrushes.DarkRed
         ZitherNotenFarbePDFpinsel(3) = XBrushes.DarkGreen
 
-        Dim ZePfeiz As Integer
+        Dim iBlattDaten As Integer
         'Löschen aller Farben
         If pBlattDatenMin = 1 Then              'Neue Blattdaten (Erste Seite)
             Array.Clear(BlattDatenLinienFarbePDFstift, 0, BlattDatenLinienFarbePDFstift.Length)
@@ -1646,21 +1646,21 @@ Partial Module ZitherPDF
             Array.Clear(BlattDatenNotenFarbePDFpinsel, 0, BlattDatenNotenFarbePDFpinsel.Length)
         End If
         pZitherNotenFarbe = 1
-        For ZePfeiz = pBlattDatenMin To pBlattDatenMax
+        For iBlattDaten = pBlattDatenMin To pBlattDatenMax
             If AbwechselndeNotenFarbenAktiv = 0 Then
-                BlattDatenLinienFarbePDFstift(ZePfeiz) = XColors.DarkGreen
+                BlattDatenLinienFarbePDFstift(iBlattDaten) = XColors.DarkGreen
             End If
             ' Bit 1 turns on alternating colours, bit 2 forces black lines; value 3 gives coloured
             ' notes with black lines.
             If (AbwechselndeNotenFarbenAktiv And 1) > 0 Then  '1 = Farbe; 0 = normal (Schwarz)
-                BlattDatenLinienFarbePDFstift(ZePfeiz) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
-                BlattDatenNotenFarbePDFstift(ZePfeiz) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
-                BlattDatenNotenFarbePDFpinsel(ZePfeiz) = ZitherNotenFarbePDFpinsel(pZitherNotenFarbe)
+                BlattDatenLinienFarbePDFstift(iBlattDaten) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
+                BlattDatenNotenFarbePDFstift(iBlattDaten) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
+                BlattDatenNotenFarbePDFpinsel(iBlattDaten) = ZitherNotenFarbePDFpinsel(pZitherNotenFarbe)
                 'Nur Notenfarbe beim ersten Punkt ändern
-                If BlattDaten(ZePfeiz, 1) = 0 Then
-                    BlattDatenLinienFarbePDFstift(ZePfeiz) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
-                    BlattDatenNotenFarbePDFstift(ZePfeiz) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
-                    BlattDatenNotenFarbePDFpinsel(ZePfeiz) = ZitherNotenFarbePDFpinsel(pZitherNotenFarbe)
+                If BlattDaten(iBlattDaten, 1) = 0 Then
+                    BlattDatenLinienFarbePDFstift(iBlattDaten) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
+                    BlattDatenNotenFarbePDFstift(iBlattDaten) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
+                    BlattDatenNotenFarbePDFpinsel(iBlattDaten) = ZitherNotenFarbePDFpinsel(pZitherNotenFarbe)
                     If pZitherNotenFarbe < 3 Then
                         pZitherNotenFarbe += 1
                     Else
@@ -1668,26 +1668,26 @@ Partial Module ZitherPDF
                     End If
                 Else    'Nur Linienfarbe bei den restlichen Punkten ändern
                     ' Other points take the colour again only for values 2 to 32.
-                    If BlattDaten(ZePfeiz, 4) > 1 And BlattDaten(ZePfeiz, 4) < 33 Then
-                        BlattDatenLinienFarbePDFstift(ZePfeiz) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
-                        BlattDatenNotenFarbePDFstift(ZePfeiz) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
-                        BlattDatenNotenFarbePDFpinsel(ZePfeiz) = ZitherNotenFarbePDFpinsel(pZitherNotenFarbe)
+                    If BlattDaten(iBlattDaten, 4) > 1 And BlattDaten(iBlattDaten, 4) < 33 Then
+                        BlattDatenLinienFarbePDFstift(iBlattDaten) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
+                        BlattDatenNotenFarbePDFstift(iBlattDaten) = ZitherNotenFarbePDFstift(pZitherNotenFarbe)
+                        BlattDatenNotenFarbePDFpinsel(iBlattDaten) = ZitherNotenFarbePDFpinsel(pZitherNotenFarbe)
                     End If
                 End If
             Else
                 If ZitherStimme = 1 Then
-                    BlattDatenNotenFarbePDFstift(ZePfeiz) = XColors.Black
-                    BlattDatenNotenFarbePDFpinsel(ZePfeiz) = XBrushes.Black
+                    BlattDatenNotenFarbePDFstift(iBlattDaten) = XColors.Black
+                    BlattDatenNotenFarbePDFpinsel(iBlattDaten) = XBrushes.Black
                 End If
                 If ZitherStimme = 2 Then
-                    BlattDatenNotenFarbePDFstift(ZePfeiz) = XColors.Blue
-                    BlattDatenNotenFarbePDFpinsel(ZePfeiz) = XBrushes.Blue
+                    BlattDatenNotenFarbePDFstift(iBlattDaten) = XColors.Blue
+                    BlattDatenNotenFarbePDFpinsel(iBlattDaten) = XBrushes.Blue
                 End If
             End If
             'Linienfarbe schwarz bei Schlusslinie und Fermate
             If (AbwechselndeNotenFarbenAktiv And 2) > 0 Then  '2 = Schlusslinie und Fermate
                 ' Bit 2 overrides every line colour set above.
-                BlattDatenLinienFarbePDFstift(ZePfeiz) = XColors.Black
+                BlattDatenLinienFarbePDFstift(iBlattDaten) = XColors.Black
             End If
         Next
 
