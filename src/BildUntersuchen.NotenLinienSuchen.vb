@@ -280,7 +280,7 @@ Partial Module BildUntersuchen
         Dim stufe As Integer
         Dim ya As Integer = 0
         Dim yr As Integer = 0
-        Dim einZweiVonListe, hintenLinie, gleicherType As Integer
+        Dim LinienZähler, hintenLinie, gleicherType As Integer
         Dim SchrittMinVorzeichenSummeHoch As Integer = 6 'kurz
         Dim SchrittMinVorzeichenSummeRunter As Integer = 6
         Dim VzDistOK As Integer = 2
@@ -334,12 +334,12 @@ Partial Module BildUntersuchen
                 If yEnd - yAnf <= LinienDickeMax - 1 Then
                     'Notenlinie
                     NeuePos = 1
-                    einZweiVonListe += 1
+                    LinienZähler += 1
                 Else
                     'dicke Linie
                     If y21 - yAnf > 4 And yEnd - y21 > 4 Then
                         NeuePos = 1
-                        einZweiVonListe += 1
+                        LinienZähler += 1
                     Else
                         NeuePos = 2
                     End If
@@ -357,10 +357,10 @@ Partial Module BildUntersuchen
                     'A & B
                     If hintenLinie = 2 And NeuePos = 1 Then stufe = 0
                     'wenn nur normale Linie (Linienkreuzung) einige Male oder trotz Kreuzung, weg
-                    If einZweiVonListe >= SchrittMinVorzeichenSummeRunter Then stufe = 0
+                    If LinienZähler >= SchrittMinVorzeichenSummeRunter Then stufe = 0
                 Case 11
                     'wenn mehr als Schwelle genug normale Linien aufeinander --> mindestens 2 waagrechte Zeilen prüfen
-                    If einZweiVonListe >= SchrittMinVorzeichenSummeRunter Then
+                    If LinienZähler >= SchrittMinVorzeichenSummeRunter Then
                         If vorwärts Then
                             ' Forward: the top edge lies on the start height and the stroke
                             ' reaches at least 3 rows below it. The walk follows dark pixels to
@@ -387,7 +387,7 @@ Partial Module BildUntersuchen
                                 ' The stroke must reach at least 2 px left and 4 px down. The
                                 ' thin-point counter is reset only when step 12 starts.
                                 If pixAnf - x2 >= VzDistOK And y22 - y21 >= VzDistOK2 Then
-                                    einZweiVonListe = 0
+                                    LinienZähler = 0
                                     m = ya + 1
                                     ' Number of points ahead to the expected second stroke;
                                     ' spacing 20 and a 4 px reach give 24 - 4 = 20.
@@ -442,7 +442,7 @@ Partial Module BildUntersuchen
                                 If pixAnf - ygr >= 2 And xgr - y21 <= 3 Then
                                     'Ausrichtung nach oben dem Vorzeichen 
                                     If x2 - pixAnf >= VzDistOK And y21 - y22 >= VzDistOK2 Then
-                                        einZweiVonListe = 0
+                                        LinienZähler = 0
                                         m = ya - 1
                                         'auf dem Papier: Alle gesammelte Daten aufnahmen, entscheiden welche Vorzeichen wirklich sind
                                         halbTonHalbWay = (NotenLinienAbstandBild * quotheBp) - (x2 - pixAnf)
@@ -520,7 +520,7 @@ Partial Module BildUntersuchen
         Dim n, m, y1, y1Höhe, y1Anf, yAnf, yEnd, x1, pixAnf, Anfang, pix1, pix2 As Integer
         Dim NeueLinie, vorzeichenLinienNr As Integer
         Dim NeuePos As Integer
-        Dim einZweiVonListe, hintenLinie, vzHoehe, yr, yanfX, xAnfang As Integer
+        Dim LinienZähler, hintenLinie, vzHoehe, yr, yanfX, xAnfang As Integer
         Dim stufe As Integer
         Dim abstandDimax As Integer = NotenLinienAbstandBild - 1
         Dim bPostab As Integer
@@ -557,12 +557,12 @@ Partial Module BildUntersuchen
                 If yAnf > 0 And yEnd > 0 Then
                     If yEnd - yAnf <= LinienDickeMax - 1 Then
                         NeueLinie = 1
-                        einZweiVonListe += 1
+                        LinienZähler += 1
                         vzHoehe = 0
                     Else
                         NeueLinie = 2
                         vzHoehe += 1
-                        einZweiVonListe = 0
+                        LinienZähler = 0
 
                         ' Class 3 reaches spacing - 1 rows both up and down, and class 4 the same
                         ' with 3 rows less. Class 5 starts within 2 rows of the point and reaches
@@ -592,7 +592,7 @@ Partial Module BildUntersuchen
                         'normale Linie (Achtel nach dem Vorzeichen)
                         If hintenLinie > 1 And NeueLinie = 1 Then
                             stufe = 0
-                            einZweiVonListe = 0
+                            LinienZähler = 0
                         End If
                     Case 2
                         If hintenLinie = 1 And NeueLinie = 5 Then
@@ -630,7 +630,7 @@ Partial Module BildUntersuchen
                                 stufe = 1
                             End If
                         Else
-                            If einZweiVonListe > 3 Then stufe = 0
+                            If LinienZähler > 3 Then stufe = 0
                         End If
                     Case 3
                         ' The test counts points, not pixels.

@@ -1684,9 +1684,9 @@ Module ZitherAkkordGenerator
     ''' </summary>
     Sub ZweitStimmVersetzen()
         Dim pTaktStart, pTaktStopp, pTaktEinsatz, PTaktEinsatzStopp, pEinstieg, pNotenStimme2 As Integer
-        Dim NB1max1buchs, NB2min7buchs, Takt1mini2buchse, pTaktEinsatzX As Integer
+        Dim pNoteErsteStimme, pNoteZweiteStimme, pVorzeichen, pTaktEinsatzX As Integer
         Dim PTaktEinsatzSplit As Boolean
-        Dim LetzterEinsatzZeit, TaktEinsatzPitch0000 As Integer
+        Dim LetzterEinsatzZeit, TaktEinsatzPitchMax As Integer
 
         Dim TaktEinsatzPitch(20) As Integer
 
@@ -1714,7 +1714,7 @@ Module ZitherAkkordGenerator
 
                 PTaktEinsatzSplit = False ' 'Reset alle Variablen
                 Array.Clear(TaktEinsatzPitch, 0, TaktEinsatzPitch.Length)
-                TaktEinsatzPitch0000 = 0
+                TaktEinsatzPitchMax = 0
 
 
                 For pTaktEinsatz = pTaktStart To pTaktStopp - 1
@@ -1731,9 +1731,9 @@ Module ZitherAkkordGenerator
                                 LetzterEinsatzZeit = ZeitTaktArray(Sort(pTaktEinsatz))
                             End If
 
-                            NB1max1buchs = 0
-                            NB2min7buchs = 0
-                            Takt1mini2buchse = 0
+                            pNoteErsteStimme = 0
+                            pNoteZweiteStimme = 0
+                            pVorzeichen = 0
                             For pNotenStimme2 = pTaktEinsatz To pTaktStopp - 1
                                 If ZeitTaktArray(Sort(pNotenStimme2)) > LetzterEinsatzZeit Or NotenBild(Sort(pNotenStimme2), 4) = 56 Then Exit For
                                 ' Notes that had a second voice before generation (column 10) end
@@ -1741,24 +1741,24 @@ Module ZitherAkkordGenerator
                                 If AkkGeniNotenBildArray(Sort(pTaktEinsatz), 10) > 0 Then Exit For
 
                                 If NotenBild(Sort(pNotenStimme2), 4) < 33 And NotenBild(Sort(pNotenStimme2), 4) > 1 Then
-                                    If NotenBild(Sort(pNotenStimme2), 9) = 1 Then NB1max1buchs = pNotenStimme2
-                                    If NotenBild(Sort(pNotenStimme2), 9) = 2 Then NB2min7buchs = pNotenStimme2
+                                    If NotenBild(Sort(pNotenStimme2), 9) = 1 Then pNoteErsteStimme = pNotenStimme2
+                                    If NotenBild(Sort(pNotenStimme2), 9) = 2 Then pNoteZweiteStimme = pNotenStimme2
                                 End If
-                                If NotenBild(Sort(pNotenStimme2), 4) >= -2 And NotenBild(Sort(pNotenStimme2), 4) <= 1 Then Takt1mini2buchse = pNotenStimme2
-                                If Takt1mini2buchse > 0 And NB1max1buchs > 0 And NB2min7buchs > 0 Then
-                                    If NotenBild(Sort(NB2min7buchs), 7) > NotenBild(Sort(NB1max1buchs), 7) And NotenBild(Sort(NB2min7buchs), 7) = NotenBild(Sort(Takt1mini2buchse), 7) Then
-                                        ' 'pTaktEinsatzPitch > NB1max1buchs.Pitch
-                                        If TaktEinsatzPitch0000 < 20 Then TaktEinsatzPitch0000 = TaktEinsatzPitch0000 + 1
+                                If NotenBild(Sort(pNotenStimme2), 4) >= -2 And NotenBild(Sort(pNotenStimme2), 4) <= 1 Then pVorzeichen = pNotenStimme2
+                                If pVorzeichen > 0 And pNoteErsteStimme > 0 And pNoteZweiteStimme > 0 Then
+                                    If NotenBild(Sort(pNoteZweiteStimme), 7) > NotenBild(Sort(pNoteErsteStimme), 7) And NotenBild(Sort(pNoteZweiteStimme), 7) = NotenBild(Sort(pVorzeichen), 7) Then
+                                        ' 'pTaktEinsatzPitch > pNoteErsteStimme.Pitch
+                                        If TaktEinsatzPitchMax < 20 Then TaktEinsatzPitchMax = TaktEinsatzPitchMax + 1
                                         ' The counter stops at 20, the array size.
-                                        TaktEinsatzPitch(TaktEinsatzPitch0000) = Takt1mini2buchse
+                                        TaktEinsatzPitch(TaktEinsatzPitchMax) = pVorzeichen
                                     End If
                                 End If
-                                If NB1max1buchs > 0 And NB2min7buchs > 0 Then
-                                    If NotenBild(Sort(NB2min7buchs), 7) > NotenBild(Sort(NB1max1buchs), 7) Then
-                                        If AkkGeniNotenBildArray(Sort(NB1max1buchs), 10) = 0 Then
-                                            If TaktEinsatzPitch0000 < 20 Then TaktEinsatzPitch0000 = TaktEinsatzPitch0000 + 1
-                                            TaktEinsatzPitch(TaktEinsatzPitch0000) = NB2min7buchs
-                                            NB2min7buchs = 0
+                                If pNoteErsteStimme > 0 And pNoteZweiteStimme > 0 Then
+                                    If NotenBild(Sort(pNoteZweiteStimme), 7) > NotenBild(Sort(pNoteErsteStimme), 7) Then
+                                        If AkkGeniNotenBildArray(Sort(pNoteErsteStimme), 10) = 0 Then
+                                            If TaktEinsatzPitchMax < 20 Then TaktEinsatzPitchMax = TaktEinsatzPitchMax + 1
+                                            TaktEinsatzPitch(TaktEinsatzPitchMax) = pNoteZweiteStimme
+                                            pNoteZweiteStimme = 0
                                         End If
 
                                     End If
@@ -1768,7 +1768,7 @@ Module ZitherAkkordGenerator
                     End If
                 Next
 
-                If PTaktEinsatzSplit = False And TaktEinsatzPitch0000 > 0 Then
+                If PTaktEinsatzSplit = False And TaktEinsatzPitchMax > 0 Then
                     PTaktEinsatzStopp = pTaktStart
                     ' If the next element is already on a later row, the marker goes to the start
                     ' of that row.

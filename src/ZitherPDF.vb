@@ -1698,7 +1698,7 @@ Partial Module ZitherPDF
     ''' </summary>
     Public Sub StücklistPDF()
         Dim dateiname As String = ""
-        Dim PDFboss As PdfDocument = StücklistPDFSeiten()
+        Dim PdfDokument As PdfDocument = StücklistPDFSeiten()
 
         'Danach das Dokument speichern
         Try
@@ -1710,13 +1710,13 @@ Partial Module ZitherPDF
             End If
             ' Saves into the song folder, then opens the file with the program the system links to
             ' PDF.
-            PDFboss.Save(dateiname)
+            PdfDokument.Save(dateiname)
             MsgBox(frmZitherSprache.UebersetzenSatz("PDF-Datei im Stück-Ordner gespeichert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
             Process.Start("xdg-open", """" & System.IO.Path.GetFullPath(dateiname) & """")
         Catch ex As Exception
             MsgBox(frmZitherSprache.UebersetzenSatz("Die PDF-Datei ist schon offen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Bitte die alte Datei zuerst schliessen"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, frmZitherSprache.UebersetzenWort("PDF-Meldung"))
         End Try
-        PDFboss.Dispose()
+        PdfDokument.Dispose()
     End Sub
 
     ''' <summary>
@@ -1755,8 +1755,8 @@ Partial Module ZitherPDF
         Dim schrift2 As New XFont("Arial", 12, XFontStyle.Regular)
         Dim farbschwarz As XBrush = XBrushes.Black
         Dim StückTitelText As String = ""
-        Dim PDFboss As PdfDocument = New PdfDocument()
-        Dim sideFirst As PdfPage = PDFboss.AddPage()
+        Dim PdfDokument As PdfDocument = New PdfDocument()
+        Dim sideFirst As PdfPage = PdfDokument.AddPage()
         Dim Seite2 As XGraphics = XGraphics.FromPdfPage(sideFirst)
         'Eingabe-Felder mit allen verfügbaren Möglichkeiten füllen
         frmZitherSuchen.SuchTextKategorieFüllen()
@@ -1926,10 +1926,10 @@ Partial Module ZitherPDF
                 ' After Exit For, DateiNr still holds the file just listed, so the next page
                 ' starts with the file after it.
                 pStückListe = DateiNr + 1
-                sideFirst = PDFboss.AddPage()
+                sideFirst = PdfDokument.AddPage()
                 Seite2 = XGraphics.FromPdfPage(sideFirst)
             End If
         Loop Until Okay = False
-        Return PDFboss
+        Return PdfDokument
     End Function
 End Module
