@@ -146,11 +146,11 @@ Partial Module BildUntersuchen
     ''' </summary>
     Public Sub KurzLinienLöschMarkieren()
         'Sucht kurze Notenlinien die vom Tremolo oder vom Flaggen stehengeblieben sind
-        Dim i, X1, K1, y1, n, ai, LinienNr, ae, X2, ag, xAnf, xEnd, linienDist As Integer
+        Dim i, X1, K1, y1, n, ai, LinienNr, ae, X2, xAnf, xEnd, linienDist As Integer
         Dim schwelleMin, schwelleMin1, schwelleMin2, schwellePosMin As Integer
         Dim minDist, abstandDiv, linienVerschiebung, NotenEck As Single
         Dim linienDick, einzelLinie As Boolean
-        Dim verschoben, boTeilNoten, OhneKopfBeobachten, vorwärts As Boolean
+        Dim verschoben, OhneKopfBeobachten, vorwärts As Boolean
         schwelleMin = 100   ' anziehen auf 40 bei kleine Notenblätter und Kamera-Aufnahmen (dort kann Adspersorio fehlen)
         schwelleMin1 = 15    'für Tremolo 15, normal 10
         schwelleMin2 = 15
@@ -288,7 +288,6 @@ Partial Module BildUntersuchen
         Dim quotheBp As Single = 1.2
         Dim distHalfToneMax, distHalfToneMax2 As Integer
         Dim xPosNoten, half, distAnfang As Integer
-        Dim vorwärRückwärts As Integer
 
         'Toleranz beim Abstand Ende bis Anfang (Grauwert kann schon vor der Kopf-Ende aufhören)
         distHalfToneMax = 9 * NotenLinienAbstandBild / 10
@@ -524,7 +523,6 @@ Partial Module BildUntersuchen
         Dim stufe As Integer
         Dim abstandDimax As Integer = NotenLinienAbstandBild - 1
         Dim bPostab As Integer
-        Dim bV11Abst As Integer
         'Grösse der Punkte für einzel Vorzeichen und lange Punkte nach Noten
         Dim abstVz As Integer = 6 * NotenLinienAbstandBild / 10
 

@@ -9,7 +9,6 @@ Partial Module BildUntersuchen
 		
 		Dim SummePunktX, SummePunktY As Integer
 		Dim SummeFinden As Boolean
-		Dim RandHelp As Integer
 		Dim BildLo As Integer
 		Dim BildRe As Integer
 		Dim BildOb As Integer
@@ -45,9 +44,8 @@ Partial Module BildUntersuchen
 		Dim LöcherMinGröße As Integer
         Dim X1, X2, Y1, Y2 As Integer
 		Dim KopfGröße As Integer
-		Dim MussyPrüfRadius As Integer
         Dim BildPunktGefunden As Boolean
-        Dim KopfP, Musskopf, MittelHocheck, MittelNiedereck As Integer
+        Dim KopfP As Integer
         Dim VorgängerXTemp As Single
         Dim KopfY As Integer
         Dim XD, YD, KopfBreite, KopfHöhe As Integer
@@ -82,7 +80,6 @@ Partial Module BildUntersuchen
         Dim FarbLoAbstand, FarbReAbstand As Integer
         Dim FarbRoAbstand, FarbRuAbstand As Integer
         Dim FlachKopfbreiteMin, FlachKopfhöheMax As Integer
-        Dim VolkopfbreiteMin, VolkopfhöheMax As Integer
         Dim KopfgrößeMin, KopfgrößeMax As Integer
         Dim KopfgrößeRand As Integer
         Dim TerzPunktRand As Integer

@@ -593,7 +593,7 @@ Partial Module BildUntersuchen
 	End Sub
 	Public Sub BassNotenDekodieren()
 		Dim SpalteOffset, Spalte, Zeile As Integer
-		Dim Notenwert, ZeitWert, ZeitGang, Zeitdifferenz As Long
+		Dim Notenwert, ZeitWert, Zeitdifferenz As Long
 		Dim akkordBuchstabeVorher As String
 		Dim d, TaktBess, Spalte1, Akkordanzahl, AkkordMaxAkt, TaktMaxAkt As Integer
 
@@ -631,7 +631,6 @@ Partial Module BildUntersuchen
 					End If
 					Zeitdifferenz = ZeitWert - Notenwert
 
-					ZeitGang = 0
 					XML_Tonart = XML_BassTonart(System.Math.Min(d, XML_BassMax))
 					XML_TonartOffset = XMLRoutinen.XML_TonartOffsetRechnen()
 					System.Array.Clear(XML_TaktBassNoten, 0, XML_TaktBassNoten.Length)

@@ -396,7 +396,6 @@ Module GlobaleDaten
     Public MidiFaktor As Short
     Public AbspielenLäuft As Boolean
     Public AbspielenAbbruch As Boolean
-    Public Charz As Integer
     Public MidiDateiName As String
     Public ZitherInstrumentCode As Short
     Public PlayerStückDauer As Single

@@ -32,10 +32,8 @@ Partial Module ZitherBlatt
 		Dim Versatz As Single
 		Dim LängePfeil As Single
 		Dim DickePfeil As Single
-		Dim ScreenEffekte As Single
 		Dim FarbeColor As System.Drawing.Color
 		Dim HalsLänge As Single
-		Dim StanderLänge As Single
 		Dim Variante As String = ""
 		Dim SchlussLinienFaktor As Single
 		Dim TakterhöhenVerstärkungY As Single
@@ -80,17 +78,12 @@ Partial Module ZitherBlatt
 		Dim Vertikal As Integer
 		Dim Zeile As Integer
 		Dim yOffsetZähler As Integer
-		Dim Mischfarben As Color
 		Dim MischfarbenZaehler As Short
 		Dim Nennerdurchmesser As Single
 		Dim NennerÜberschneidung As Single
 		Dim NennerLängeX, NennerLängeY, Nennerdistanz As Single
-		Dim Bogenfaktorzeiger1 As Single
-		Dim Bogenaufhöhung1 As Single
-		Dim LinienZaeherDouble As Double
 		Dim Senkrecht As Single
 		Dim BindeBogenKorr, BindebogenTextGrösse As Single
-		Dim FasenZaehlerInteger As Integer
 		Dim zz As Integer
 
         Dim Pen1 As New System.Drawing.Pen(System.Drawing.Color.Black, 0.2)

@@ -165,7 +165,6 @@ Partial Module ZitherPDF
         Dim ww As Single
         Dim aa, bb, cc As Integer
         Dim zp, w As Integer
-        Dim Zählerd As Integer
         Dim NoteZahl, wert As Integer
         Dim ZählerAkkord As Short
         Dim Winkel As Single
@@ -221,7 +220,6 @@ Partial Module ZitherPDF
         ZNotenRadiusYFreikreis40mm = ZNotenRadiusFreikreis
         NotenRadiusX = ZNotenRadiusYFreikreis40mm + 0.4
         NotenRadiusY = ZNotenRadiusYFreikreis40mm - 0.4
-        Zählerd = 1
         Winkel = 2.8                            'Winkel-Abstand
         Verschiebezahl = 0.2
         ZBAnf2 = 0
