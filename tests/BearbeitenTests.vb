@@ -159,6 +159,32 @@ Public Class BearbeitenTests
         Assert.Equal(2, TeilStart)
     End Sub
 
+    ' Bearbeiten -> Komprimieren -> 2 Takte on a piece of 205 bars (more than 200), the same two
+    ' bars over and over: repeats are inserted ("Eingefügte Wiederholungen") and the sheet is changed.
+    <Fact>
+    Public Sub KomprimierenFügtWiederholungenEin()
+        StückSetzen()
+        Array.Clear(NotenBild, 0, NotenBild.Length)
+        n = 0
+        For t = 0 To 204
+            Eintrag(100 + 60 * t, 0, 103, 0)
+            Eintrag(130 + 60 * t, CShort(11 + t Mod 2), 32, 1)
+        Next
+        pNotenBildMax = n
+        SubRoutinen.MidiNrKorrFüllen()
+        SubRoutinen.NotenZählen()
+        SubRoutinen.NotenBlattRetten()
+        Dim meldungen As New MeldungenSchliessen
+        meldungen.Start()
+
+        f.mnuNotenblattBearbeitenKomprimieren2Takte.PerformClick()
+
+        meldungen.Stop()
+        Assert.Equal({"Komprimieren"}, meldungen.Titel)
+        Assert.Equal("BearbeitenKomp", StatusSpeichernUnter)
+        Assert.True(DatenGeändert)
+    End Sub
+
     ' Bearbeiten -> Zusammen schieben -> 50%: the notes stand at most half as far apart as before.
     <Fact>
     Public Sub ZusammenschiebenAufFünfzigProzentHalbiertDieAbstände()

@@ -301,11 +301,13 @@ Public Class DateiTests
         StückName = "Sonate" : SuchBitIstwert = &H800      ' Kategorie 4
         PfadUndDateiName = Path.Combine(suchOrdner, "sonate.zit") : SubRoutinen.DateiSpeichern()
         Pfad = suchOrdner & Path.DirectorySeparatorChar
-        SuchTextKategorie = "1: Volksmusik" & vbCrLf & "2: Lieder" & vbCrLf & "3: Schlager" & vbCrLf & "4: Klassik" & vbCrLf
+        ' As typed in the edit box: the last line without line end.
+        SuchTextKategorie = "1: Volksmusik" & vbCrLf & "2: Lieder" & vbCrLf & "3: Schlager" & vbCrLf & "4: Klassik"
         Dim meldungen As New MeldungenSchliessen
         meldungen.Start()
 
         Zither.My.MyProject.Forms.frmZither.mnuDateiSuchen.PerformClick()
+        Assert.Equal("4: Klassik", Zither.My.MyProject.Forms.frmZitherSuchen.CheckedListBoxKategorie.Items(3))
         Zither.My.MyProject.Forms.frmZitherSuchen.CheckedListBoxKategorie.SetItemChecked(1, True)
         Zither.My.MyProject.Forms.frmZitherSuchen.butOK.PerformClick()
 
