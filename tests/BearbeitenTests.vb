@@ -51,13 +51,7 @@ Public Class BearbeitenTests
     ' 11..14) over C3 E3 G3 C3 (4, 6, 8), part 2 G G (15) over G3 D3 (8, 5), part 3 A A A A (16)
     ' over F3 A3 (7, 9).
     Private Shared Sub StückSetzen(Optional akkorde As Boolean = True)
-        Array.Clear(NotenBild, 0, NotenBild.Length)
-        Array.Clear(NotenBildFehler, 0, NotenBildFehler.Length)
-        Array.Clear(NotenBildFehlerZeile, 0, NotenBildFehlerZeile.Length)
-        For z As Integer = 1 To ZeilenMax
-            Tonart(z) = 0 : Taktart(z) = 44
-        Next
-        n = 0
+        Leeren()
         Eintrag(85, 0, 111, 0) : Eintrag(92, 0, 103, 0)
         If akkorde Then Eintrag(99, -1, 67, 0)
         Eintrag(100, 11, 8, 1) : Eintrag(160, 12, 8, 1) : Eintrag(220, 13, 8, 1) : Eintrag(280, 14, 8, 1)
@@ -72,8 +66,25 @@ Public Class BearbeitenTests
         Eintrag(620, 16, 8, 1) : Eintrag(680, 16, 8, 1) : Eintrag(740, 16, 8, 1) : Eintrag(800, 16, 8, 1)
         Eintrag(621, 7, 8, 2) : Eintrag(681, 9, 8, 2) : Eintrag(741, 7, 8, 2) : Eintrag(801, 9, 8, 2)
         Eintrag(855, 0, 103, 0)
+        Abschliessen()
+    End Sub
+
+    ' An empty sheet in C major, 4/4 on every line.
+    Private Shared Sub Leeren()
+        Array.Clear(NotenBild, 0, NotenBild.Length)
+        Array.Clear(NotenBildFehler, 0, NotenBildFehler.Length)
+        Array.Clear(NotenBildFehlerZeile, 0, NotenBildFehlerZeile.Length)
+        For z As Integer = 1 To ZeilenMax
+            Tonart(z) = 0 : Taktart(z) = 44
+        Next
+        n = 0
+    End Sub
+
+    Private Shared Sub Abschliessen()
         pNotenBildMax = n
         pNotenBild = CShort(n + 1)
+        ' Column 8, the MIDI number, as reading a file fills it.
+        SubRoutinen.MidiNrKorrFüllen()
         SubRoutinen.NotenZählen()
         ' Wie nach Datei -> Öffnen: die gerettete Kopie ist das Original
         SubRoutinen.NotenBlattRetten()
@@ -163,17 +174,12 @@ Public Class BearbeitenTests
     ' bars over and over: repeats are inserted ("Eingefügte Wiederholungen") and the sheet is changed.
     <Fact>
     Public Sub KomprimierenFügtWiederholungenEin()
-        StückSetzen()
-        Array.Clear(NotenBild, 0, NotenBild.Length)
-        n = 0
+        Leeren()
         For t = 0 To 204
             Eintrag(100 + 60 * t, 0, 103, 0)
             Eintrag(130 + 60 * t, CShort(11 + t Mod 2), 32, 1)
         Next
-        pNotenBildMax = n
-        SubRoutinen.MidiNrKorrFüllen()
-        SubRoutinen.NotenZählen()
-        SubRoutinen.NotenBlattRetten()
+        Abschliessen()
         Dim meldungen As New MeldungenSchliessen
         meldungen.Start()
 
