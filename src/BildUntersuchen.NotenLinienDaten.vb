@@ -642,7 +642,7 @@ Partial Module BildUntersuchen
                     NotenZeileX(ii2, 1) = NotenZeileX(ii, 1)
                     NotenZeileX(ii2, 2) = NotenZeileX(ii, 2)
                     NotenZeileY(ii2) = NotenZeileY(ii)
-                    NotenZeileX(ii2, 3) = 0
+                    NotenZeileX(ii2, 3) = NotenZeileX(ii, 3)
                     NotenZeileSchräge(ii2) = NotenZeileSchräge(ii)
                 End If
             Next

@@ -61,6 +61,24 @@ Public Class ScannerTests
                 Next
             Next
         Next
+
+        ' The second staff without its bottom line (y 220) stays incomplete after the repair and
+        ' is reported.
+        Dim bild() As Byte = File.ReadAllBytes(ScannerPfadUndDateiName)
+        Dim breite As Integer = BitConverter.ToInt32(bild, 18) * 3
+        Dim zeile As Integer = BitConverter.ToInt32(bild, 10) + (BitConverter.ToInt32(bild, 22) - 1 - 220) * breite
+        For x = 0 To breite - 1
+            bild(zeile + x) = 255
+        Next
+        ScannerPfadUndDateiName = Path.Combine(Path.GetTempPath(), "ScannerNotenVierLinien.bmp")
+        File.WriteAllBytes(ScannerPfadUndDateiName, bild)
+        s.NotenBlattÖffnen()
+        Dim meldungen As New MeldungenSchliessen
+        meldungen.Start()
+        NotenLinienSuchen()
+        meldungen.Stop()
+        Assert.Equal({"Zither-Scanner"}, meldungen.Titel.ToArray())
+        File.Delete(ScannerPfadUndDateiName)
         Schliessen()
     End Sub
 
