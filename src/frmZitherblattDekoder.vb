@@ -57,11 +57,10 @@ Partial Public Class frmZitherblattDekoder
 	
 	Private Sub mnuDateiBildÖffnen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDateiBildÖffnen.Click
 		
-		' Cancel leaves everything untouched. OK drops the changed flag because the data is about
-		' to be replaced.
+		' Cancel leaves everything untouched. The changed flag drops only once a new image has
+		' loaded and the data has been cleared.
 		If DekDatenGeändert = True Then
 			If MsgBox("Die Dekoder-Daten wurden geändert und werden bei OK überschrieben !", MsgBoxStyle.Information Or MsgBoxStyle.OkCancel, "Dekoder-Meldung") = MsgBoxResult.Cancel Then Exit Sub
-			DekDatenGeändert = False
 		End If
 		
 		OpenFileDialogBild.InitialDirectory = DekPfad
@@ -99,6 +98,7 @@ Partial Public Class frmZitherblattDekoder
 				BildEingelesen = True
 				' Existing decoder data is cleared only after the new image has loaded.
 				DekoderLöschen()
+				DekDatenGeändert = False
 				
 			Catch ex As Exception
 				MsgBox("Das ist keine Bild-Datei !" & vbCrLf & vbCrLf & DekPfadUndDateiName, MsgBoxStyle.Exclamation, "Dekoder-Fehler")
@@ -125,7 +125,6 @@ Partial Public Class frmZitherblattDekoder
 		
 		If DekDatenGeändert = True Then
 			If MsgBox("Die Dekoder-Daten wurden geändert und werden bei OK überschrieben !", MsgBoxStyle.Information Or MsgBoxStyle.OkCancel, "Dekoder-Meldung") = MsgBoxResult.Cancel Then Exit Sub
-			DekDatenGeändert = False
 		End If
 		
 		OpenFileDialogDekoder.InitialDirectory = DekPfad
@@ -190,9 +189,10 @@ Partial Public Class frmZitherblattDekoder
 		
 		' UICancelOption.DoNothing means a cancel in the delete dialog raises no error. The open
 		' attempt below then tells whether the file is really gone: if it still opens, nothing is
-		' reset; if it fails, the names, label and decoder data are cleared.
-		My.Computer.FileSystem.DeleteFile(DekPfadUndDateiName, FileIO.UIOption.AllDialogs, FileIO.RecycleOption.SendToRecycleBin, FileIO.UICancelOption.DoNothing)
+		' reset; if it fails, the names, label and decoder data are cleared. A missing file or an
+		' empty name ends there too.
         Try
+            My.Computer.FileSystem.DeleteFile(DekPfadUndDateiName, FileIO.UIOption.AllDialogs, FileIO.RecycleOption.SendToRecycleBin, FileIO.UICancelOption.DoNothing)
             ' FreeFile supplies an unused file number for the probe open.
             Dat = FreeFile()
             FileOpen(Dat, DekPfadUndDateiName, OpenMode.Input)

@@ -167,4 +167,35 @@ Public Class DekoderTests
         Assert.Equal("Wiederholen", DekStatusSpeichernUnter)
     End Sub
 
+    ' Datei - Bild öffnen and Dekoder öffnen: OK on the warning, then Cancel in the file dialog
+    ' keeps the data marked as changed. Dekoder löschen, used twice, clears the names.
+    <Fact>
+    Public Sub AbgebrochenesÖffnenBehältDieÄnderung()
+        Dim f = Dekoder()
+        f.Show()
+        BildEingelesen = True : DekDatenBereit = True : ZidDateiNameOk = True
+        For i = 1 To 100
+            If f.mnuDateiDekoderLöschen.Enabled Then Exit For
+            System.Windows.Forms.Application.DoEvents() : Threading.Thread.Sleep(20)
+        Next
+        Dim meldungen As New MeldungenSchliessen With {.Annehmen = True}
+        meldungen.Start()
+        DekDatenGeändert = True
+        f.mnuDateiBildÖffnen.PerformClick()
+        Assert.True(DekDatenGeändert)
+        f.mnuDateiDekoderÖffnen.PerformClick()
+        Assert.True(DekDatenGeändert)
+        Assert.Equal(1, DekArrayMax)
+        Assert.Equal(2, meldungen.Titel.Where(Function(t) t = "Dekoder-Meldung").Count())
+
+        DekPfadUndDateiName = Path.Combine(Path.GetTempPath(), "DekoderLöschenTest.zid")
+        f.DekoderDateiSpeichern()
+        f.mnuDateiDekoderLöschen.PerformClick()
+        Assert.False(File.Exists(Path.Combine(Path.GetTempPath(), "DekoderLöschenTest.zid")))
+        f.mnuDateiDekoderLöschen.PerformClick()
+        meldungen.Stop()
+        Assert.Equal("", DekPfadUndDateiName)
+        BildEingelesen = False : DekDatenBereit = False : ZidDateiNameOk = False
+    End Sub
+
 End Class
